@@ -1,0 +1,57 @@
+Partial Class FloorVibrationInterface
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents RalderixTextbox1 As ralderixTextbox
+    Friend WithEvents RalderixTextbox2 As ralderixTextbox
+    Friend WithEvents RalderixGroupBox1 As ralderixGroupBox
+    Friend WithEvents RalderixLabel2 As ralderixLabel
+    Friend WithEvents RalderixLabel1 As ralderixLabel
+    Friend WithEvents RalderixGroupBox2 As ralderixGroupBox
+    Friend WithEvents RalderixComboBox1 As ralderixComboBox
+    Friend WithEvents RalderixLabel3 As ralderixLabel
+    Friend WithEvents RalderixCheckBox1 As ralderixCheckBox
+    Friend WithEvents RalderixComboBox2 As ralderixComboBox
+    Friend WithEvents RalderixLabel4 As ralderixLabel
+    Friend WithEvents RalderixStatusStrip1 As ralderixStatusStrip
+    Friend WithEvents RalderixGroupBox3 As ralderixGroupBox
+    Friend WithEvents RalderixLabel5 As ralderixLabel
+    Friend WithEvents RalderixTextbox3 As ralderixTextbox
+    Friend WithEvents RalderixCheckBox2 As ralderixCheckBox
+    Friend WithEvents RalderixLabel8 As ralderixLabel
+    Friend WithEvents RalderixTextbox4 As ralderixTextbox
+    Friend WithEvents RalderixLabel10 As ralderixLabel
+    Friend WithEvents RalderixTextbox5 As ralderixTextbox
+    Friend WithEvents RalderixLabel11 As ralderixLabel
+    Friend WithEvents RalderixComboBox3 As ralderixComboBox
+    Friend WithEvents RalderixComboBox4 As ralderixComboBox
+    Friend WithEvents RalderixLabel12 As ralderixLabel
+    Friend WithEvents RalderixComboBox6 As ralderixComboBox
+    Friend WithEvents RalderixComboBox5 As ralderixComboBox
+    Friend WithEvents ToolStripStatusLabel1 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripStatusLabel2 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents RalderixButton1 As ralderixButton
+    Friend WithEvents RalderixButton2 As ralderixButton
+    Friend WithEvents RalderixButton3 As ralderixButton
+    Friend WithEvents RalderixGroupBox4 As ralderixGroupBox
+    Friend WithEvents RalderixGroupBox5 As ralderixGroupBox
+    Friend WithEvents RalderixLabel13 As ralderixLabel
+    Friend WithEvents RalderixTextbox6 As ralderixTextbox
+    Friend WithEvents RalderixComboBox7 As ralderixComboBox
+    Friend WithEvents RalderixLabel6 As ralderixLabel
+    Friend WithEvents RalderixComboBox8 As ralderixComboBox
+    Friend WithEvents RalderixLabel7 As ralderixLabel
+    Friend WithEvents RalderixComboBox9 As ralderixComboBox
+    Friend WithEvents RalderixCheckBox3 As ralderixCheckBox
+    Friend WithEvents RalderixToolStrip1 As ralderixToolStrip
+    Friend WithEvents NewToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents OpenToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents SaveToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents toolStripSeparator As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents HelpToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton1 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton2 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents RalderixMenuStrip1 As ralderixMenuStrip
+    Friend WithEvents FileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NewToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OpenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+End Class

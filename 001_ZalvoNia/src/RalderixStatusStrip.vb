@@ -1,0 +1,4 @@
+Public Class RalderixStatusStrip
+    Inherits StatusStrip
+
+End Class

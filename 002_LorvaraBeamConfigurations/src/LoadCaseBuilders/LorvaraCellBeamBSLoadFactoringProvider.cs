@@ -1,0 +1,12 @@
+using Lorvara.Core.Enums;
+using Lorvara.Core.UnitSystems;
+namespace Lorvara.BeamConfigurations.LoadCaseBuilders
+{
+    /// <summary>
+    /// Adds nothing to the base factoring provider.
+    /// </summary>
+    internal class LorvaraCellBeamBSLoadFactoringProvider : LorvaraCellBeamLoadFactoringProvider
+    {
+
+    }
+}

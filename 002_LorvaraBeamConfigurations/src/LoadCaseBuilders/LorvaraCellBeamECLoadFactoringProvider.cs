@@ -1,0 +1,15 @@
+using Lorvara.CellbeamModel.LoadFactorProvider;
+using Lorvara.CellbeamModel.ModelData.Load;
+using Lorvara.CellbeamModel.ModelExtensions;
+using Lorvara.Core.Enums;
+using Lorvara.Core.UnitSystems;
+namespace Lorvara.BeamConfigurations.LoadCaseBuilders
+{
+    /// <summary>
+    /// Adds nothing to the base factoring provider.
+    /// </summary>
+    internal class LorvaraCellBeamECLoadFactoringProvider: LorvaraCellBeamLoadFactoringProvider
+    {
+
+    }
+}

@@ -1,0 +1,27 @@
+using Lorvara.CellbeamModel.ModelData.Composite;
+using Lorvara.CellbeamModel.ModelExtensions;
+
+namespace Lorvara.BeamModelCommands.ModelCommands.SlabDetails
+{
+	/// <summary>
+	/// Sets the slab mesh area directly; only slab data is reported changed.
+	/// </summary>
+	public class LorvaraCellBeamCommandChangeMeshArea : LorvaraCellBeamModelCommand
+	{
+		public static readonly string KEY = LorvaraConcreteSlabBase.__MeshArea;
+
+		public override string Key
+		{
+			get
+			{
+				return KEY;
+			}
+		}
+
+		public override LorvaraCellBeamCommandResults Execute(Lorvara.CellbeamModel.ModelData.Bay.LorvaraSingleBeamModel model, object parameter)
+		{
+		    model.GetConcreteSlab().MeshArea = (double)parameter;
+			return new LorvaraCellBeamCommandResults(LorvaraCellBeamModelDataGroups.SlabData);
+		}
+	}
+}

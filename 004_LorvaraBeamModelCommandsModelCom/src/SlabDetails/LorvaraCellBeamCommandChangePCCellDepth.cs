@@ -1,0 +1,28 @@
+using Lorvara.CellbeamModel.ModelData.Composite;
+using Lorvara.CellbeamModel.ModelExtensions;
+
+namespace Lorvara.BeamModelCommands.ModelCommands.SlabDetails
+{
+	/// <summary>
+	/// Sets cell depth; the cast throws unless the slab is a hollow core unit.
+	/// </summary>
+	public class LorvaraCellBeamCommandChangePCCellDepth : LorvaraCellBeamModelCommand
+	{
+		public static readonly string KEY = LorvaraHollowCorePUConcreteSlab.__CellDepth;
+
+		public override string Key
+		{
+			get
+			{
+				return KEY;
+			}
+		}
+
+		public override LorvaraCellBeamCommandResults Execute(Lorvara.CellbeamModel.ModelData.Bay.LorvaraSingleBeamModel model, object parameter)
+		{
+		    var pcuSlab = model.GetPcuSlab();
+			((LorvaraHollowCorePUConcreteSlab)pcuSlab).CellDepth = (double)parameter;
+			return new LorvaraCellBeamCommandResults(LorvaraCellBeamModelDataGroups.SlabData);
+		}
+	}
+}

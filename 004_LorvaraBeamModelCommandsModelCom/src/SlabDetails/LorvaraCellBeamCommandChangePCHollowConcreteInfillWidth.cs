@@ -1,0 +1,28 @@
+using Lorvara.CellbeamModel.ModelData.Composite;
+using Lorvara.CellbeamModel.ModelExtensions;
+
+namespace Lorvara.BeamModelCommands.ModelCommands.SlabDetails
+{
+    /// <summary>
+    /// Sets the infill width; the cast throws unless the slab is a hollow core unit.
+    /// </summary>
+    public class LorvaraCellBeamCommandChangePCHollowConcreteInfillWidth : LorvaraCellBeamModelCommand
+    {
+        public static readonly string KEY = LorvaraHollowCorePUConcreteSlab.__ConcreteInfillWidth;
+
+        public override string Key
+        {
+            get
+            {
+                return KEY;
+            }
+        }
+
+        public override LorvaraCellBeamCommandResults Execute(Lorvara.CellbeamModel.ModelData.Bay.LorvaraSingleBeamModel model, object parameter)
+        {
+            var pcuSlab = model.GetPcuSlab();
+            ((LorvaraHollowCorePUConcreteSlab)pcuSlab).ConcreteInfillWidth = (double)parameter;
+            return new LorvaraCellBeamCommandResults(LorvaraCellBeamModelDataGroups.SlabData);
+        }
+    }
+}

@@ -1,0 +1,29 @@
+using Lorvara.CellbeamModel.ModelData.Composite;
+using Lorvara.CellbeamModel.ModelExtensions;
+
+namespace Lorvara.BeamModelCommands.ModelCommands.SlabDetails
+{
+    /// <summary>
+    /// Sets unit breadth; the cast throws unless the slab is a hollow core unit.
+    /// </summary>
+    public class LorvaraCellBeamCommandChangePCUnitBreadth : LorvaraCellBeamModelCommand
+    {
+        public static readonly string KEY = LorvaraHollowCorePUConcreteSlab.__UnitBreadth;
+
+        public override string Key
+        {
+            get
+            {
+                return KEY;
+            }
+        }
+
+        public override LorvaraCellBeamCommandResults Execute(Lorvara.CellbeamModel.ModelData.Bay.LorvaraSingleBeamModel model, object parameter)
+        {
+            var pcuSlab = model.GetPcuSlab();
+            ((LorvaraHollowCorePUConcreteSlab)pcuSlab).UnitBreadth = (double)parameter;
+            return new LorvaraCellBeamCommandResults(LorvaraCellBeamModelDataGroups.SlabData);
+        }
+
+    }
+}

@@ -1,0 +1,12 @@
+namespace Lorvara.CellbeamCbxFileHandler
+{
+    /// <summary>
+    /// Web opening shape; values are file-persisted integers.
+    /// </summary>
+    enum LorvaraCbxOpeningType
+    {
+        CIRCULAR = 0,
+        RECTANGULAR = 1,
+        ELONGATED = 2
+    }
+}

@@ -1,0 +1,11 @@
+namespace Lorvara.CommonData.Enum
+{
+    
+    /// <summary>
+    /// Selects a section by whether it lies at an opening, in solid web, or either.
+    /// </summary>
+    public enum LorvaraSecMode { Opening, Solid,Any }
+    //INPUT SECTION
+    public enum LorvaraSecType { LeftSupport, RightSupport, Solid, Centre, LeftEdge, RightEdge }
+   
+}

@@ -1,0 +1,25 @@
+using System.Runtime.Serialization;
+using Lorvara.CommonData.EngVariableTypes;
+
+namespace Lorvara.CommonData.Output
+{
+    /// <summary>
+    /// Only the four tee parameters are serialized. MV_Mpc, MV_Ppc and MV_UF have no DataMember and
+    /// are dropped when saved.
+    /// </summary>
+    [DataContract(Namespace = "")]
+    public class LorvaraMVOutput
+    {
+        /// <summary>
+        /// The getter has no setter, so this instance is created with the object and never
+        /// replaced; callers fill in its contents instead of assigning a new one.
+        /// </summary>
+        [DataMember] public LorvaraDoubleEngTeeParam MV_TeeUF { get; } = new LorvaraDoubleEngTeeParam();
+        [DataMember] public LorvaraDoubleEngTeeParam MV_Vr { get; } = new LorvaraDoubleEngTeeParam();
+        [DataMember] public LorvaraDoubleEngTeeParam MV_Pp { get; } = new LorvaraDoubleEngTeeParam();
+        [DataMember] public LorvaraDoubleEngTeeParam MV_te { get; } = new LorvaraDoubleEngTeeParam();
+        public double MV_Mpc { get; set; }
+        public double MV_Ppc { get; set; }
+        public double MV_UF { get; set; }
+    }
+}

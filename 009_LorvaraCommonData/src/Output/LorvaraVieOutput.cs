@@ -1,0 +1,40 @@
+using Lorvara.CommonData.EngVariableTypes;
+using System.Runtime.Serialization;
+
+namespace Lorvara.CommonData.Output
+{
+    /// <summary>
+    /// Every member is a DataMember, so all values here are saved, including both
+    /// vierendeel_final_ae and the per-tee vierendeel_ae.
+    /// </summary>
+    [DataContract(Namespace = "")]
+    public class LorvaraVieOutput
+    {
+        [DataMember] public double vierendeel_VRc { get; set; }
+        /// <summary>
+        /// Tee parameters are created with the object and exposed without a setter, so one instance
+        /// lasts for the life of the output.
+        /// </summary>
+        [DataMember] public LorvaraDoubleEngTeeParam vierendeel_MpC { get; } = new LorvaraDoubleEngTeeParam();
+        [DataMember] public LorvaraDoubleEngTeeParam vierendeel_MC { get; } = new LorvaraDoubleEngTeeParam();
+        [DataMember] public LorvaraDoubleEngTeeParam vierendeel_VpC { get; } = new LorvaraDoubleEngTeeParam();
+        [DataMember] public LorvaraDoubleEngTeeParam vierendeel_VC { get; } = new LorvaraDoubleEngTeeParam();
+        [DataMember] public LorvaraDoubleEngTeeParam vierendeel_teC { get; } = new LorvaraDoubleEngTeeParam();
+        [DataMember] public LorvaraDoubleEngTeeParam vierendeel_PuC { get; } = new LorvaraDoubleEngTeeParam();
+        [DataMember] public LorvaraDoubleEngTeeParam vierendeel_PC { get; } = new LorvaraDoubleEngTeeParam();
+        [DataMember] public LorvaraDoubleEngTeeParam vierendeel_thetaC { get; } = new LorvaraDoubleEngTeeParam();
+        [DataMember] public LorvaraDoubleEngTeeParam vierendeel_UF { get; } = new LorvaraDoubleEngTeeParam();
+        [DataMember] public LorvaraDoubleEngTeeParam vierendeel_v { get; } = new LorvaraDoubleEngTeeParam();
+        [DataMember] public LorvaraDoubleEngTeeParam vierendeel_Mvi { get; } = new LorvaraDoubleEngTeeParam();
+        [DataMember] public LorvaraDoubleEngTeeParam vierendeel_Mvr { get; } = new LorvaraDoubleEngTeeParam();
+        [DataMember] public LorvaraDoubleEngTeeParam vierendeel_Vi_e { get; } = new LorvaraDoubleEngTeeParam();
+        [DataMember] public LorvaraDoubleEngTeeParam vierendeel_Vp_e { get; } = new LorvaraDoubleEngTeeParam();
+        /// <summary>
+        /// This is a single double, separate from the per-tee vierendeel_ae that follows; the class
+        /// does not keep the two in step.
+        /// </summary>
+        [DataMember] public double vierendeel_final_ae { get; set; }
+        [DataMember] public LorvaraDoubleEngTeeParam vierendeel_ae { get; } = new LorvaraDoubleEngTeeParam();
+        [DataMember] public LorvaraDoubleEngTeeParam vierendeel_ge { get; } = new LorvaraDoubleEngTeeParam();
+    }
+}

@@ -1,0 +1,32 @@
+namespace Lorvara.Core.Enums
+{
+    using Lorvara.Core.Utility;
+    using System.Web;
+
+    /// <summary>
+    /// Default horizontal stiffener plate sizes, named as width by thickness, so P150x15 is 150 by
+    /// 15. None means no plate.
+    /// </summary>
+    public enum LorvaraCellBeamHorizStiffPlateDefault
+    {
+        P100x10,
+        P100x15,
+        P120x10,
+        P120x20,
+        P150x10,
+        P150x15,
+        P150x20,
+        P180x10,
+        P180x15,
+        P180x20,
+        P200x10,
+        P200x20,
+        P200x25,
+        P220x15,
+        P250x15,
+        P250x20,
+        P250x25,
+        P300x25,
+        None
+    }
+}

@@ -1,0 +1,35 @@
+namespace Lorvara.Core.Enums
+{
+    using Lorvara.Core.Utility;
+    using System.Web;
+
+    /// <summary>
+    /// Members prefixed Ser_ are serviceability loading situations and those prefixed ULS_ are
+    /// ultimate cases. The members after them are special cases, with Undefined last.
+    /// </summary>
+    public enum LorvaraCellBeamLoadingSituation
+    {
+        Ser_DYNAMIC,
+        Ser_ADDITIONAL,
+        Ser_DECK_PROP,
+        Ser_BEAM_PROP,
+        Ser_EDGE_BEAM,
+        Ser_CONSTRUCTION,
+        Ser_PC_COMPOSITE_CONSTRUCTION,
+        Ser_IMPOSED,
+        Ser_SNOW,
+        Ser_WIND,
+        Ser_NORMAL,
+        Ser_ALLNORMAL,
+        ULS_FENVAVIATorsionShortSideCase1, 
+        ULS_FENVAVIATorsionLongSideCase1, 
+        ULS_FENVAVIATorsionShortSideCase2, 
+        ULS_FENVAVIATorsionLongSideCase2,
+        ULS_Cellbeam_PC_ShortSideCase1,
+        ULS_Cellbeam_PC_LongSideCase1,        
+        ULS_Cellbeam_PC_NonCompositeHollowcoreExecutionStage,
+        BalancedMaxLoading, 
+        Cellbeam_MinShearDegree,
+        Undefined,
+    }
+}

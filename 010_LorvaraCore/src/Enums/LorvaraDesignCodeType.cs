@@ -1,0 +1,19 @@
+namespace Lorvara.Core.Enums
+{
+    using System.Web;
+
+    using Lorvara.Core.Utility;
+
+    /// <summary>
+    /// Provide a list of supported Standard Design Codes.
+    /// </summary>
+    public enum LorvaraDesignCodeType
+    {
+        /// <summary>
+        /// The design codes a model can be checked against.
+        /// </summary>
+        BS5950, 
+        [LorvaraEnumStringValue("Eurocodes")]
+        EC
+    }
+}

@@ -1,0 +1,14 @@
+namespace Lorvara.Core.Enums
+{
+    using System.Web;
+
+    using Lorvara.Core.Utility;
+
+    /// <summary>
+    /// Ultimate or serviceability limit state.
+    /// </summary>
+    public enum LorvaraLimitState
+    {
+        Ultimate, Serviceability
+    }
+}

@@ -1,0 +1,17 @@
+namespace Lorvara.Core.Enums
+{
+    using Lorvara.Core.Utility;
+    using System.Web;
+
+    /// <summary>
+    /// Describes the Load direction.
+    /// </summary>
+    public enum LorvaraLoadDirection
+    {
+        /// <summary>
+        /// Load direction in global or local beam axes; UnKnown marks a direction that has not been
+        /// set.
+        /// </summary>
+        GLOBALX, GLOBALY, GLOBALZ, LOCALX, LOCALY, LOCALZ, UnKnown
+    }
+}

@@ -1,0 +1,14 @@
+namespace Lorvara.Core.Enums
+{
+    using Lorvara.Core.Utility;
+    using System.Web;
+
+    /// <summary>
+    /// Whether a precast unit is reinforced with bars or with mesh.
+    /// </summary>
+    public enum LorvaraPCUReinfType
+
+    {
+        Bar, Mesh
+    }
+}

@@ -1,0 +1,21 @@
+namespace Lorvara.Core.Enums
+{
+    using System.Web;
+
+    using Lorvara.Core.Utility;
+
+    /// <summary>
+    /// Shape of a web opening. Elongated2 and Elongated3 are labelled "Elongated x2" and "Elongated
+    /// x3".
+    /// </summary>
+    public enum LorvaraWebOpeningType
+    {
+        Circular = 0,
+        Rectangular = 1, 
+        [LorvaraEnumStringValue("Elongated x2")]
+        Elongated2 = 2, 
+        [LorvaraEnumStringValue("Elongated x3")]
+        Elongated3 = 3,
+        Unknown = -1
+    }
+}

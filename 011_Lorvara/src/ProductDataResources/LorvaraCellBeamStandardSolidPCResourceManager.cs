@@ -1,0 +1,98 @@
+using System;
+using System.Collections.Generic;
+using System.IO;
+using System.Linq;
+using System.Reflection;
+using Lorvara.BeamDataTemplates;
+using Lorvara.Core.Exceptions;
+
+namespace Lorvara.ProductDataResources
+{
+    /// <summary>
+    /// Static catalogue of the standard solid precast units, loaded once from the embedded
+    /// Data_SolidPC CSV.
+    /// </summary>
+    public sealed class LorvaraCellBeamStandardSolidPCResourceManager
+    {
+        private static readonly List<LorvaraCellBeamPCUnitResourceData> m_SolidPCUnits = new List<LorvaraCellBeamPCUnitResourceData>();
+
+        public static LorvaraCellBeamPCUnitResourceData[] GetSolidPCUnits()
+        {
+            if (m_SolidPCUnits.Count == 0) BuildPcUnits();
+            return m_SolidPCUnits.ToArray();
+        }
+
+        /// <summary>
+        /// Does not trigger loading, so it returns null until GetSolidPCUnits has been called. The
+        /// depth is matched with exact equality.
+        /// </summary>
+        public static LorvaraCellBeamPCUnitResourceData FindByDepth(double depth)
+        {
+            for (int i = 0; i < m_SolidPCUnits.Count; i++)
+            {
+                if (m_SolidPCUnits[i].UnitDepth == depth)
+                {
+                    return m_SolidPCUnits[i];
+                }
+            }
+
+            return null;
+        }
+
+        /// <summary>
+        /// Does not trigger loading either, so it returns an empty array until GetSolidPCUnits has
+        /// run.
+        /// </summary>
+        public static double[] GetStandardSolidPCDepthList()
+        {
+            var resulArr = new double[m_SolidPCUnits.Count];
+            for (int i = 0; i < m_SolidPCUnits.Count; i++)
+            {
+                var unit = m_SolidPCUnits[i];
+                resulArr[i] = unit.UnitDepth;
+            }
+
+            return resulArr;
+        }
+
+        private static void BuildPcUnits()
+        {
+            Stream stream = GetStream("Data_SolidPC");
+            try
+            {
+                using (System.IO.StreamReader sr = new System.IO.StreamReader(stream))
+                {
+                    // The first line is a header and is skipped.
+                    string line = sr.ReadLine();
+                    while (sr.Peek() >= 0)
+                    {
+                        line = sr.ReadLine();
+                        string[] datas = line.Split(',');
+                        var count = datas.Length;
+                        string val0 = datas[0];
+                        string val1 = datas[1];
+                        string val2 = datas[2];
+                        var pc = new LorvaraCellBeamPCUnitResourceData();
+                        pc.PublicId = int.Parse(val0);
+                        // Parsed with the current culture, unlike the deck data, so a culture that
+                        // uses a decimal comma would misread these values or fail on them.
+                        pc.UnitDepth = double.Parse(val1);
+                        pc.UnitWeight = double.Parse(val2);
+                        pc.Standard = true;
+                        m_SolidPCUnits.Add(pc);
+                    }
+                }
+            }
+            catch
+            {
+                throw new LorvaraNativeException("Failed to read the solid PC data file", true);
+            }
+        }
+
+        private static System.IO.Stream GetStream(string name)
+        {
+            string ns = "Lorvara.ProductDataResources.Data.";
+            return Assembly.GetAssembly(typeof(DummyClass)).GetManifestResourceStream(ns + name);
+        }
+    }
+}
