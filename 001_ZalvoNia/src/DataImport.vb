@@ -124,14 +124,14 @@ Public Class DataImport
         ofd.CheckFileExists = True
         ofd.CheckPathExists = True
         Select Case mSourceVersion
-            Case ImportFrom.CellBeam_60
+            Case ImportFrom.Cellbeam60
                 ofd.Filter = "Cellbeam 6.0 datafiles|*.cbx"
                 ofd.Title = "Select Cellbeam 6.0 datafile to import from..."
         End Select
 
         If ofd.ShowDialog = Windows.Forms.DialogResult.OK Then
             Select Case mSourceVersion
-                Case ImportFrom.CellBeam_60
+                Case ImportFrom.Cellbeam60
                     Me.ImportCellbeam60(ofd.FileName)
             End Select
         End If

@@ -86,7 +86,7 @@ Partial Public Class FloorVibrationInterface
 
     End Sub
 
-    Private Sub SteelBizButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SteelBizButton.Click
+    Private Sub SteelBizButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ElvaLorButton.Click
         'From:
         'http://stackoverflow.com/questions/10105/opening-website-from-a-vb-chm-help-file
         'I'm opening the website
@@ -188,7 +188,7 @@ Partial Public Class FloorVibrationInterface
         'Deck data
         DefSlabProps.Type = SlabTypes.Composite_Metal
         DefSlabProps.ConcreteType = ConcreteTypes.Normal
-        DefSlabProps.ConstructionType = ConstructionTypes.Precast
+        DefSlabProps.ConstructionType = ConstructionTypes.PrecastComposite
         DefSlabProps.PlankThickness = 75 'mm
         DefSlabProps.PlankWeight = 1.8 'kN/m2
         DefSlabProps.Depth = 130 'mm
@@ -575,11 +575,11 @@ Partial Public Class FloorVibrationInterface
     ''' a temp file holding the CBX text. The file stays on disk for the caller to import.
     ''' </summary>
     Private Sub LoadFrom_Cbxx_USFX(ByVal cbxxFileName As String, ByRef iSECdesignCode As Boolean, ByRef cbx_fenvavia_FiletoImport As String)
-        Dim f As Lorvara.GUI.CellVibCbxxWin.frmMain
+        Dim f As Global.Lorvara.GUI.CellVibCbxxWin.frmMain
 
         Me.Cursor = Cursors.WaitCursor
 
-        f = New Lorvara.GUI.CellVibCbxxWin.frmMain(cbxxFileName)
+        f = New Global.Lorvara.GUI.CellVibCbxxWin.frmMain(cbxxFileName)
         f.ShowDialog(Me)
 
         ' This is cleared before the check, so a path passed in by the caller never comes back

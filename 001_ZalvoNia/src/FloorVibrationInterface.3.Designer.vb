@@ -26,7 +26,7 @@ Partial Class FloorVibrationInterface
     Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents LORVARAButton As System.Windows.Forms.Button
     Friend WithEvents DalrezoButton As System.Windows.Forms.Button
-    Friend WithEvents SteelBizButton As System.Windows.Forms.Button
+    Friend WithEvents ElvaLorButton As System.Windows.Forms.Button
     Friend WithEvents CBPCladding As RalderixCheckBox
     Friend WithEvents CheckForUpdatesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator

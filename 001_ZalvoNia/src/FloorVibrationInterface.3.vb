@@ -377,6 +377,29 @@ Partial Public Class FloorVibrationInterface
 
     End Sub
 
+    ''' <summary>
+    ''' Puts the edited beam's top and bottom section types and sizes into their combo boxes. The
+    ''' guard is raised meanwhile, so the combo handlers do not write the beam back.
+    ''' </summary>
+    Private Sub SetInterfaces2()
+        Dim top, bot As Section
+        If mEditingX Then
+            top = FVS.FVSColumn(mEditingBay).SectionTop
+            bot = FVS.FVSColumn(mEditingBay).SectionBot
+        Else
+            top = FVS.FVSRow(mEditingBay).SectionTop
+            bot = FVS.FVSRow(mEditingBay).SectionBot
+        End If
+        mBeamInterfaceSetting = True
+        RalderixComboBox5.SelectItem(top.SectionType)
+        FillInterface_TopSections(top.SectionType)
+        RalderixComboBox3.SelectItem(top.SectionName)
+        RalderixComboBox6.SelectItem(bot.SectionType)
+        FillInterface_BotSections(bot.SectionType)
+        RalderixComboBox4.SelectItem(bot.SectionName)
+        mBeamInterfaceSetting = False
+    End Sub
+
     Private Sub FillInterface_TopSections(ByVal secType As String)
         FillInterface_FillSections(RalderixComboBox3, secType)
 

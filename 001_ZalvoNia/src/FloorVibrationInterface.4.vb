@@ -81,7 +81,7 @@ Partial Public Class FloorVibrationInterface
                 Dim BottomSelectedItem As String = RalderixComboBox6.SelectedItem.ToString
 
                 If mEditingX = False Then
-                    With FVS.FVSRows(mEditingBay)
+                    With FVS.FVSRow(mEditingBay)
                         'check for any changes
                         If .Span = CDbl(RalderixTextbox3.Text) AndAlso
                             .CalculateDeflection = RalderixCheckBox2.Checked AndAlso
@@ -103,37 +103,37 @@ Partial Public Class FloorVibrationInterface
 
                         'transfer the details of the beam sections
                         If .SectionTop.SectionType = "UB" Then
-                            .SectionTop.Advanced = SM.SectionDetails(RalderixComboBox3.SelectedIndex).AdvancedSection
-                            .SectionTop.b = SM.SectionDetails(RalderixComboBox3.SelectedIndex).Width
-                            .SectionTop.h = SM.SectionDetails(RalderixComboBox3.SelectedIndex).Depth
-                            .SectionTop.root = SM.SectionDetails(RalderixComboBox3.SelectedIndex).RootRadius
-                            .SectionTop.tflange = SM.SectionDetails(RalderixComboBox3.SelectedIndex).FlangeThickness
-                            .SectionTop.tweb = SM.SectionDetails(RalderixComboBox3.SelectedIndex).WebThickness
+                            .SectionTop.Advanced = SM.UB(RalderixComboBox3.SelectedIndex).AdvancedSection
+                            .SectionTop.b = SM.UB(RalderixComboBox3.SelectedIndex).Width
+                            .SectionTop.h = SM.UB(RalderixComboBox3.SelectedIndex).Depth
+                            .SectionTop.root = SM.UB(RalderixComboBox3.SelectedIndex).RootRadius
+                            .SectionTop.tflange = SM.UB(RalderixComboBox3.SelectedIndex).FlangeThickness
+                            .SectionTop.tweb = SM.UB(RalderixComboBox3.SelectedIndex).WebThickness
 
                         Else
-                            .SectionTop.Advanced = SM.UCSectionDetails(RalderixComboBox3.SelectedIndex).AdvancedSection
-                            .SectionTop.b = SM.UCSectionDetails(RalderixComboBox3.SelectedIndex).Width
-                            .SectionTop.h = SM.UCSectionDetails(RalderixComboBox3.SelectedIndex).Depth
-                            .SectionTop.root = SM.UCSectionDetails(RalderixComboBox3.SelectedIndex).RootRadius
-                            .SectionTop.tflange = SM.UCSectionDetails(RalderixComboBox3.SelectedIndex).FlangeThickness
-                            .SectionTop.tweb = SM.UCSectionDetails(RalderixComboBox3.SelectedIndex).WebThickness
+                            .SectionTop.Advanced = SM.UC(RalderixComboBox3.SelectedIndex).AdvancedSection
+                            .SectionTop.b = SM.UC(RalderixComboBox3.SelectedIndex).Width
+                            .SectionTop.h = SM.UC(RalderixComboBox3.SelectedIndex).Depth
+                            .SectionTop.root = SM.UC(RalderixComboBox3.SelectedIndex).RootRadius
+                            .SectionTop.tflange = SM.UC(RalderixComboBox3.SelectedIndex).FlangeThickness
+                            .SectionTop.tweb = SM.UC(RalderixComboBox3.SelectedIndex).WebThickness
 
                         End If
                         If .SectionBot.SectionType = "UB" Then
-                            .SectionBot.Advanced = SM.SectionDetails(RalderixComboBox4.SelectedIndex).AdvancedSection
-                            .SectionBot.b = SM.SectionDetails(RalderixComboBox4.SelectedIndex).Width
-                            .SectionBot.h = SM.SectionDetails(RalderixComboBox4.SelectedIndex).Depth
-                            .SectionBot.root = SM.SectionDetails(RalderixComboBox4.SelectedIndex).RootRadius
-                            .SectionBot.tflange = SM.SectionDetails(RalderixComboBox4.SelectedIndex).FlangeThickness
-                            .SectionBot.tweb = SM.SectionDetails(RalderixComboBox4.SelectedIndex).WebThickness
+                            .SectionBot.Advanced = SM.UB(RalderixComboBox4.SelectedIndex).AdvancedSection
+                            .SectionBot.b = SM.UB(RalderixComboBox4.SelectedIndex).Width
+                            .SectionBot.h = SM.UB(RalderixComboBox4.SelectedIndex).Depth
+                            .SectionBot.root = SM.UB(RalderixComboBox4.SelectedIndex).RootRadius
+                            .SectionBot.tflange = SM.UB(RalderixComboBox4.SelectedIndex).FlangeThickness
+                            .SectionBot.tweb = SM.UB(RalderixComboBox4.SelectedIndex).WebThickness
 
                         Else
-                            .SectionBot.Advanced = SM.UCSectionDetails(RalderixComboBox4.SelectedIndex).AdvancedSection
-                            .SectionBot.b = SM.UCSectionDetails(RalderixComboBox4.SelectedIndex).Width
-                            .SectionBot.h = SM.UCSectionDetails(RalderixComboBox4.SelectedIndex).Depth
-                            .SectionBot.root = SM.UCSectionDetails(RalderixComboBox4.SelectedIndex).RootRadius
-                            .SectionBot.tflange = SM.UCSectionDetails(RalderixComboBox4.SelectedIndex).FlangeThickness
-                            .SectionBot.tweb = SM.UCSectionDetails(RalderixComboBox4.SelectedIndex).WebThickness
+                            .SectionBot.Advanced = SM.UC(RalderixComboBox4.SelectedIndex).AdvancedSection
+                            .SectionBot.b = SM.UC(RalderixComboBox4.SelectedIndex).Width
+                            .SectionBot.h = SM.UC(RalderixComboBox4.SelectedIndex).Depth
+                            .SectionBot.root = SM.UC(RalderixComboBox4.SelectedIndex).RootRadius
+                            .SectionBot.tflange = SM.UC(RalderixComboBox4.SelectedIndex).FlangeThickness
+                            .SectionBot.tweb = SM.UC(RalderixComboBox4.SelectedIndex).WebThickness
 
                         End If
                         .CalculateDeflection = RalderixCheckBox2.Checked
@@ -142,7 +142,7 @@ Partial Public Class FloorVibrationInterface
                 Else
                     ' Same steps as the row branch above, applied to FVSColumns. Keep both
                     ' branches in step when changing either.
-                    With FVS.FVSColumns(mEditingBay)
+                    With FVS.FVSColumn(mEditingBay)
                         'check for any changes
                         If .Span = CDbl(RalderixTextbox3.Text) AndAlso
                             .CalculateDeflection = RalderixCheckBox2.Checked AndAlso
@@ -164,37 +164,37 @@ Partial Public Class FloorVibrationInterface
 
                         'transfer the details of the beam sections
                         If .SectionTop.SectionType = "UB" Then
-                            .SectionTop.Advanced = SM.SectionDetails(RalderixComboBox3.SelectedIndex).AdvancedSection
-                            .SectionTop.b = SM.SectionDetails(RalderixComboBox3.SelectedIndex).Width
-                            .SectionTop.h = SM.SectionDetails(RalderixComboBox3.SelectedIndex).Depth
-                            .SectionTop.root = SM.SectionDetails(RalderixComboBox3.SelectedIndex).RootRadius
-                            .SectionTop.tflange = SM.SectionDetails(RalderixComboBox3.SelectedIndex).FlangeThickness
-                            .SectionTop.tweb = SM.SectionDetails(RalderixComboBox3.SelectedIndex).WebThickness
+                            .SectionTop.Advanced = SM.UB(RalderixComboBox3.SelectedIndex).AdvancedSection
+                            .SectionTop.b = SM.UB(RalderixComboBox3.SelectedIndex).Width
+                            .SectionTop.h = SM.UB(RalderixComboBox3.SelectedIndex).Depth
+                            .SectionTop.root = SM.UB(RalderixComboBox3.SelectedIndex).RootRadius
+                            .SectionTop.tflange = SM.UB(RalderixComboBox3.SelectedIndex).FlangeThickness
+                            .SectionTop.tweb = SM.UB(RalderixComboBox3.SelectedIndex).WebThickness
 
                         Else
-                            .SectionTop.Advanced = SM.UCSectionDetails(RalderixComboBox3.SelectedIndex).AdvancedSection
-                            .SectionTop.b = SM.UCSectionDetails(RalderixComboBox3.SelectedIndex).Width
-                            .SectionTop.h = SM.UCSectionDetails(RalderixComboBox3.SelectedIndex).Depth
-                            .SectionTop.root = SM.UCSectionDetails(RalderixComboBox3.SelectedIndex).RootRadius
-                            .SectionTop.tflange = SM.UCSectionDetails(RalderixComboBox3.SelectedIndex).FlangeThickness
-                            .SectionTop.tweb = SM.UCSectionDetails(RalderixComboBox3.SelectedIndex).WebThickness
+                            .SectionTop.Advanced = SM.UC(RalderixComboBox3.SelectedIndex).AdvancedSection
+                            .SectionTop.b = SM.UC(RalderixComboBox3.SelectedIndex).Width
+                            .SectionTop.h = SM.UC(RalderixComboBox3.SelectedIndex).Depth
+                            .SectionTop.root = SM.UC(RalderixComboBox3.SelectedIndex).RootRadius
+                            .SectionTop.tflange = SM.UC(RalderixComboBox3.SelectedIndex).FlangeThickness
+                            .SectionTop.tweb = SM.UC(RalderixComboBox3.SelectedIndex).WebThickness
 
                         End If
                         If .SectionBot.SectionType = "UB" Then
-                            .SectionBot.Advanced = SM.SectionDetails(RalderixComboBox4.SelectedIndex).AdvancedSection
-                            .SectionBot.b = SM.SectionDetails(RalderixComboBox4.SelectedIndex).Width
-                            .SectionBot.h = SM.SectionDetails(RalderixComboBox4.SelectedIndex).Depth
-                            .SectionBot.root = SM.SectionDetails(RalderixComboBox4.SelectedIndex).RootRadius
-                            .SectionBot.tflange = SM.SectionDetails(RalderixComboBox4.SelectedIndex).FlangeThickness
-                            .SectionBot.tweb = SM.SectionDetails(RalderixComboBox4.SelectedIndex).WebThickness
+                            .SectionBot.Advanced = SM.UB(RalderixComboBox4.SelectedIndex).AdvancedSection
+                            .SectionBot.b = SM.UB(RalderixComboBox4.SelectedIndex).Width
+                            .SectionBot.h = SM.UB(RalderixComboBox4.SelectedIndex).Depth
+                            .SectionBot.root = SM.UB(RalderixComboBox4.SelectedIndex).RootRadius
+                            .SectionBot.tflange = SM.UB(RalderixComboBox4.SelectedIndex).FlangeThickness
+                            .SectionBot.tweb = SM.UB(RalderixComboBox4.SelectedIndex).WebThickness
 
                         Else
-                            .SectionBot.Advanced = SM.UCSectionDetails(RalderixComboBox4.SelectedIndex).AdvancedSection
-                            .SectionBot.b = SM.UCSectionDetails(RalderixComboBox4.SelectedIndex).Width
-                            .SectionBot.h = SM.UCSectionDetails(RalderixComboBox4.SelectedIndex).Depth
-                            .SectionBot.root = SM.UCSectionDetails(RalderixComboBox4.SelectedIndex).RootRadius
-                            .SectionBot.tflange = SM.UCSectionDetails(RalderixComboBox4.SelectedIndex).FlangeThickness
-                            .SectionBot.tweb = SM.UCSectionDetails(RalderixComboBox4.SelectedIndex).WebThickness
+                            .SectionBot.Advanced = SM.UC(RalderixComboBox4.SelectedIndex).AdvancedSection
+                            .SectionBot.b = SM.UC(RalderixComboBox4.SelectedIndex).Width
+                            .SectionBot.h = SM.UC(RalderixComboBox4.SelectedIndex).Depth
+                            .SectionBot.root = SM.UC(RalderixComboBox4.SelectedIndex).RootRadius
+                            .SectionBot.tflange = SM.UC(RalderixComboBox4.SelectedIndex).FlangeThickness
+                            .SectionBot.tweb = SM.UC(RalderixComboBox4.SelectedIndex).WebThickness
 
                         End If
                         .CalculateDeflection = RalderixCheckBox2.Checked
@@ -390,7 +390,7 @@ Partial Public Class FloorVibrationInterface
         Select Case pos.BeamDirection
             Case BeamDirection.X
 
-                With FVS.FVSColumns(pos.BeamPosition.X)
+                With FVS.FVSColumn(pos.BeamPosition.X)
                     .CalculateDeflection = di.Beam.CalculateDeflection
                     ' Same scaling as the editor, e.g. a file value of 25 is stored as 0.025.
                     .Deflection = di.Beam.Deflection / 1000
@@ -403,7 +403,7 @@ Partial Public Class FloorVibrationInterface
                     .SectionBot.SectionName = di.Beam.SectionBot.SectionName
                     ' Any BeamType other than UB becomes "UC", matching the editor's choice
                     ' between the UB table and the UC table.
-                    .SectionBot.SectionType = IIf(di.Beam.SectionBot.SectionType = BeamType.UB, "UB", "UC")
+                    .SectionBot.SectionType = IIf(di.Beam.SectionBot.SectionType = SectionTypes.UB, "UB", "UC")
                     .SectionBot.tflange = di.Beam.SectionBot.tflange
                     .SectionBot.tweb = di.Beam.SectionBot.tweb
 
@@ -412,14 +412,14 @@ Partial Public Class FloorVibrationInterface
                     .SectionTop.h = di.Beam.SectionTop.h
                     .SectionTop.root = di.Beam.SectionTop.root
                     .SectionTop.SectionName = di.Beam.SectionTop.SectionName
-                    .SectionTop.SectionType = IIf(di.Beam.SectionTop.SectionType = BeamType.UB, "UB", "UC")
+                    .SectionTop.SectionType = IIf(di.Beam.SectionTop.SectionType = SectionTypes.UB, "UB", "UC")
                     .SectionTop.tflange = di.Beam.SectionTop.tflange
                     .SectionTop.tweb = di.Beam.SectionTop.tweb
                     .Span = di.Beam.Span
                 End With
 
             Case BeamDirection.Y
-                With FVS.FVSRows(pos.BeamPosition.Y)
+                With FVS.FVSRow(pos.BeamPosition.Y)
                     .CalculateDeflection = di.Beam.CalculateDeflection
                     .Deflection = di.Beam.Deflection / 1000
                     .Depth = di.Beam.Depth
@@ -429,7 +429,7 @@ Partial Public Class FloorVibrationInterface
                     .SectionBot.h = di.Beam.SectionBot.h
                     .SectionBot.root = di.Beam.SectionBot.root
                     .SectionBot.SectionName = di.Beam.SectionBot.SectionName
-                    .SectionBot.SectionType = IIf(di.Beam.SectionBot.SectionType = BeamType.UB, "UB", "UC")
+                    .SectionBot.SectionType = IIf(di.Beam.SectionBot.SectionType = SectionTypes.UB, "UB", "UC")
                     .SectionBot.tflange = di.Beam.SectionBot.tflange
                     .SectionBot.tweb = di.Beam.SectionBot.tweb
 
@@ -438,7 +438,7 @@ Partial Public Class FloorVibrationInterface
                     .SectionTop.h = di.Beam.SectionTop.h
                     .SectionTop.root = di.Beam.SectionTop.root
                     .SectionTop.SectionName = di.Beam.SectionTop.SectionName
-                    .SectionTop.SectionType = IIf(di.Beam.SectionTop.SectionType = BeamType.UB, "UB", "UC")
+                    .SectionTop.SectionType = IIf(di.Beam.SectionTop.SectionType = SectionTypes.UB, "UB", "UC")
                     .SectionTop.tflange = di.Beam.SectionTop.tflange
                     .SectionTop.tweb = di.Beam.SectionTop.tweb
                     .Span = di.Beam.Span

@@ -62,7 +62,7 @@ Partial Public Class FloorVibrationInterface
         Dim IsEurocodeSection As Boolean
 
         OpenFileDialog1.FileName = "" ' Set to blank - it would be better to make the FileName value the value of the default DataDirectory, but this fails if no file is selected, or on subsequent compilations. 
-        If FVS.FVSBeamArrangements.BeamType = BeamArrangement.BeamTypes.CellBeam Then
+        If FVS.FVSBeamArrangements.BeamType = FVSMain.BeamTypes.CellBeam Then
             OpenFileDialog1.DefaultExt = "cbxx"
             OpenFileDialog1.Filter = "CBXX files (*.cbxx)|*.cbxx|CBX files (*.cbx)|*.cbx|All files (*.*)|*.*"
         Else
@@ -74,7 +74,7 @@ Partial Public Class FloorVibrationInterface
             OpenFileDialog1.InitialDirectory = My.Computer.FileSystem.GetFileInfo(OpenFileDialog1.FileName).DirectoryName
             Dim FullFileName As String = OpenFileDialog1.FileName
 
-            If FVS.FVSBeamArrangements.BeamType = BeamArrangement.BeamTypes.CellBeam Then
+            If FVS.FVSBeamArrangements.BeamType = FVSMain.BeamTypes.CellBeam Then
                 '.cbxx files could be either BS of EC
                 If (Path.GetExtension(FullFileName).ToLower() = ".cbxx") Then
                     'Check if beam details are embedded in .CBXX file first - if so, used these

@@ -26,39 +26,39 @@ Partial Class Form_Outputs
         Me.lblGreen2 = New System.Windows.Forms.Label()
         Me.lblGreen1 = New System.Windows.Forms.Label()
         Me.lblRedBox = New System.Windows.Forms.Label()
-        Me.lblCursorModalMass = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
-        Me.lblCursorFundamentalFrequency = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
-        Me.lblResponseFactor = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
-        Me.lblResponseAcceleration = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
-        Me.lblCriticalBay = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
+        Me.lblCursorModalMass = New RalderixLabel()
+        Me.lblCursorFundamentalFrequency = New RalderixLabel()
+        Me.lblResponseFactor = New RalderixLabel()
+        Me.lblResponseAcceleration = New RalderixLabel()
+        Me.lblCriticalBay = New RalderixLabel()
         Me.Panel2 = New System.Windows.Forms.Panel()
-        Me.RalderixLabel4 = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
-        Me.RalderixLabel3 = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
-        Me.RalderixLabel2 = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
-        Me.RalderixLabel1 = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
+        Me.RalderixLabel4 = New RalderixLabel()
+        Me.RalderixLabel3 = New RalderixLabel()
+        Me.RalderixLabel2 = New RalderixLabel()
+        Me.RalderixLabel1 = New RalderixLabel()
         Me.Panel3 = New System.Windows.Forms.Panel()
-        Me.RalderixLabel11 = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
-        Me.RalderixLabel12 = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
-        Me.RalderixLabel9 = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
-        Me.RalderixLabel10 = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
-        Me.RalderixLabel7 = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
-        Me.RalderixLabel8 = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
-        Me.RalderixLabel6 = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
-        Me.RalderixLabel5 = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
+        Me.RalderixLabel11 = New RalderixLabel()
+        Me.RalderixLabel12 = New RalderixLabel()
+        Me.RalderixLabel9 = New RalderixLabel()
+        Me.RalderixLabel10 = New RalderixLabel()
+        Me.RalderixLabel7 = New RalderixLabel()
+        Me.RalderixLabel8 = New RalderixLabel()
+        Me.RalderixLabel6 = New RalderixLabel()
+        Me.RalderixLabel5 = New RalderixLabel()
         Me.Panel4 = New System.Windows.Forms.Panel()
         Me.Panel5 = New System.Windows.Forms.Panel()
         Me.Panel6 = New System.Windows.Forms.Panel()
-        Me.RalderixLabel14 = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
-        Me.RalderixLabel13 = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
+        Me.RalderixLabel14 = New RalderixLabel()
+        Me.RalderixLabel13 = New RalderixLabel()
         Me.Panel7 = New System.Windows.Forms.Panel()
-        Me.RalderixLabel15 = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
-        Me.RalderixLabel16 = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
-        Me.RalderixLabel17 = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
-        Me.RalderixLabel18 = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
-        Me.RalderixLabel19 = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
-        Me.RalderixLabel20 = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
-        Me.RalderixLabel21 = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
-        Me.RalderixLabel22 = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
+        Me.RalderixLabel15 = New RalderixLabel()
+        Me.RalderixLabel16 = New RalderixLabel()
+        Me.RalderixLabel17 = New RalderixLabel()
+        Me.RalderixLabel18 = New RalderixLabel()
+        Me.RalderixLabel19 = New RalderixLabel()
+        Me.RalderixLabel20 = New RalderixLabel()
+        Me.RalderixLabel21 = New RalderixLabel()
+        Me.RalderixLabel22 = New RalderixLabel()
         Me.Panel8 = New System.Windows.Forms.Panel()
         Me.PB8 = New System.Windows.Forms.PictureBox()
         Me.PB7 = New System.Windows.Forms.PictureBox()
@@ -70,15 +70,15 @@ Partial Class Form_Outputs
         Me.PB1 = New System.Windows.Forms.PictureBox()
         Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.Panel9 = New System.Windows.Forms.Panel()
-        Me.RalderixLabel23 = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
+        Me.RalderixLabel23 = New RalderixLabel()
         Me.Panel10 = New System.Windows.Forms.Panel()
-        Me.RalderixLabel24 = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
+        Me.RalderixLabel24 = New RalderixLabel()
         Me.PBTICK = New System.Windows.Forms.PictureBox()
         Me.PBDelete = New System.Windows.Forms.PictureBox()
         Me.Panel11 = New System.Windows.Forms.Panel()
-        Me.RalderixLabel25 = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
+        Me.RalderixLabel25 = New RalderixLabel()
         Me.Panel12 = New System.Windows.Forms.Panel()
-        Me.RalderixLabel26 = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
+        Me.RalderixLabel26 = New RalderixLabel()
         Me.Panel13 = New System.Windows.Forms.Panel()
         Me.PB26 = New System.Windows.Forms.PictureBox()
         Me.PB25 = New System.Windows.Forms.PictureBox()
@@ -87,23 +87,23 @@ Partial Class Form_Outputs
         Me.PB22 = New System.Windows.Forms.PictureBox()
         Me.PB21 = New System.Windows.Forms.PictureBox()
         Me.Panel14 = New System.Windows.Forms.Panel()
-        Me.RalderixLabel31 = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
-        Me.RalderixLabel27 = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
-        Me.RalderixLabel28 = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
-        Me.RalderixLabel30 = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
-        Me.RalderixLabel32 = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
-        Me.RalderixLabel34 = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
+        Me.RalderixLabel31 = New RalderixLabel()
+        Me.RalderixLabel27 = New RalderixLabel()
+        Me.RalderixLabel28 = New RalderixLabel()
+        Me.RalderixLabel30 = New RalderixLabel()
+        Me.RalderixLabel32 = New RalderixLabel()
+        Me.RalderixLabel34 = New RalderixLabel()
         Me.Panel15 = New System.Windows.Forms.Panel()
-        Me.RalderixLabel35 = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
-        Me.RalderixLabel36 = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
+        Me.RalderixLabel35 = New RalderixLabel()
+        Me.RalderixLabel36 = New RalderixLabel()
         Me.Panel16 = New System.Windows.Forms.Panel()
         Me.Panel17 = New System.Windows.Forms.Panel()
-        Me.RalderixLabel29 = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
-        Me.RalderixLabel41 = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
-        Me.RalderixLabel37 = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
-        Me.RalderixLabel38 = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
-        Me.RalderixLabel39 = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
-        Me.RalderixLabel40 = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
+        Me.RalderixLabel29 = New RalderixLabel()
+        Me.RalderixLabel41 = New RalderixLabel()
+        Me.RalderixLabel37 = New RalderixLabel()
+        Me.RalderixLabel38 = New RalderixLabel()
+        Me.RalderixLabel39 = New RalderixLabel()
+        Me.RalderixLabel40 = New RalderixLabel()
         Me.MenuStrip1 = New System.Windows.Forms.MenuStrip()
         Me.FileToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.SaveReportToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -146,11 +146,11 @@ Partial Class Form_Outputs
         Me.Label2 = New System.Windows.Forms.Label()
         Me.RTFB = New System.Windows.Forms.RichTextBox()
         Me.PrintDialog1 = New System.Windows.Forms.PrintDialog()
-        Me.RalderixStatusStrip1 = New Lorvara.GUI.CellVibCbxxWin.RalderixStatusStrip()
+        Me.RalderixStatusStrip1 = New RalderixStatusStrip()
         Me.ToolStripStatusLabel1 = New System.Windows.Forms.ToolStripStatusLabel()
         Me.ToolStripStatusLabel2 = New System.Windows.Forms.ToolStripStatusLabel()
-        Me.lblCriticalModalMass = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
-        Me.lblCriticalFundamentalFrequency = New Lorvara.GUI.CellVibCbxxWin.RalderixLabel()
+        Me.lblCriticalModalMass = New RalderixLabel()
+        Me.lblCriticalFundamentalFrequency = New RalderixLabel()
         CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.Panel1.SuspendLayout()
         Me.Panel2.SuspendLayout()
@@ -1533,39 +1533,39 @@ Partial Class Form_Outputs
     End Sub
     Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
-    Friend WithEvents lblResponseAcceleration As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
-    Friend WithEvents lblCriticalBay As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
-    Friend WithEvents lblCursorModalMass As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
-    Friend WithEvents lblCursorFundamentalFrequency As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
-    Friend WithEvents lblResponseFactor As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
+    Friend WithEvents lblResponseAcceleration As RalderixLabel
+    Friend WithEvents lblCriticalBay As RalderixLabel
+    Friend WithEvents lblCursorModalMass As RalderixLabel
+    Friend WithEvents lblCursorFundamentalFrequency As RalderixLabel
+    Friend WithEvents lblResponseFactor As RalderixLabel
     Friend WithEvents Panel2 As System.Windows.Forms.Panel
-    Friend WithEvents RalderixLabel4 As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
-    Friend WithEvents RalderixLabel3 As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
-    Friend WithEvents RalderixLabel2 As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
-    Friend WithEvents RalderixLabel1 As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
+    Friend WithEvents RalderixLabel4 As RalderixLabel
+    Friend WithEvents RalderixLabel3 As RalderixLabel
+    Friend WithEvents RalderixLabel2 As RalderixLabel
+    Friend WithEvents RalderixLabel1 As RalderixLabel
     Friend WithEvents Panel3 As System.Windows.Forms.Panel
-    Friend WithEvents RalderixLabel5 As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
-    Friend WithEvents RalderixLabel11 As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
-    Friend WithEvents RalderixLabel12 As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
-    Friend WithEvents RalderixLabel9 As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
-    Friend WithEvents RalderixLabel10 As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
-    Friend WithEvents RalderixLabel7 As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
-    Friend WithEvents RalderixLabel8 As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
-    Friend WithEvents RalderixLabel6 As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
+    Friend WithEvents RalderixLabel5 As RalderixLabel
+    Friend WithEvents RalderixLabel11 As RalderixLabel
+    Friend WithEvents RalderixLabel12 As RalderixLabel
+    Friend WithEvents RalderixLabel9 As RalderixLabel
+    Friend WithEvents RalderixLabel10 As RalderixLabel
+    Friend WithEvents RalderixLabel7 As RalderixLabel
+    Friend WithEvents RalderixLabel8 As RalderixLabel
+    Friend WithEvents RalderixLabel6 As RalderixLabel
     Friend WithEvents Panel4 As System.Windows.Forms.Panel
     Friend WithEvents Panel5 As System.Windows.Forms.Panel
     Friend WithEvents Panel6 As System.Windows.Forms.Panel
-    Friend WithEvents RalderixLabel14 As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
-    Friend WithEvents RalderixLabel13 As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
+    Friend WithEvents RalderixLabel14 As RalderixLabel
+    Friend WithEvents RalderixLabel13 As RalderixLabel
     Friend WithEvents Panel7 As System.Windows.Forms.Panel
-    Friend WithEvents RalderixLabel15 As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
-    Friend WithEvents RalderixLabel16 As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
-    Friend WithEvents RalderixLabel17 As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
-    Friend WithEvents RalderixLabel18 As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
-    Friend WithEvents RalderixLabel19 As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
-    Friend WithEvents RalderixLabel20 As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
-    Friend WithEvents RalderixLabel21 As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
-    Friend WithEvents RalderixLabel22 As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
+    Friend WithEvents RalderixLabel15 As RalderixLabel
+    Friend WithEvents RalderixLabel16 As RalderixLabel
+    Friend WithEvents RalderixLabel17 As RalderixLabel
+    Friend WithEvents RalderixLabel18 As RalderixLabel
+    Friend WithEvents RalderixLabel19 As RalderixLabel
+    Friend WithEvents RalderixLabel20 As RalderixLabel
+    Friend WithEvents RalderixLabel21 As RalderixLabel
+    Friend WithEvents RalderixLabel22 As RalderixLabel
     Friend WithEvents Panel8 As System.Windows.Forms.Panel
     Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
     Friend WithEvents PB2 As System.Windows.Forms.PictureBox
@@ -1577,15 +1577,15 @@ Partial Class Form_Outputs
     Friend WithEvents PB7 As System.Windows.Forms.PictureBox
     Friend WithEvents PB6 As System.Windows.Forms.PictureBox
     Friend WithEvents Panel9 As System.Windows.Forms.Panel
-    Friend WithEvents RalderixLabel23 As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
+    Friend WithEvents RalderixLabel23 As RalderixLabel
     Friend WithEvents Panel10 As System.Windows.Forms.Panel
-    Friend WithEvents RalderixLabel24 As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
+    Friend WithEvents RalderixLabel24 As RalderixLabel
     Friend WithEvents PBTICK As System.Windows.Forms.PictureBox
     Friend WithEvents PBDelete As System.Windows.Forms.PictureBox
     Friend WithEvents Panel11 As System.Windows.Forms.Panel
-    Friend WithEvents RalderixLabel25 As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
+    Friend WithEvents RalderixLabel25 As RalderixLabel
     Friend WithEvents Panel12 As System.Windows.Forms.Panel
-    Friend WithEvents RalderixLabel26 As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
+    Friend WithEvents RalderixLabel26 As RalderixLabel
     Friend WithEvents Panel13 As System.Windows.Forms.Panel
     Friend WithEvents PB25 As System.Windows.Forms.PictureBox
     Friend WithEvents PB24 As System.Windows.Forms.PictureBox
@@ -1593,21 +1593,21 @@ Partial Class Form_Outputs
     Friend WithEvents PB22 As System.Windows.Forms.PictureBox
     Friend WithEvents PB21 As System.Windows.Forms.PictureBox
     Friend WithEvents Panel14 As System.Windows.Forms.Panel
-    Friend WithEvents RalderixLabel27 As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
-    Friend WithEvents RalderixLabel28 As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
-    Friend WithEvents RalderixLabel30 As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
-    Friend WithEvents RalderixLabel32 As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
-    Friend WithEvents RalderixLabel34 As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
+    Friend WithEvents RalderixLabel27 As RalderixLabel
+    Friend WithEvents RalderixLabel28 As RalderixLabel
+    Friend WithEvents RalderixLabel30 As RalderixLabel
+    Friend WithEvents RalderixLabel32 As RalderixLabel
+    Friend WithEvents RalderixLabel34 As RalderixLabel
     Friend WithEvents Panel15 As System.Windows.Forms.Panel
-    Friend WithEvents RalderixLabel35 As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
-    Friend WithEvents RalderixLabel36 As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
+    Friend WithEvents RalderixLabel35 As RalderixLabel
+    Friend WithEvents RalderixLabel36 As RalderixLabel
     Friend WithEvents Panel16 As System.Windows.Forms.Panel
     Friend WithEvents Panel17 As System.Windows.Forms.Panel
-    Friend WithEvents RalderixLabel37 As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
-    Friend WithEvents RalderixLabel38 As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
-    Friend WithEvents RalderixLabel39 As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
-    Friend WithEvents RalderixLabel40 As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
-    Friend WithEvents RalderixLabel41 As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
+    Friend WithEvents RalderixLabel37 As RalderixLabel
+    Friend WithEvents RalderixLabel38 As RalderixLabel
+    Friend WithEvents RalderixLabel39 As RalderixLabel
+    Friend WithEvents RalderixLabel40 As RalderixLabel
+    Friend WithEvents RalderixLabel41 As RalderixLabel
     Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
     Friend WithEvents FileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ExitToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
@@ -1649,16 +1649,16 @@ Partial Class Form_Outputs
     Friend WithEvents lblGreen2 As System.Windows.Forms.Label
     Friend WithEvents lblGreen1 As System.Windows.Forms.Label
     Friend WithEvents PB26 As System.Windows.Forms.PictureBox
-    Friend WithEvents RalderixLabel31 As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
-    Friend WithEvents RalderixLabel29 As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
+    Friend WithEvents RalderixLabel31 As RalderixLabel
+    Friend WithEvents RalderixLabel29 As RalderixLabel
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents LinkLabel1 As System.Windows.Forms.LinkLabel
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents RTFB As System.Windows.Forms.RichTextBox
     Friend WithEvents PrintDialog1 As System.Windows.Forms.PrintDialog
-    Friend WithEvents RalderixStatusStrip1 As Lorvara.GUI.CellVibCbxxWin.RalderixStatusStrip
+    Friend WithEvents RalderixStatusStrip1 As RalderixStatusStrip
     Friend WithEvents ToolStripStatusLabel1 As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents ToolStripStatusLabel2 As System.Windows.Forms.ToolStripStatusLabel
-    Friend WithEvents lblCriticalModalMass As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
-    Friend WithEvents lblCriticalFundamentalFrequency As Lorvara.GUI.CellVibCbxxWin.RalderixLabel
+    Friend WithEvents lblCriticalModalMass As RalderixLabel
+    Friend WithEvents lblCriticalFundamentalFrequency As RalderixLabel
 End Class

@@ -1,4 +1,3 @@
-Imports Lorvara.Files
 
 Public Class LORVARA
 

@@ -336,7 +336,7 @@ Module RTFReportGenerator
         CheckNewPage(buf)
         buf = buf & "\pard\lang1033\f0  Type of slab construction: "
         slab = FVS.FVSSlabDetails
-        If slab.SlabType = FVSMain.SlabTypes.Composite_PROFDEK Then
+        If slab.SlabType = FVSMain.SlabTypes.Composite_Metal Then
             buf = buf & "Composite metal\par" & vbCrLf
             CheckNewPage(buf)
             buf = buf & "\pard\lang1033\f0 Name of profile: " & slab.DeckProfile.Name & "\par" & vbCrLf
