@@ -4,8 +4,6 @@ using System.IO;
 using System.Reflection;
 using System.Resources;
 using Lorvara.BeamDataTemplates;
-using Lorvara.Core.Extensions;
-using Lorvara.Core.Data.BaseDataTemplates;
 
 namespace Lorvara.ProductDataResources
 {

@@ -4,7 +4,6 @@ using System.IO;
 using System.Reflection;
 using Lorvara.BeamDataTemplates;
 using Lorvara.Core.Base;
-using Lorvara.Core.Data.BaseDataTemplates;
 using Lorvara.Core.Exceptions;
 using Lorvara.ProductDataResources;
 using Lorvara.Core.Enums;

@@ -18,6 +18,16 @@ namespace Lorvara.ProductDataResources
     public sealed class LorvaraCellBeamStandardDeckResourceManager
     {
         /// <summary>
+        /// Public ids (DecksData.xml Id) of the decks the default templates start from.
+        /// </summary>
+        public static class LorvaraCellBeamPublicDeckType
+        {
+            public const int CB210 = 3;
+            public const int CB805max = 10;
+            public const int FENVAVIA_2in22 = 6;
+        }
+
+        /// <summary>
         /// Holds one entry per deck and sheet thickness, so a PublicId or name can appear several
         /// times. An empty list is the signal to load, so a resource that yields no decks is
         /// reloaded on every call.

@@ -326,7 +326,7 @@ namespace Lorvara.CellbeamModel.ModelExtensions
                 return false;
             }
             LorvaraSteelDeck deck = model.GetDeckSlab().Deck;
-            LorvaraCellBeamStandardDeckResourceData standardDeck = LorvaraCellBeamStandardDeckResourceManager.GetStandardDeckByName(deck.Country, deck.Name);
+            LorvaraCellBeamSteelDeckResourceData standardDeck = LorvaraCellBeamStandardDeckResourceManager.GetStandardDeckByName(deck.Country, deck.Name);
             return standardDeck.Deep;
         }
         /// <summary>
