@@ -1,6 +1,6 @@
 using System;
 using Lorvara.Core.Enums;
-using Lorvara.Engineering.Eurocode.LorvaraEC;
+using static Lorvara.Engineering.Eurocode.LorvaraEC;
 
 namespace Lorvara.BeamDataTemplates
 {

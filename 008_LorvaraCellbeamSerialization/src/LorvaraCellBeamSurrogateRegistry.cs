@@ -10,7 +10,7 @@ using Lorvara.CellbeamModel.ModelData.Profiles.LorvaraCellBeamElongatedWebOpenin
 using Lorvara.Core.Base;
 using Lorvara.Engineering;
 using Lorvara.Engineering.Eurocode;
-using Lorvara.Engineering.Eurocode.LorvaraEC;
+using static Lorvara.Engineering.Eurocode.LorvaraEC;
 using Lorvara.CellbeamSerialization.Surrogate;
 
 using Lorvara.Serialization;

@@ -7,7 +7,7 @@ using System.Xml.Serialization;
 using Lorvara.Core.Base;
 using Lorvara.Core.Enums;
 using Lorvara.Core.Validation;
-using Lorvara.Engineering.Eurocode.LorvaraEC;
+using static Lorvara.Engineering.Eurocode.LorvaraEC;
 using Lorvara.Serialization.IO;
 using Lorvara.CommonData.Output;
 using Lorvara.CellbeamModel.Log;
