@@ -9,9 +9,9 @@ namespace Lorvara.Core
   {
     public object Tag;
     /// <summary>
-    /// The caller decides explicitly whether the analysis results are cleared.
+    /// The caller decides whether the analysis results are cleared; left out, they are cleared.
     /// </summary>
-    public LorvaraCellBeamChangeEventArgs(Type classType, String name, Object oldValue, Object newValue, bool clearAnalysisResult)
+    public LorvaraCellBeamChangeEventArgs(Type classType, String name, Object oldValue, Object newValue, bool clearAnalysisResult = true)
       : base(classType, name, oldValue, newValue)
     {
       ClearAnalysisResult = clearAnalysisResult;

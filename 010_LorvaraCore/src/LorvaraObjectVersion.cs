@@ -19,7 +19,7 @@ namespace Lorvara.Core
     {
     }
 
-    public LorvaraObjectVersion(string versionNumber, string description)
+    public LorvaraObjectVersion(string versionNumber, string description = "")
     {
       m_VersionNumber = versionNumber;
       m_Description = description;

@@ -17,7 +17,7 @@ namespace Lorvara.BeamModelCommands.ModelCommands.Restraints
 
         public override LorvaraCellBeamCommandResults Execute(LorvaraSingleBeamModel model, object parameter)
         {
-            LorvaraCellBeamTransverseBeamSide[] side;
+            LorvaraBeamSides[] side;
             int num;
             double[] x, y;
             model.GetTranseverBeamData(out num, out x, out y, out side);

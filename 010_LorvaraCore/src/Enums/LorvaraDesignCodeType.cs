@@ -15,5 +15,6 @@ namespace Lorvara.Core.Enums
         BS5950, 
         [LorvaraEnumStringValue("Eurocodes")]
         EC
+        , BS = BS5950, BritishStandards = BS5950, Eurocode = EC, Eurocodes = EC
     }
 }

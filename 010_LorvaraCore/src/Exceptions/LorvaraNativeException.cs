@@ -19,7 +19,7 @@ namespace Lorvara.Core.Exceptions
     /// </summary>
     /// <param name="exception">An initialized Exception object</param>
     /// <param name="innerException">Original exception. Use null if not original exception</param>
-    public LorvaraNativeException(Exception exception, Exception innerException)
+    public LorvaraNativeException(Exception exception, Exception innerException = null)
       : base(exception.Message, innerException)
     {
       // Wrapping an already wrapped exception keeps its Handled flag, so a handler does not
@@ -38,7 +38,7 @@ namespace Lorvara.Core.Exceptions
     /// <param name="message">Exception message</param>
     /// <param name="handled">Weather this exception has been handled or not</param>
     /// <param name="innerException">Original exception. Use null if not original exception</param>
-    public LorvaraNativeException(String message, bool handled, Exception innerException)
+    public LorvaraNativeException(String message, bool handled = false, Exception innerException = null)
       : base(message, innerException)
     {
       m_Handled = handled;

@@ -1,6 +1,4 @@
 using Lorvara.Core.Enums;
-using Lorvara.Core.LengthUnits;
-using Lorvara.Core.TimeUnits;
 
 namespace Lorvara.Core.Model
 {

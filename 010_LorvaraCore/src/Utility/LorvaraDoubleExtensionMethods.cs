@@ -11,7 +11,7 @@ namespace Lorvara.Core.Utility
         {
             return round ? System.Math.Round(value, digits) : value;
         }
-        public static double MToMM(double value, int digits)
+        public static double MToMM(double value, int digits = -1)
         {
             return Round(value * 1000.0, digits != -1, digits);
         }
@@ -19,7 +19,7 @@ namespace Lorvara.Core.Utility
         {
             return Round(value / 1000.0, digits != -1, digits);
         }
-        public static double kNToN(double value, int digits)
+        public static double kNToN(double value, int digits = -1)
         {
             return Round(value * 1000.0, digits != -1, digits);
         }
@@ -27,7 +27,7 @@ namespace Lorvara.Core.Utility
         {
             return Round(value / 1000.0, digits != -1, digits);
         }
-        public static double kNOverM2ToNOverMM2(double value, int digits)
+        public static double kNOverM2ToNOverMM2(double value, int digits = -1)
         {
             // 1 kN/m2 is 1000 N per 1e6 mm2, which is 0.001 N/mm2.
             return Round(value / 1000.0, digits != -1, digits);
@@ -36,7 +36,7 @@ namespace Lorvara.Core.Utility
         {
             return Round(value * 1000.0, digits != -1, digits);
         }
-        public static double kNOverMToNOverMM(double value, int digits)
+        public static double kNOverMToNOverMM(double value, int digits = -1)
         {
             // kN/m and N/mm are numerically equal, so only rounding is applied.
             return Round(value, digits != -1, digits);
@@ -45,7 +45,7 @@ namespace Lorvara.Core.Utility
         {
             return Round(value, digits != -1, digits);
         }
-        public static double kNMToNMM(double value, int digits)
+        public static double kNMToNMM(double value, int digits = -1)
         {
             return Round(value * 1000000.0, digits != -1, digits);
         }
@@ -63,7 +63,7 @@ namespace Lorvara.Core.Utility
         {
             return Round(1000.0 * value / 9.81, digits != -1, digits);
         }
-        public static double kgOverM3ToNOverMM3(double value, int digits)
+        public static double kgOverM3ToNOverMM3(double value, int digits = -1)
         {
             // 1 m3 is 1e9 mm3.
             return Round(9.81 * value / 1e+9, digits != -1, digits);

@@ -569,7 +569,7 @@ namespace Lorvara.CellbeamXMLSerialization
                 // An infill stiffener is created only when its type is not None. A ring stiffener
                 // is created only when the stored stiffener type is RING. The two are checked
                 // independently, so one opening can carry both.
-                if (xmlOp.InfilStiff.infil_Type != Lorvara.Core.Enums.LorvaraInfillStiffenerType.None)
+                if (xmlOp.InfilStiff.infil_Type != LorvaraCellBeamWebOpeningInfilType.None)
                 {
                     (op as LorvaraCellBeamCircularWebOpening).InfilStiff = new LorvaraCellBeamInfilStiff();
                     (op as LorvaraCellBeamCircularWebOpening).InfilStiff.InfilType = xmlOp.InfilStiff.infil_Type;

@@ -443,7 +443,7 @@ namespace Lorvara.CellbeamModel.ModelExtensions
             cellpitch = _cellpitch.ToArray();
         }
 
-        public static void GetTranseverBeamData(this LorvaraSingleBeamModel model, out int transeverBeamNumber, out double[] transeverBeamMasses, out double[] transeverBeamLocations, out LorvaraCellBeamTransverseBeamSide[] transeverBeamSides)
+        public static void GetTranseverBeamData(this LorvaraSingleBeamModel model, out int transeverBeamNumber, out double[] transeverBeamMasses, out double[] transeverBeamLocations, out LorvaraBeamSides[] transeverBeamSides)
         {
             transeverBeamMasses = null;
             transeverBeamLocations = null;
@@ -458,10 +458,10 @@ namespace Lorvara.CellbeamModel.ModelExtensions
             transeverBeamNumber = model.TransverseBeams.Count;
             transeverBeamMasses = new double[transeverBeamNumber];
             transeverBeamLocations = new double[transeverBeamNumber];
-            transeverBeamSides = new LorvaraCellBeamTransverseBeamSide[transeverBeamNumber];
+            transeverBeamSides = new LorvaraBeamSides[transeverBeamNumber];
             for (int i = 0; i < transeverBeamNumber; i++)
             {
-                LorvaraCellBeamTransverseBeamSide _Side = model.TransverseBeams[i].Side;
+                LorvaraBeamSides _Side = model.TransverseBeams[i].Side;
                 transeverBeamMasses[i] = model.TransverseBeams[i].Mass;
                 transeverBeamLocations[i] = model.TransverseBeams[i].Location;
                 transeverBeamSides[i] = _Side;
@@ -479,10 +479,10 @@ namespace Lorvara.CellbeamModel.ModelExtensions
             int numOfTBeams = model.TransverseBeams.Count;
             double[] transeverBeamMasses = new double[numOfTBeams];
             transeverBeamLocations = new double[numOfTBeams];
-            LorvaraCellBeamTransverseBeamSide[] transeverBeamSides = new LorvaraCellBeamTransverseBeamSide[numOfTBeams];
+            LorvaraBeamSides[] transeverBeamSides = new LorvaraBeamSides[numOfTBeams];
             for (int i = 0; i < numOfTBeams; i++)
             {
-                LorvaraCellBeamTransverseBeamSide _Side = model.TransverseBeams[i].Side;
+                LorvaraBeamSides _Side = model.TransverseBeams[i].Side;
                 transeverBeamMasses[i] = model.TransverseBeams[i].Mass;
                 transeverBeamLocations[i] = model.TransverseBeams[i].Location;
                 transeverBeamSides[i] = _Side;

@@ -1,0 +1,20 @@
+namespace Lorvara.Core.Enums
+{
+    /// <summary>
+    /// How the design automation may change a depth, cell diameter or cell pitch.
+    /// </summary>
+    public enum LorvaraCellBeamAutomateOptions
+    {
+        NotAutomated = 0, AutomateNone = NotAutomated, NoAutomation = NotAutomated,
+        MinimumOnly = 1, AutomateMin = MinimumOnly,
+        MaximumOnly = 2, AutomateMax = MaximumOnly,
+        FixedPoint = 3, AutomateFixed = FixedPoint,
+        Auto = 4,
+        Restricted = 5,
+        Limited = 6,
+        Both = 7,
+        MaxWeb = 8,
+        MinEdge = 9,
+        ChangeInMultiplesOf = 10
+    }
+}

@@ -1,0 +1,41 @@
+using System;
+using System.Reflection;
+
+namespace Lorvara.Core.Utility
+{
+    /// <summary>
+    /// Reads and parses the text that LorvaraEnumStringValueAttribute gives an enum member.
+    /// </summary>
+    public static class LorvaraStringEnum
+    {
+        /// <summary>
+        /// The member's text; a member without the attribute gives its name. Of several names for
+        /// one value, the first that carries the attribute gives the text.
+        /// </summary>
+        public static string GetStringValue(this Enum value)
+        {
+            foreach (FieldInfo field in value.GetType().GetFields(BindingFlags.Public | BindingFlags.Static))
+            {
+                var attribute = field.GetCustomAttribute<LorvaraEnumStringValueAttribute>();
+                if (attribute != null && Equals(field.GetValue(null), value))
+                    return attribute.Value;
+            }
+            return value.ToString();
+        }
+
+        /// <summary>
+        /// The member whose text (or, failing that, name) is the given string, ignoring case.
+        /// Throws ArgumentException when none is.
+        /// </summary>
+        public static object Parse(Type type, string stringValue)
+        {
+            foreach (FieldInfo field in type.GetFields(BindingFlags.Public | BindingFlags.Static))
+            {
+                var attribute = field.GetCustomAttribute<LorvaraEnumStringValueAttribute>();
+                if (attribute != null && string.Equals(attribute.Value, stringValue, StringComparison.OrdinalIgnoreCase))
+                    return field.GetValue(null);
+            }
+            return Enum.Parse(type, stringValue, true);
+        }
+    }
+}
