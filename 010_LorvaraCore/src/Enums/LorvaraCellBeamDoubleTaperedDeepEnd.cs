@@ -10,5 +10,6 @@ namespace Lorvara.Core.Enums
     {
         Support,
         MidSpan
+        , Left = Support, CST_LEFT = Support
     }
 }

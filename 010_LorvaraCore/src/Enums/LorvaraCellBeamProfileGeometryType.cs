@@ -19,5 +19,6 @@ namespace Lorvara.Core.Enums
         DoubleTaper = 3,
         Curved = 4,
         UnKown = 5
+        , WebOpenings = SinglePrismatic, WebOpenings_Tapered = SingleTaper, WebOpenings_DoubleTapered = DoubleTaper, WebOpenings_Curved = Curved
     }
 }

@@ -49,5 +49,6 @@ namespace Lorvara.Core.Enums
         CHSColdFormed = 518,
         CHSHotFinished = 519,
         Undefined = -1
+        , WB = UB, WC = UC, WBAutomatic = AdvanceUKB, WBNonAutomatic = NonAdvanceUB, WCAutomatic = AdvanceUKC, WCNonAutomatic = NonAdvanceUC, RibbonCut = UB, RibbonCut_SinglebeamSingleSided = UB, Invalid = Undefined
     }
 }

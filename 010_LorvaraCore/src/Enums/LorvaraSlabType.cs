@@ -20,5 +20,6 @@ namespace Lorvara.Core.Enums
         [LorvaraEnumStringValue("No Slab")]
         NoSlab = 4,
         Unkown = -1
+        , Deck = Decking, Hollowcore = PCHollowCoreUnit, Beam = PCSolidUnit, Continuous = NoSlab, None = Unkown
     }
 }

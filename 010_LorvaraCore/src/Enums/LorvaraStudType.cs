@@ -16,5 +16,6 @@ namespace Lorvara.Core.Enums
         HVB = 2, 
         [LorvaraEnumStringValue("Pre-Welded")]
         PreWelded = 3
+        , Standard = Nelson, Welded = Nelson, HRC = PreWelded, Timber = 4
     }
 }
