@@ -17,20 +17,21 @@ namespace Lorvara.Core.Model
     }
 
     /// <summary>
-    /// A slab of a given type, with its openings given as parallel arrays.
+    /// A slab of a given type.
     /// </summary>
     public interface ILorvaraSlab
     {
         LorvaraSlabType SlabType { get; }
-        bool SetSlabOpenings(int openingNo, double[] left, double[] bottom, double[] length, double[] width, LorvaraSlabOpeningSide[] side);
-        bool GetSlabOpenings(out int openingNo, out double[] left, out double[] bottom, out double[] length, out double[] width, out LorvaraSlabOpeningSide[] side);
     }
 
     /// <summary>
-    /// A concrete slab: concrete, mesh and, for precast units, their reinforcement.
+    /// A concrete slab: concrete, mesh, for precast units their reinforcement, and openings
+    /// given as parallel arrays.
     /// </summary>
     public interface ILorvaraConcreteSlab : ILorvaraSlab
     {
+        bool SetSlabOpenings(int openingNo, double[] left, double[] bottom, double[] length, double[] width, LorvaraSlabOpeningSide[] side);
+        bool GetSlabOpenings(out int openingNo, out double[] left, out double[] bottom, out double[] length, out double[] width, out LorvaraSlabOpeningSide[] side);
         string ConcreteGrade { get; set; }
         double CubeStrength { get; set; }
         double CylinderStrength { get; set; }
