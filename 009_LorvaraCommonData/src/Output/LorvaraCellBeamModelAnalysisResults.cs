@@ -56,7 +56,7 @@ namespace Lorvara.CommonData.Output
                 if (_maxUfUlsNormal != null) return _maxUfUlsNormal;
 
                 _maxUfUlsNormal = UnityFactors.GetMaxFactor(LorvaraDesignSituation.Normal,
-                    LorvaraLimitState.ULS);
+                    LorvaraLimitState.Ultimate);
                 // Reference comparison: GetMaxFactor returns the shared Null instance when nothing
                 // matches.
                 if (_maxUfUlsNormal == LorvaraCellEngineCheckUnityFactor.Null)
@@ -65,7 +65,7 @@ namespace Lorvara.CommonData.Output
                     // every other caller.
                     _maxUfUlsNormal = LorvaraCellEngineCheckUnityFactor.Null.Copy();
                     _maxUfUlsNormal.Status = LorvaraCellBeamOutputValueStatus.NotApplicable;
-                    _maxUfUlsNormal.LimitState = LorvaraLimitState.ULS;
+                    _maxUfUlsNormal.LimitState = LorvaraLimitState.Ultimate;
                     _maxUfUlsNormal.DesignSituation = LorvaraDesignSituation.Normal;
                 }
 
@@ -78,12 +78,12 @@ namespace Lorvara.CommonData.Output
                 if (_maxUfUlsConstruction != null) return _maxUfUlsConstruction;
 
                 _maxUfUlsConstruction = UnityFactors.GetMaxFactor(LorvaraDesignSituation.Construction,
-                                                                  LorvaraLimitState.ULS);
+                                                                  LorvaraLimitState.Ultimate);
                 if (_maxUfUlsConstruction == LorvaraCellEngineCheckUnityFactor.Null)
                 {
                     _maxUfUlsConstruction = LorvaraCellEngineCheckUnityFactor.Null.Copy();
                     _maxUfUlsConstruction.Status = LorvaraCellBeamOutputValueStatus.NotApplicable;
-                    _maxUfUlsConstruction.LimitState = LorvaraLimitState.ULS;
+                    _maxUfUlsConstruction.LimitState = LorvaraLimitState.Ultimate;
                     _maxUfUlsConstruction.DesignSituation = LorvaraDesignSituation.Construction;
                 }
 
@@ -97,12 +97,12 @@ namespace Lorvara.CommonData.Output
                 if (_maxUfSLSNormal != null) return _maxUfSLSNormal;
 
                 _maxUfSLSNormal = UnityFactors.GetMaxFactor(LorvaraDesignSituation.Normal,
-                    LorvaraLimitState.SLS);
+                    LorvaraLimitState.Serviceability);
                 if (_maxUfSLSNormal == LorvaraCellEngineCheckUnityFactor.Null)
                 {
                     _maxUfSLSNormal = LorvaraCellEngineCheckUnityFactor.Null.Copy();
                     _maxUfSLSNormal.Status = LorvaraCellBeamOutputValueStatus.NotApplicable;
-                    _maxUfSLSNormal.LimitState = LorvaraLimitState.SLS;
+                    _maxUfSLSNormal.LimitState = LorvaraLimitState.Serviceability;
                     _maxUfSLSNormal.DesignSituation = LorvaraDesignSituation.Normal;
                 }
 
@@ -119,14 +119,14 @@ namespace Lorvara.CommonData.Output
                 // Expects Statuses to hold a ConShear ULS Normal entry, since Status is read from
                 // the result directly.
                 var checkStatus = Statuses.FirstOrDefault(x =>
-                    x.FailureType == LorvaraCellBeamFailureType.ConShear &&
-                    x.LimitState == LorvaraLimitState.ULS &&
+                    x.FailureType == LorvaraCellBeamFailureType.ConcreteShear &&
+                    x.LimitState == LorvaraLimitState.Ultimate &&
                     x.DesignSituation == LorvaraDesignSituation.Normal);
-                if (checkStatus.Status == LorvaraCellBeamOutputValueStatus.Success)
+                if (checkStatus.Status == LorvaraCellBeamOutputValueStatus.Available)
                 {
                     // GetMinFactor does not filter by limit state, so every ConShear factor in the
                     // normal situation is a candidate.
-                    _minConShearUfUlsNormal = GetMinFactor(LorvaraCellBeamFailureType.ConShear,
+                    _minConShearUfUlsNormal = GetMinFactor(LorvaraCellBeamFailureType.ConcreteShear,
                                                            LorvaraDesignSituation.Normal);
                 }
                 else
@@ -135,8 +135,8 @@ namespace Lorvara.CommonData.Output
                     // of 0 from the Null copy.
                     _minConShearUfUlsNormal = LorvaraCellEngineCheckUnityFactor.Null.Copy();
                     _minConShearUfUlsNormal.Status = checkStatus.Status;
-                    _minConShearUfUlsNormal.FailureMode = LorvaraCellBeamFailureType.ConShear;
-                    _minConShearUfUlsNormal.LimitState = LorvaraLimitState.ULS;
+                    _minConShearUfUlsNormal.FailureMode = LorvaraCellBeamFailureType.ConcreteShear;
+                    _minConShearUfUlsNormal.LimitState = LorvaraLimitState.Ultimate;
                     _minConShearUfUlsNormal.DesignSituation = LorvaraDesignSituation.Normal;
                 }
 
@@ -201,7 +201,7 @@ namespace Lorvara.CommonData.Output
             result.LimitState = state;
             // A check that did not succeed yields a placeholder carrying its status instead of a
             // searched maximum.
-            if (checkStatus.Status != LorvaraCellBeamOutputValueStatus.Success)
+            if (checkStatus.Status != LorvaraCellBeamOutputValueStatus.Available)
             {
                 result.Status = checkStatus.Status;
             }
@@ -226,7 +226,7 @@ namespace Lorvara.CommonData.Output
             var result = new List<LorvaraCellEngineCheckUnityFactor>();
             foreach (var status in Statuses)
             {
-                if (status.Status == LorvaraCellBeamOutputValueStatus.Success)
+                if (status.Status == LorvaraCellBeamOutputValueStatus.Available)
                 {
                     var uf = GetMaxFactor(status.FailureType, status.DesignSituation, status.LimitState);
                     result.Add(uf);

@@ -66,7 +66,7 @@ namespace Lorvara.CommonData.Output
 
             // Only haunched plate girders get empty point-torque arrays here. For other model
             // types these two properties are not touched, so on a fresh instance they stay null.
-            if (ModelBeamType == LorvaraCellBeamSingleBeamModelType.HaunchedPlateGirder)
+            if (ModelBeamType == LorvaraCellBeamSingleBeamModelType.PlateBeam)
             {
                 this.PointTorque_O_ULS = new double[0];
                 this.PointTorqueLoc_O_ULS = new double[0];

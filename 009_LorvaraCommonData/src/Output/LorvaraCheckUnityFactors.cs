@@ -159,7 +159,7 @@ namespace Lorvara.CommonData.Output
                 LoadCombinationIndex = -1;
                 Value = 0;
                 FailureMode = LorvaraCellBeamFailureType.Unknown;
-                Status = LorvaraCellBeamOutputValueStatus.Undefined;
+                Status = LorvaraCellBeamOutputValueStatus.Unknown;
             }
         }
     }
@@ -196,7 +196,7 @@ namespace Lorvara.CommonData.Output
             var uf = new LorvaraCellEngineCheckUnityFactor(secIndex,otherSecIndex, unitIndex, checkIndex, 
                 checkCaseIndex, loadCombinationIndex, value, type, 
                 checkCollectionName, checkCollectionType, limitState,
-                LorvaraCellBeamOutputValueStatus.Success);
+                LorvaraCellBeamOutputValueStatus.Available);
             m_CheckUnityFactors.Add(uf);
         }
 
