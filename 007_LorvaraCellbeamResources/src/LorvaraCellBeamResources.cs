@@ -910,6 +910,37 @@ namespace Lorvara.CellbeamResources
         public static string LoadCombination_DeadErrorMsg { get { return CellBeamRes.LoadCombination_DeadErrorMsg; } }
         #endregion
 
+        #region Load-case wording, overridden by LorvaraCellBeamBSResources and LorvaraCellBeamECResources
+        /// <summary>
+        /// Instance members, so that a design code's resources object gives its own terms. The base
+        /// gives the CellBeamRes entries as stored and the plain load names; normal and exceptional
+        /// snow share the SF entries.
+        /// </summary>
+        public virtual string DeadLoadLabel { get { return "Dead"; } }
+        public virtual string LiveLoadLabel { get { return "Live"; } }
+        public virtual string SDeadLoadLabel { get { return "SDead"; } }
+        public virtual string SuperDeadLoadLabel { get { return "Super Dead"; } }
+        public virtual string NormalSnowLoadLabel { get { return "Snow"; } }
+        public virtual string ExceptionalSnowLoadLabel { get { return "Snow"; } }
+        public virtual string LoadCombinations_DF_HelpMsg { get { return CellBeamRes.LoadCombinations_DF_HelpMsg; } }
+        public virtual string LoadCombinations_SDF_HelpMsg { get { return CellBeamRes.LoadCombinations_SDF_HelpMsg; } }
+        public virtual string LoadCombinations_NSF_HelpMsg { get { return CellBeamRes.LoadCombinations_SF_HelpMsg; } }
+        public virtual string LoadCombinations_ESF_HelpMsg { get { return CellBeamRes.LoadCombinations_SF_HelpMsg; } }
+        public virtual string LoadCombinations_Short_DF { get { return CellBeamRes.LoadCombinations_Short_DF; } }
+        public virtual string LoadCombinations_Short_LF { get { return CellBeamRes.LoadCombinations_Short_LF; } }
+        public virtual string LoadCombinations_Short_SDF { get { return CellBeamRes.LoadCombinations_Short_SDF; } }
+        public virtual string LoadCombinations_Short_NSF { get { return CellBeamRes.LoadCombinations_Short_SF; } }
+        public virtual string LoadCombinations_Short_ESF { get { return CellBeamRes.LoadCombinations_Short_SF; } }
+        public virtual string LoadCombinations_Long_DF { get { return CellBeamRes.LoadCombinations_Long_DF; } }
+        public virtual string LoadCombinations_Long_LF { get { return CellBeamRes.LoadCombinations_Long_LF; } }
+        public virtual string LoadCombinations_Long_SDF { get { return CellBeamRes.LoadCombinations_Long_SDF; } }
+        public virtual string LoadCombinations_Long_NSF { get { return CellBeamRes.LoadCombinations_Long_SF; } }
+        public virtual string LoadCombinations_Long_ESF { get { return CellBeamRes.LoadCombinations_Long_SF; } }
+        public virtual string LoadCombination_DF_ToolTip { get { return CellBeamRes.LoadCombination_DF_ToolTip; } }
+        public virtual string LoadCombination_LF_ToolTip { get { return CellBeamRes.LoadCombination_LF_ToolTip; } }
+        public virtual string LoadCombination_SDF_ToolTip { get { return CellBeamRes.LoadCombination_SDF_ToolTip; } }
+        #endregion
+
         #region Cell_Lorvara_AnalysisSetting_MiscGird
         public static string MiscGrid_ConsiderBSLiveReduction_HelpMsg
         { get { return CellBeamRes.MiscGrid_ConsiderBSLiveLoadReduction_HelpMsg; } }

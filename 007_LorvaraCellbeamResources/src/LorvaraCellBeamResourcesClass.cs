@@ -1,6 +1,5 @@
 using System;
 using System.Reflection;
-using Lorvara.CellbeamResources.Properties;
 using System.Collections.Generic;
 using System.IO;
 using System.IO.IsolatedStorage;
