@@ -13,6 +13,6 @@ namespace Lorvara.Core.Enums
         NonStandard = 0,
         [LorvaraEnumStringValue("Ribbon Cut")]
         RibbonCut = 1
-        , PARALLEL_TOPFLANGE = RibbonCut, Single = 2
+        , PARALLEL_TOPFLANGE = RibbonCut, Single = 4
     }
 }
