@@ -4,7 +4,7 @@ Partial Public Class FloorVibrationInterface
     Inherits System.Windows.Forms.Form
 
 
-    Private Sub ContentsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ContentsToolStripMenuItem.Click
+    Private Sub ContentsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ContentsToolStripMenuItem.Click, HelpToolStripButton.Click
         'This will generate a help window which will find the table of contents rather than go to the cover page.
         Help.ShowHelp(Me, "file://" & My.Application.Info.DirectoryPath & "\Help\" & "Vibrationhelp.chm")
     End Sub
@@ -30,6 +30,32 @@ Partial Public Class FloorVibrationInterface
             ' not changed.
             LORVARA.eh.AddNewEvent("The value of Project " & PropertyName & " was changed from """ & Replace(FromValue, "_", " ") & """ to """ & Replace(ToValue, "_", " ") & """")
         End If
+    End Sub
+
+    Private Sub FVS_InputValueUpdated(PropertyName As String, FromValue As String, ToValue As String) Handles FVS.InputValueUpdated
+        UnsavedChangesFlag = True
+        If ReportEvents Then
+            LORVARA.eh.AddNewEvent("The value of " & PropertyName & " was changed from """ & FromValue & """ to """ & ToValue & """")
+        End If
+    End Sub
+
+    Private Sub RalderixCheckBox3_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RalderixCheckBox3.CheckedChanged
+        If eh IsNot Nothing Then eh.Visible = RalderixCheckBox3.Checked
+    End Sub
+
+    Private Sub RalderixButton1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RalderixButton1.Click
+        Import()
+        SetInterface_BeamDetails()
+    End Sub
+
+    Private Sub RalderixButton2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RalderixButton2.Click
+        Dim SlabDetailsForm As New FrmSlabDetials(FVS, PD)
+        SlabDetailsForm.ShowDialog(Me)
+    End Sub
+
+    Private Sub RalderixButton3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RalderixButton3.Click
+        Dim LoadingsForm As New FrmLoadings(FVS)
+        LoadingsForm.ShowDialog(Me)
     End Sub
 
     Private Sub eh_HideClick() Handles eh.HideClick

@@ -64,8 +64,6 @@ Partial Public Class FloorVibrationInterface
             ReportEvents = True
         End If
 
-        StartedAs = StartMode.StandAlone
-
         ' Any failure from the arguments, InitializeFVS or restoring the bounds is swallowed here.
         ' The update check below still runs.
         Try
@@ -90,8 +88,6 @@ Partial Public Class FloorVibrationInterface
                     StartedAs = StartMode.FENVAVIA
                 ElseIf Trim(My.Application.CommandLineArgs(0)) = "1" Then
                     StartedAs = StartMode.Cellbeam
-                Else
-                    StartedAs = StartMode.StandAlone
                 End If
             End If
 
@@ -484,6 +480,28 @@ Partial Public Class FloorVibrationInterface
         FVS.FVSBeamArrangements.SecondaryBeamArrangement = CInt(sender.selectedindex)
         RalderixAdvancedPictureBox1.Refresh()
     End Sub
+    Private Sub CBSbcos_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CBSbcos.CheckedChanged, CBPCladding.CheckedChanged
+        FVS.FVSBeamArrangements.SecondaryBeamContinuousOverSupport = CBSbcos.Checked
+        FVS.FVSBeamArrangements.PrimaryEdgeBeamsSupportingCladding = CBPCladding.Checked
+    End Sub
+
+    ''' <summary>
+    ''' The damping selection also sets its preset ratio (1.1, 3 or 4.5 %, as a file without a
+    ''' DampingRatio line loads it), which the ratio box may then change.
+    ''' </summary>
+    Private Sub DesignCriteria_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RalderixComboBox7.SelectedIndexChanged, RalderixComboBox8.SelectedIndexChanged, RalderixComboBox9.SelectedIndexChanged
+        If mBeamInterfaceSetting Or sender.SelectedIndex < 0 Then Exit Sub
+        If sender Is RalderixComboBox7 Then
+            FVS.FVSDesignCriteria.DampingRatioDescription = RalderixComboBox7.SelectedItem.ToString
+            RalderixTextbox6.Text = Choose(RalderixComboBox7.SelectedIndex + 1, 1.1, 3, 4.5)
+            FVS.FVSDesignCriteria.DampingRatio = RalderixTextbox6.Text
+        ElseIf sender Is RalderixComboBox8 Then
+            FVS.FVSDesignCriteria.WeightingRatioDescription = RalderixComboBox8.SelectedItem.ToString
+        Else
+            FVS.FVSDesignCriteria.Axis = RalderixComboBox9.SelectedItem.ToString
+        End If
+    End Sub
+
     Private Sub RalderixAdvancedPictureBox1_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles RalderixAdvancedPictureBox1.MouseEnter
         Me.Focus()
     End Sub

@@ -251,10 +251,20 @@ Partial Public Class FloorVibrationInterface
     ''' <summary>
     ''' A size change needs no refill, only the store.
     ''' </summary>
-    Private Sub RalderixComboBox4_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RalderixComboBox4.SelectedIndexChanged
+    Private Sub RalderixComboBox4_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RalderixComboBox4.SelectedIndexChanged, RalderixComboBox3.SelectedIndexChanged
         If Not mBeamInterfaceSetting Then
             UpdateRowColumnProperties()
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Span, deflection and depth are stored only when valid; the deflection box is open for typing
+    ''' only while the deflection is not calculated.
+    ''' </summary>
+    Private Sub BeamDetails_Changed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RalderixTextbox3.Validated, RalderixTextbox4.Validated, RalderixTextbox5.Validated, RalderixCheckBox2.CheckedChanged
+        If TypeOf sender Is ralderixTextbox AndAlso Not sender.Valid Then Exit Sub
+        If Not mBeamInterfaceSetting Then RalderixTextbox4.Enabled = Not RalderixCheckBox2.Checked
+        UpdateRowColumnProperties()
     End Sub
 
 #End Region 'Updates the interface once a property changes

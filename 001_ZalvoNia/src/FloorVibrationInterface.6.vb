@@ -2243,6 +2243,26 @@ Partial Public Class FloorVibrationInterface
 
         ' This runs only after both passes succeed. A rejected file therefore leaves the drawing
         ' object and the selection untouched.
+        ResetInterface(FileName)
+
+        If ReportEvents Then
+            eh.AddNewEvent("File has been loaded successfully")
+        End If
+
+        MsgBox("File has been loaded successfully.", MsgBoxStyle.Information, "Dalrezo Cell-Vibe")
+        ' Set only here, after the last step. Every earlier exit leaves it unchanged.
+        ImportSuccessfulFlag = True
+        If ReportEvents Then
+            eh.AddNewEvent("File: " + FileName + " has been loaded successfully")
+        End If
+
+    End Sub
+
+    ''' <summary>
+    ''' The interface reset that follows a load (and New, with no file name): drawing, selection,
+    ''' copy mode, the controls from FVS, no unsaved changes, and the file that Save writes to.
+    ''' </summary>
+    Private Sub ResetInterface(ByVal FileName As String)
         FVgr = Nothing
         FVgr = New FVGraphics(20, 20)
 
@@ -2268,6 +2288,7 @@ Partial Public Class FloorVibrationInterface
         ' design that matches its file.
         UnsavedChangesFlag = False
         LastFileName = FileName
+        SaveFileName = FileName
         SetFormCaption()
 
         ' The selection is reset in both the form and FVgr, so the drawing and the details panel
@@ -2281,18 +2302,6 @@ Partial Public Class FloorVibrationInterface
 
         Dim BPI As New BeamPositionInfo(BeamDirection.Y, New System.Drawing.Point(-1, 0))
         Call ShowBeamDetails(BPI)
-
-        If ReportEvents Then
-            eh.AddNewEvent("File has been loaded successfully")
-        End If
-
-        MsgBox("File has been loaded successfully.", MsgBoxStyle.Information, "Dalrezo Cell-Vibe")
-        ' Set only here, after the last step. Every earlier exit leaves it unchanged.
-        ImportSuccessfulFlag = True
-        If ReportEvents Then
-            eh.AddNewEvent("File: " + FileName + " has been loaded successfully")
-        End If
-
     End Sub
 End Class
 

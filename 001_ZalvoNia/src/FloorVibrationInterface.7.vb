@@ -18,7 +18,36 @@ Partial Public Class FloorVibrationInterface
         LoadData()
     End Sub
 
-    Private Sub AnalyseToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AnalyseToolStripMenuItem.Click
+    ''' <summary>
+    ''' A fresh project as at load: new project details and FVS from the defaults, no file name and
+    ''' no import. Unsaved changes are asked about as on closing.
+    ''' </summary>
+    Private Sub NewToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NewToolStripMenuItem.Click, NewToolStripButton.Click
+        If UnsavedChangesFlag Then
+            If MsgBox("Current data will be lost unless you save first." & vbNewLine & "Do you wish to continue?", vbYesNo + vbQuestion, "Dalrezo Cell-Vibe") = vbNo Then Exit Sub
+        End If
+        Project = New ProjectDetails
+        FVS = New FVSMain
+        InitializeFVS()
+        ImportSuccessfulFlag = False
+        ResetInterface("")
+    End Sub
+    Private Sub SaveToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveToolStripMenuItem.Click, SaveToolStripButton.Click
+        Me.Validate()
+        SaveData(False)
+    End Sub
+    Private Sub SaveAsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveAsToolStripMenuItem.Click
+        Me.Validate()
+        SaveData(True)
+    End Sub
+    Private Sub ExitToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitToolStripMenuItem.Click
+        Me.Close()
+    End Sub
+    Private Sub AboutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutToolStripMenuItem.Click
+        FrmAbout.ShowDialog()
+    End Sub
+
+    Private Sub AnalyseToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AnalyseToolStripMenuItem.Click, ToolStripButton2.Click
         ' Analysis needs at least one imported beam, so it is blocked until an import has
         ' succeeded.
         If ImportSuccessfulFlag = False Then
@@ -45,7 +74,7 @@ Partial Public Class FloorVibrationInterface
         End If
 
     End Sub
-    Private Sub CopyBeamPropertiesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopyBeamPropertiesToolStripMenuItem.Click
+    Private Sub CopyBeamPropertiesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopyBeamPropertiesToolStripMenuItem.Click, ToolStripButton1.Click
         ' Each click flips copy mode; the cursor shows the state, Hand while copying and Cross
         ' otherwise.
         mCopyBeamProperties = Not (mCopyBeamProperties)
