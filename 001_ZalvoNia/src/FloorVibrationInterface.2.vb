@@ -480,8 +480,11 @@ Partial Public Class FloorVibrationInterface
         FVS.FVSBeamArrangements.SecondaryBeamArrangement = CInt(sender.selectedindex)
         RalderixAdvancedPictureBox1.Refresh()
     End Sub
-    Private Sub CBSbcos_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CBSbcos.CheckedChanged, CBPCladding.CheckedChanged
+    Private Sub CBSbcos_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CBSbcos.CheckedChanged
         FVS.FVSBeamArrangements.SecondaryBeamContinuousOverSupport = CBSbcos.Checked
+    End Sub
+
+    Private Sub CBPCladding_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CBPCladding.CheckedChanged
         FVS.FVSBeamArrangements.PrimaryEdgeBeamsSupportingCladding = CBPCladding.Checked
     End Sub
 

@@ -265,6 +265,7 @@ Partial Public Class FloorVibrationInterface
         If TypeOf sender Is ralderixTextbox AndAlso Not sender.Valid Then Exit Sub
         If Not mBeamInterfaceSetting Then RalderixTextbox4.Enabled = Not RalderixCheckBox2.Checked
         UpdateRowColumnProperties()
+        RalderixAdvancedPictureBox1.Refresh()
     End Sub
 
 #End Region 'Updates the interface once a property changes

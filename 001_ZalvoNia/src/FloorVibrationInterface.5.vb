@@ -58,8 +58,9 @@ Partial Public Class FloorVibrationInterface
                 Writer.WriteLine("NumberofBaysX = " & RalderixTextbox1.Text)
                 Writer.WriteLine("NumberofBaysY = " & RalderixTextbox2.Text)
 
-                ' The legend after the three spaces is part of the same line.
-                Writer.WriteLine("BeamType = " & RalderixComboBox1.SelectedIndex & "   : 0-Cellbeam  1-FENVAVIA")
+                ' The legend after the three spaces is part of the same line. The type comes from FVS: a
+                ' FENVAVIA start lists FENVAVIA alone, at index 0.
+                Writer.WriteLine("BeamType = " & CInt(FVS.FVSBeamArrangements.BeamType) & "   : 0-Cellbeam  1-FENVAVIA")
                 Writer.WriteLine("BeamComposite = " & RalderixCheckBox1.Checked)
 
                 Writer.WriteLine("NumberofSecondaryBeams = " & RalderixComboBox2.SelectedIndex)

@@ -263,9 +263,8 @@ Public Class Form_Outputs
 
 
     Private Sub ExitToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitToolStripMenuItem.Click
-        ' Hide keeps this instance alive and does not raise FormClosing, so the window position is
-        ' saved only on a real close.
-        Me.Hide()
+        ' Close ends the dialog (Mono keeps a hidden modal dialog running) and saves the window position.
+        Me.Close()
 
     End Sub
 
@@ -433,7 +432,7 @@ Public Class Form_Outputs
     End Sub
 
     Private Sub ToolStripButtonClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonClose.Click
-        Me.Hide()
+        Me.Close()
     End Sub
 
 
@@ -692,7 +691,7 @@ Public Class Form_Outputs
             Return False
         End If
 
-        Dim FloorPlanBitMap As New Bitmap(My.Application.Info.DirectoryPath & "\Data\Base.bmp")
+        Dim FloorPlanBitMap As New Bitmap(IO.Path.Combine(My.Application.Info.DirectoryPath, "Data", "Base.bmp"))
         Dim gr As Graphics = Graphics.FromImage(FloorPlanBitMap)
 
         'Draw Floor Plan from FVS object on the BMP
@@ -705,7 +704,7 @@ Public Class Form_Outputs
         Clipboard.SetDataObject(FloorPlanBitMap) 'Paste BMP into Clipboard
         RTFB.Paste() 'Paste BMP into RTF
         Clipboard.Clear() ' Clear clipboard to recover what is in there
-        Clipboard.SetDataObject(BM) ' Is to recover what was in the clipboard
+        If BM IsNot Nothing Then Clipboard.SetDataObject(BM) ' Is to recover what was in the clipboard (Mono gives Nothing for an empty one)
 
         'Remove first lines of RTFB output to have a smaller string
         FloorPlanRtfString = Microsoft.VisualBasic.Mid(RTFB.Rtf.ToString, 110)

@@ -12,6 +12,7 @@ Public Class InputFormTests
     Private ReadOnly folder As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())).FullName
     ' Titles of the dialogs answered, in order.
     Private ReadOnly dialogs As New List(Of String)
+    Private ReadOnly answered As New HashSet(Of Form)
 
     Public Sub New()
         ' "4" is the program's own "never" update check; Dispose puts the user's setting back.
@@ -48,28 +49,27 @@ Public Class InputFormTests
         Return Nothing
     End Function
 
-    ''' <summary>Clicks a button of the form, or else an item of the input form's menu or tool strip.</summary>
-    Private Shared Sub Click(ByVal form As Form, ByVal name As String)
+    ''' <summary>Clicks a button, or else a menu or tool strip item, of the form.</summary>
+    Private Shared Sub Click(ByVal form As Control, ByVal name As String)
         Dim buttons As Control() = form.Controls.Find(name, True)
         If buttons.Length > 0 Then CType(buttons(0), Button).PerformClick() : Return
-        For Each strip As ToolStrip In {"RalderixMenuStrip1", "RalderixToolStrip1"}.Select(Function(s) Find(Of ToolStrip)(form, s))
-            Dim found As ToolStripItem = Item(strip.Items, name)
-            If found IsNot Nothing Then found.PerformClick()
+        For Each c As Control In form.Controls
+            If TypeOf c Is ToolStrip Then Item(CType(c, ToolStrip).Items, name)?.PerformClick() Else Click(c, name)
         Next
     End Sub
 
     ''' <summary>Answers the next modal dialogs, one action each, as they open.</summary>
     Private Sub Answer(ByVal ParamArray answers() As Action(Of Form))
         Dim pending As New Queue(Of Action(Of Form))(answers)
-        Dim answered As New HashSet(Of Form)
         Dim t As New Timer With {.Interval = 100}
         AddHandler t.Tick, Sub()
                                Dim dialog As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal AndAlso f.Visible AndAlso Not answered.Contains(f))
                                If dialog Is Nothing Then Return
                                answered.Add(dialog)
                                dialogs.Add(dialog.Text)
-                               pending.Dequeue()(dialog)
+                               Dim reply As Action(Of Form) = pending.Dequeue()
                                If pending.Count = 0 Then t.Dispose()
+                               reply(dialog)
                            End Sub
         t.Start()
     End Sub
@@ -168,15 +168,19 @@ Public Class InputFormTests
         Enter(input, "RalderixTextbox1", "1")
         Open(input, SaveAs(input))
         Dim frequency As String = Nothing
+        Dim report As String = IO.Path.Combine(folder, "FullReport.rtf")
         Answer(Sub(f)
                    frequency = Find(Of Label)(f, "lblCriticalFundamentalFrequency").Text
-                   f.Close()
+                   Answer(FileName(report), Press("OK"))
+                   Click(f, "SaveFullReportMenuItem")
+                   Click(f, "ToolStripButtonClose")
                End Sub)
         Click(input, "ToolStripButton2")
 
         Assert.InRange(input.FVS.FVSCriticalFundamentalFrequency, 3.0, 30.0)
         Assert.True(input.FVS.FVSResponseFactor > 0)
         Assert.Equal("Critical Fundamental Frequency, f0: " & Math.Round(input.FVS.FVSCriticalFundamentalFrequency, 2) & " Hz", frequency)
+        Assert.Contains("Critical response factor: " & Math.Round(input.FVS.FVSResponseFactor, 2), IO.File.ReadAllText(report))
     End Sub
 
     <Fact>
@@ -206,6 +210,8 @@ Public Class InputFormTests
         Assert.Equal(mode, input.StartedAs)
         Assert.Equal(beams, input.FVS.FVSBeamArrangements.BeamType)
         Assert.Equal({only}, Find(Of ComboBox)(input, "RalderixComboBox1").Items.Cast(Of String)())
+        Open(input, SaveAs(input))
+        Assert.Equal(beams, input.FVS.FVSBeamArrangements.BeamType)
     End Sub
 
     <Theory>
