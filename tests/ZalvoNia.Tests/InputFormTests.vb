@@ -144,6 +144,7 @@ Public Class InputFormTests
         input.FVS.FVSLoadings.ImposedLoadsPartitions = 0.5
         Find(Of CheckBox)(input, "CBPCladding").Checked = False
         Find(Of ComboBox)(input, "RalderixComboBox8").SelectedIndex = 2
+        Find(Of ComboBox)(input, "RalderixComboBox7").SelectedIndex = 1
         Dim path As String = SaveAs(input)
         Click(input, "NewToolStripButton")
         Open(input, path)
@@ -154,6 +155,7 @@ Public Class InputFormTests
         Assert.Equal(0.5, input.FVS.FVSLoadings.ImposedLoadsPartitions)
         Assert.False(input.FVS.FVSBeamArrangements.PrimaryEdgeBeamsSupportingCladding)
         Assert.Equal("Circulation spaces & workshops", input.FVS.FVSDesignCriteria.WeightingRatioDescription)
+        Assert.Equal({"Fully fitted out floors, normal use", "3"}, {input.FVS.FVSDesignCriteria.DampingRatioDescription, CStr(input.FVS.FVSDesignCriteria.DampingRatio)})
 
         Enter(input, "RalderixTextbox5", "700")
         Answer(Press("OK"))
