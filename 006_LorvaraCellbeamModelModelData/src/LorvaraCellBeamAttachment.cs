@@ -1,9 +1,7 @@
 using System.IO;
 using System.Text;
 using System.Xml.Serialization;
-using Lorvara.Core.Audit;
 using Lorvara.Core.Base;
-using Lorvara.Core.Serialization;
 using Lorvara.Core.Utility;
 
 namespace Lorvara.CellbeamModel.ModelData

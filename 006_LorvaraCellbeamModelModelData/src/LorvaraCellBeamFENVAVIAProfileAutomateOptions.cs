@@ -1,7 +1,5 @@
 using Lorvara.Core;
-using Lorvara.Core.Audit;
 using Lorvara.Core.Base;
-using Lorvara.Core.Databases;
 using Lorvara.Core.Enums;
 using Lorvara.Core.Utility;
 using System.Xml.Serialization;

@@ -1,9 +1,6 @@
 using Lorvara.Core;
-using Lorvara.Core.Audit;
 using Lorvara.Core.Base;
 using Lorvara.Core.Utility;
-using Lorvara.Core.Databases;
-using Lorvara.Core.Serialization;
 
 namespace Lorvara.CellbeamModel.ModelData
 {

@@ -1,13 +1,9 @@
 using System.Linq.Expressions;
 using Lorvara.CellbeamModel.ModelData.Load;
-using Lorvara.CellbeamModel.Engine;
-using Lorvara.CellbeamModel.Extensions;
 using Lorvara.Core.Base;
 using Lorvara.Core.Enums;
 using Lorvara.Core.Exceptions;
-using Lorvara.Core.Geometry.Vector3d;
 using Lorvara.Core.Utility;
-using Lorvara.CellbeamModel.Utility;
 
 namespace Lorvara.CellbeamModel.ModelData
 {

@@ -8,7 +8,6 @@ using Lorvara.CellbeamModel.Log;
 using System.Xml;
 using Lorvara.Core.Utility;
 using System.IO;
-using Lorvara.Core.NumberUtils;
 using Lorvara.CellbeamModel.ModelData.Load;
 using Lorvara.Engineering.Eurocode;
 using Lorvara.Core.Validation;
@@ -17,8 +16,6 @@ using Lorvara.CellbeamModel.ModelData;
 using Lorvara.Core.Model;
 using Lorvara.CommonData.Output;
 
-using Lorvara.CellbeamModel.Common.ModelData;
-using Lorvara.Core.Extension;
 using Lorvara.CellbeamModel.ModelData.Composite;
 using Lorvara.Core;
 

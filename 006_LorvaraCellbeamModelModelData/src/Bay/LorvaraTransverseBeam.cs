@@ -1,10 +1,8 @@
 using System.Linq.Expressions;
-using Lorvara.CellbeamModel.Utility;
 using Lorvara.Core;
 using Lorvara.Core.Base;
 using Lorvara.Core.Enums;
 using Lorvara.Core.Utility;
-using Lorvara.Core.Utility.Serializer;
 
 namespace Lorvara.CellbeamModel.ModelData.Bay
 {

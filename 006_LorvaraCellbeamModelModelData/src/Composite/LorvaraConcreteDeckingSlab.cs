@@ -3,8 +3,6 @@ using Lorvara.Core;
 using Lorvara.Core.Enums;
 using Lorvara.Core.Base;
 using Lorvara.Core.Utility;
-using Lorvara.CellbeamModel.Engine;
-using Lorvara.CellbeamModel.Utility;
 
 namespace Lorvara.CellbeamModel.ModelData.Composite
 {

@@ -8,10 +8,7 @@ using Lorvara.Core.Enums;
 using Lorvara.Core.Model;
 using Lorvara.Core.Serializer;
 using Lorvara.Core.Utility;
-using Lorvara.Data;
 using Lorvara.Serialization;
-using Lorvara.Engineering.CommonData.Interface.Utility;
-using Lorvara.ProductDataResources.Interface;
 
 namespace Lorvara.CellbeamModel.ModelData.Composite
 {

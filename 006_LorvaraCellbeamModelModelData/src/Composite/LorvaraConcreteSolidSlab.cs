@@ -1,5 +1,4 @@
 using System.Security.Permissions;
-using Lorvara.Engineering.CommonData.Interface.Object;
 using Lorvara.Core;
 using Lorvara.Core.Base;
 using Lorvara.Core.Enums;

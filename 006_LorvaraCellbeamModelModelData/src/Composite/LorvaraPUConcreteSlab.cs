@@ -8,8 +8,6 @@ namespace Lorvara.CellbeamModel.ModelData.Composite
     using Lorvara.Core.Utility;
     using Lorvara.Core.Serializer;
     using Lorvara.Core.Enums;
-    using Lorvara.Engineering.CommonData.Interface.Utility;
-    using Lorvara.Engineering.CommonData.Interface.ProductData;
 
 
     /// <summary>

@@ -13,7 +13,7 @@ namespace Lorvara.CellbeamModel.ModelData.Composite
     /// Class to define an opening in a generalslab class for analytical purpose
     /// </summary>
     [LorvaraObjectVersion("1.0", "")]
-    public class LorvaraSlabOpening : LorvaraObjectBase
+    public partial class LorvaraSlabOpening : LorvaraObjectBase
     {
         #region Declarations
         private double m_Length;

@@ -8,16 +8,8 @@ using Lorvara.CellbeamModel.Log;
 
 namespace Lorvara.CellbeamModel.ModelData.Composite
 {
-    [LorvaraObjectVersion("1.0", "")]
-    public class LorvaraSlabOpening : LorvaraConcreteSlabOpeningBase
+    public partial class LorvaraSlabOpening
     {
-        
-        public LorvaraSlabOpening()
-            : base()
-        {
-            
-        }
-
     }
 
     internal class LorvaraSlabOpeningImplementation

@@ -8,7 +8,6 @@ namespace Lorvara.CellbeamModel.ModelData.Composite
     using Lorvara.Core.Enums;
     using Lorvara.Core.Utility;
     using Lorvara.Core.Attributes;
-    using Lorvara.Engineering.CommonData.Interface.Utility;
 
 
 

@@ -2,8 +2,6 @@ using Lorvara.Core.Base;
 using System.Linq.Expressions;
 using Lorvara.Core.Utility;
 using Lorvara.Core;
-using Lorvara.Engineering.CellBeam.ModelData.Steelwork;
-using Lorvara.CellbeamModel.Resources;
 using Lorvara.Core.Enums;
 
 namespace Lorvara.CellbeamModel.ModelData.Composite

@@ -2,7 +2,6 @@ using System;
 using System.Collections.Generic;
 using Lorvara.Core.Enums;
 using Lorvara.Core.Base;
-using Lorvara.CellbeamModel.Resources;
 using System.Linq.Expressions;
 using Lorvara.Core.Utility;
 using Lorvara.Core;

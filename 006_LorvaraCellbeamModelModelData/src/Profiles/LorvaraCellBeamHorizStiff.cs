@@ -2,7 +2,6 @@ using System;
 using Lorvara.Core;
 using Lorvara.Core.Enums;
 using Lorvara.Core.Model;
-using Lorvara.Core.Utility.Serializer;
 
 namespace Lorvara.CellbeamModel.ModelData.Profiles
 {

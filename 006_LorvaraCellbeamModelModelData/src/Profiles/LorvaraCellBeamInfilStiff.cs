@@ -1,7 +1,6 @@
 using Lorvara.Core;
 using Lorvara.Core.Enums;
 using Lorvara.Core.Model;
-using Lorvara.Core.Utility.Serializer;
 
 namespace Lorvara.CellbeamModel.ModelData.Profiles
 {

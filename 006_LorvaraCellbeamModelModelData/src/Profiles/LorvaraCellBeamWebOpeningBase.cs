@@ -3,7 +3,6 @@ using Lorvara.Core.Attributes;
 using Lorvara.Core.Base;
 using Lorvara.Core.Enums;
 using Lorvara.Core.Model;
-using Lorvara.Core.Utility.Serializer;
 
 namespace Lorvara.CellbeamModel.ModelData.Profiles
 {

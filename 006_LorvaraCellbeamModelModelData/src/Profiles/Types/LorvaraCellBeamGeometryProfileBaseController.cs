@@ -225,7 +225,7 @@ namespace Lorvara.CellbeamModel.ModelData.Profiles.Types
 					"ProfileData", ms);
 				// The stream must be rewound before Load reads back what Save just wrote.
 				ms.Position = 0;
-				LorvaraSerializationManager.Load<LorvaraSingleBeamModel>(ms, LorvaraSerializationManager.LorvaraSerializationType.XML, "ProfileData", to_model);
+				LorvaraSerializationManager.Load<LorvaraCellBeamGeometryProfileBaseController>(ms, LorvaraSerializationManager.LorvaraSerializationType.XML, "ProfileData", to_model);
 				to_model.SerializableGUID = guid;
 				ms.Close();
 			}

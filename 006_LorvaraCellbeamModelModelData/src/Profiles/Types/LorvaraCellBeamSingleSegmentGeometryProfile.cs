@@ -1,5 +1,4 @@
 using System;
-using Lorvara.Core.Data;
 using System.Linq.Expressions;
 using Lorvara.Core.Utility;
 using Lorvara.Core.Base;
@@ -85,6 +84,17 @@ namespace Lorvara.CellbeamModel.ModelData.Profiles.Types
 
         public bool UseV7TeeDepthLimit { get; set; }
 
+        /// <summary>
+        /// Dimensions of the trial opening, set by the ChangeTrailOpening commands.
+        /// </summary>
+        public double TrailOpeningH1 { get; set; }
+        public double TrailOpeningH2 { get; set; }
+        public double TrailOpeningOutDia { get; set; }
+        public double TrailOpeningInDia { get; set; }
+        public double TrailOpeningUBW { get; set; }
+        public double TrailOpeningStag { get; set; }
+        public double TrailOpeningVertSpace { get; set; }
+
         #region ReflectedNames
         /// <summary>
         /// Names are taken from the controller type through lambdas so renaming a property keeps
@@ -105,6 +115,13 @@ namespace Lorvara.CellbeamModel.ModelData.Profiles.Types
         public static readonly String __RingStiffGrade = LorvaraReflectProUtil.GetProName<LorvaraCellBeamSingleSegmentGeometryProfileController>(s => s.RingStiffGrade);
         public static readonly String __HorizStiffGrade = LorvaraReflectProUtil.GetProName<LorvaraCellBeamSingleSegmentGeometryProfileController>(s => s.HorizStiffGrade);
         public static readonly String __FirstWebOpeningDistanceToLeftSupport = LorvaraReflectProUtil.GetProName<LorvaraCellBeamSingleSegmentGeometryProfileController>(s => s.FirstWebOpeningDistanceToLeftSupport);
+        public static readonly String __TrailOpeningH1 = LorvaraReflectProUtil.GetProName<LorvaraCellBeamSingleSegmentGeometryProfileController>(s => s.TrailOpeningH1);
+        public static readonly String __TrailOpeningH2 = LorvaraReflectProUtil.GetProName<LorvaraCellBeamSingleSegmentGeometryProfileController>(s => s.TrailOpeningH2);
+        public static readonly String __TrailOpeningOutDia = LorvaraReflectProUtil.GetProName<LorvaraCellBeamSingleSegmentGeometryProfileController>(s => s.TrailOpeningOutDia);
+        public static readonly String __TrailOpeningInDia = LorvaraReflectProUtil.GetProName<LorvaraCellBeamSingleSegmentGeometryProfileController>(s => s.TrailOpeningInDia);
+        public static readonly String __TrailOpeningUBW = LorvaraReflectProUtil.GetProName<LorvaraCellBeamSingleSegmentGeometryProfileController>(s => s.TrailOpeningUBW);
+        public static readonly String __TrailOpeningStag = LorvaraReflectProUtil.GetProName<LorvaraCellBeamSingleSegmentGeometryProfileController>(s => s.TrailOpeningStag);
+        public static readonly String __TrailOpeningVertSpace = LorvaraReflectProUtil.GetProName<LorvaraCellBeamSingleSegmentGeometryProfileController>(s => s.TrailOpeningVertSpace);
         #endregion
     }
 }

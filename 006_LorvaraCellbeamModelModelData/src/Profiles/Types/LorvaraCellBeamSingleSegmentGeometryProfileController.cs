@@ -3,21 +3,18 @@ namespace Lorvara.CellbeamModel.ModelData.Profiles.Types
     using System;
     using System.Collections.Generic;
     using System.Linq.Expressions;
-    using Base;
     using Core;
     using Core.Attributes;
     using Core.Base;
     using Core.Enums;
     using Core.Exceptions;
     using Core.Model;
-    using Core.ReflectPro;
     using Core.Utility;
 
     using BeamDataTemplates;
 
     using ProductDataResources;
 
-    using Resources;
 
     /// <summary>
     /// Defines the <see cref="LorvaraCellBeamSingleSegmentGeometryProfileController" />.
@@ -94,6 +91,61 @@ namespace Lorvara.CellbeamModel.ModelData.Profiles.Types
                     m_UnderlyingObject.UseV7TeeDepthLimit = value;
                     OnChanged(this, e);
                 }
+            }
+        }
+
+        public double TrailOpeningH1
+        {
+            get => m_UnderlyingObject.TrailOpeningH1;
+            set => SetTrailOpening(LorvaraCellBeamSingleSegmentGeometryProfile.__TrailOpeningH1, m_UnderlyingObject.TrailOpeningH1, value, v => m_UnderlyingObject.TrailOpeningH1 = v);
+        }
+
+        public double TrailOpeningH2
+        {
+            get => m_UnderlyingObject.TrailOpeningH2;
+            set => SetTrailOpening(LorvaraCellBeamSingleSegmentGeometryProfile.__TrailOpeningH2, m_UnderlyingObject.TrailOpeningH2, value, v => m_UnderlyingObject.TrailOpeningH2 = v);
+        }
+
+        public double TrailOpeningOutDia
+        {
+            get => m_UnderlyingObject.TrailOpeningOutDia;
+            set => SetTrailOpening(LorvaraCellBeamSingleSegmentGeometryProfile.__TrailOpeningOutDia, m_UnderlyingObject.TrailOpeningOutDia, value, v => m_UnderlyingObject.TrailOpeningOutDia = v);
+        }
+
+        public double TrailOpeningInDia
+        {
+            get => m_UnderlyingObject.TrailOpeningInDia;
+            set => SetTrailOpening(LorvaraCellBeamSingleSegmentGeometryProfile.__TrailOpeningInDia, m_UnderlyingObject.TrailOpeningInDia, value, v => m_UnderlyingObject.TrailOpeningInDia = v);
+        }
+
+        public double TrailOpeningUBW
+        {
+            get => m_UnderlyingObject.TrailOpeningUBW;
+            set => SetTrailOpening(LorvaraCellBeamSingleSegmentGeometryProfile.__TrailOpeningUBW, m_UnderlyingObject.TrailOpeningUBW, value, v => m_UnderlyingObject.TrailOpeningUBW = v);
+        }
+
+        public double TrailOpeningStag
+        {
+            get => m_UnderlyingObject.TrailOpeningStag;
+            set => SetTrailOpening(LorvaraCellBeamSingleSegmentGeometryProfile.__TrailOpeningStag, m_UnderlyingObject.TrailOpeningStag, value, v => m_UnderlyingObject.TrailOpeningStag = v);
+        }
+
+        public double TrailOpeningVertSpace
+        {
+            get => m_UnderlyingObject.TrailOpeningVertSpace;
+            set => SetTrailOpening(LorvaraCellBeamSingleSegmentGeometryProfile.__TrailOpeningVertSpace, m_UnderlyingObject.TrailOpeningVertSpace, value, v => m_UnderlyingObject.TrailOpeningVertSpace = v);
+        }
+
+        /// <summary>
+        /// Stores one trial opening dimension and raises its change event when it differs.
+        /// </summary>
+        private void SetTrailOpening(string name, double oldValue, double value, Action<double> store)
+        {
+            if (oldValue != value)
+            {
+                LorvaraChangeEventArgs e = new LorvaraCellBeamChangeEventArgs(GetType(), name, oldValue, value, true);
+                store(value);
+                OnChanged(this, e);
             }
         }
 

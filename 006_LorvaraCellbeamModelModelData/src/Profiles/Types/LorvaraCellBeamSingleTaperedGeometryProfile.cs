@@ -3,7 +3,6 @@ using System.Collections.Generic;
 using Lorvara.BeamDataTemplates;
 using Lorvara.Core;
 using Lorvara.Core.Base;
-using Lorvara.Core.Data;
 using Lorvara.Core.Enums;
 using Lorvara.Core.Exceptions;
 using Lorvara.Core.Utility;
