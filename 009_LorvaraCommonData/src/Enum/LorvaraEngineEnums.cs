@@ -4,8 +4,10 @@ namespace Lorvara.CommonData.Enum
     /// <summary>
     /// Selects a section by whether it lies at an opening, in solid web, or either.
     /// </summary>
-    public enum LorvaraSecMode { Opening, Solid,Any }
+    public enum LorvaraSecMode { Opening, Solid,Any,
+        Additional = 10, Output = 11 }
     //INPUT SECTION
-    public enum LorvaraSecType { LeftSupport, RightSupport, Solid, Centre, LeftEdge, RightEdge }
+    public enum LorvaraSecType { LeftSupport, RightSupport, Solid, Centre, LeftEdge, RightEdge,
+        SuppSec = LeftSupport, EndSec = RightSupport, RegSec = Solid, CellOp = Centre, CellPl = LeftEdge, CellPr = RightEdge }
    
 }

@@ -21,5 +21,9 @@ namespace Lorvara.Core.Enums
         TSD = 4,
         [LorvaraEnumStringValue("Scia Engineer")]
         SciaEngineer = 5
+        , OASYS = 6
+        , CellbeamXadded = 7
+        , Diaphragm = 8
+        , AddedArticulated = 9
     }
 }

@@ -10,5 +10,7 @@ namespace Lorvara.Core.Enums
     {
         Support,
         MidSpan
+        , LEFT = 2
+        , RIGHT = 3
     }
 }

@@ -20,5 +20,11 @@ namespace Lorvara.Core.Enums
         HVB125,
         [LorvaraEnumStringValue("X-HVB 140")]
         HVB140,
+        HVB = 100,
+        HVM = 101,
+        HVL = 102,
+        HDG = 103,
+        HDM = 104,
+        HDLSnoopy = 105,
     }
 }

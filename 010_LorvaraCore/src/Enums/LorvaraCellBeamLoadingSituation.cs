@@ -31,5 +31,7 @@ namespace Lorvara.Core.Enums
         BalancedMaxLoading, 
         Cellbeam_MinShearDegree,
         Undefined,
+        Factored = 100,
+        Serviceability = 101,
     }
 }

@@ -15,5 +15,10 @@ namespace Lorvara.Core.Enums
         Passed,
         Failed,
         NotAnalysed
+        , ANALYSIS_SUCCEED = Passed
+        , ANALYSIS_FAILED = Failed
+        , Analysed = Passed
+        , NoAnalysis = NotAnalysed
+        , WarningsExist = 3
     }
 }

@@ -12,5 +12,6 @@ namespace Lorvara.Core.Enums
         NotAvailable, 
         NotApplicable, 
         Unknown
+        , Passed = Available
     }
 }

@@ -13,5 +13,9 @@ namespace Lorvara.Core.Enums
         NonStandard = 0,
         [LorvaraEnumStringValue("Ribbon Cut")]
         RibbonCut = 1
+        , NONE = NonStandard
+        , RIBBON_CUT = RibbonCut
+        , Standard = 2
+        , User = 3
     }
 }

@@ -19,5 +19,16 @@ namespace Lorvara.Core.Enums
         DoubleTaper = 3,
         Curved = 4,
         UnKown = 5
+        , SINGLEPRISMATIC = SinglePrismatic
+        , PRISMATIC = SinglePrismatic
+        , DOUBLEPRISMATIC = DoublePrismatic
+        , CURVED = Curved
+        , Single_Tapered = SingleTaper
+        , MONO_TAPERED = SingleTaper
+        , DOUBLETAPERED = DoubleTaper
+        , Double_Tapered = DoubleTaper
+        , DOUBLY_TAPERED = DoubleTaper
+        , BI_CURVED = 6
+        , Inverted_Double_Tapered = 7
     }
 }

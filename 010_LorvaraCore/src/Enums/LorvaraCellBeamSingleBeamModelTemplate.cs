@@ -17,5 +17,6 @@ namespace Lorvara.Core.Enums
         RoofDoubleTaper,
         CantileverStandard, 
         CantileverTapered
+        , SteelI = Empty
     }
 }

@@ -6,5 +6,9 @@ namespace Lorvara.Core.Enums
     public enum LorvaraCellBeamSingleBeamModelType
     {
         Cellbeam, FENVAVIA, PlateBeam, Undefined
+        , Cell = Cellbeam
+        , Plate = PlateBeam
+        , Compsite = Cellbeam
+        , Steel = 10
     }
 }

@@ -20,5 +20,6 @@ namespace Lorvara.Core.Enums
         Belgium,
         Netherlands,
         Undefined = -1
+        , Unknown = Undefined
     }
 }

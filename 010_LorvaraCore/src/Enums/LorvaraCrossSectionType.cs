@@ -49,5 +49,11 @@ namespace Lorvara.Core.Enums
         CHSColdFormed = 518,
         CHSHotFinished = 519,
         Undefined = -1
+        , UNIVERSAL_BEAM = UB
+        , I = UB | IPE
+        , H = UC | HE | HD | HL
+        , CHS = CHSColdFormed
+        , SHS = SHSColdFormed
+        , Custom = General
     }
 }

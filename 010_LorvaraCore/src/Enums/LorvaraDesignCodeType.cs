@@ -15,5 +15,8 @@ namespace Lorvara.Core.Enums
         BS5950, 
         [LorvaraEnumStringValue("Eurocodes")]
         EC
+        , Eurocode = EC
+        , EC4Plus = 10
+        , LORVARA_P350 = 11
     }
 }

@@ -10,5 +10,9 @@ namespace Lorvara.Core.Enums
     public enum LorvaraLimitState
     {
         Ultimate, Serviceability
+        , ULS = Ultimate
+        , SLS = Serviceability
+        , ULS_Flexural = 10
+        , SrAbove = 11
     }
 }

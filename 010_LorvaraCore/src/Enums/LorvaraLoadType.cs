@@ -6,5 +6,7 @@ namespace Lorvara.Core.Enums
     public enum LorvaraLoadType
     {
         Force, Moment, Torque, UnDefined = -1
+        , Point = Force
+        , Uniform = Force
     }
 }

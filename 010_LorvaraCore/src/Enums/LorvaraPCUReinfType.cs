@@ -10,5 +10,7 @@ namespace Lorvara.Core.Enums
 
     {
         Bar, Mesh
+        , PCUBars = Bar
+        , PCUMeshandBar = Mesh
     }
 }

@@ -20,5 +20,14 @@ namespace Lorvara.Core.Enums
         [LorvaraEnumStringValue("No Slab")]
         NoSlab = 4,
         Unkown = -1
+        , Deck = Decking
+        , ConcreteDecking = Decking
+        , ConcreteSlabOnDeckingShearConnection = Decking
+        , SolidConcreteSlab = Solid
+        , Precast = PCSolidUnit
+        , SolidPUConcreteSlab = PCSolidUnit
+        , HollowCore = PCHollowCoreUnit
+        , HollowCoreConcreteSlab = PCHollowCoreUnit
+        , None = NoSlab
     }
 }

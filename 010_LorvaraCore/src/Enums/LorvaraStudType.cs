@@ -16,5 +16,10 @@ namespace Lorvara.Core.Enums
         HVB = 2, 
         [LorvaraEnumStringValue("Pre-Welded")]
         PreWelded = 3
+        , Unknown = Unkwon
+        , Hilti = HVB
+        , CustomWelded = PreWelded
+        , Standard = 4
+        , Halfen = 5
     }
 }

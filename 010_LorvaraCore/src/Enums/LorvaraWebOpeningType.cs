@@ -17,5 +17,14 @@ namespace Lorvara.Core.Enums
         [LorvaraEnumStringValue("Elongated x3")]
         Elongated3 = 3,
         Unknown = -1
+        , None = Unknown
+        , CircularStandard = Circular
+        , RoundedCorner = Rectangular
+        , TwoCellsElongated = Elongated2
+        , Elongated = Elongated2
+        , ThreeCellsElongated = Elongated3
+        , Elongated3CellElongated = Elongated3
+        , Elongated_Rounded = Elongated3
+        , Elongated3CellToothed = 4
     }
 }
