@@ -12,5 +12,7 @@ namespace Lorvara.Core.Enums
         , InfillNonRigid2 = HALFLEFT
         , InfillNonRigid3 = HALFRIGHT
         , InfillNonRigid4 = HALFBTM
+        , None = UnDefined, Invalid = UnDefined, Full = FULL, HalfLeft = HALFLEFT, HalfTop = HALFTOP, HalfRight = HALFRIGHT, HalfBottom = HALFBTM
+        , InfillRigid1 = FULL, InfillNonRigid2 = HALFLEFT, InfillNonRigid3 = HALFTOP, InfillNonRigid4 = HALFRIGHT, InfillRigid3 = HALFBTM
     }
 }
