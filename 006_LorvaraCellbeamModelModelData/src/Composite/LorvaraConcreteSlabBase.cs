@@ -1,14 +1,11 @@
 using System;
 using System.Collections.Generic;
 using System.Security.Permissions;
-using Lorvara.Core.Attributes;
 using Lorvara.Core;
 using Lorvara.Core.Base;
 using Lorvara.Core.Enums;
 using Lorvara.Core.Model;
-using Lorvara.Core.Serializer;
 using Lorvara.Core.Utility;
-using Lorvara.Serialization;
 
 namespace Lorvara.CellbeamModel.ModelData.Composite
 {

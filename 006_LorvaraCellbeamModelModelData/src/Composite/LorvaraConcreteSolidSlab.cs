@@ -3,7 +3,6 @@ using Lorvara.Core;
 using Lorvara.Core.Base;
 using Lorvara.Core.Enums;
 using Lorvara.Core.Utility;
-using Lorvara.Core.Serializer;
 
 namespace Lorvara.CellbeamModel.ModelData.Composite
 {

@@ -1,12 +1,10 @@
 namespace Lorvara.CellbeamModel.ModelData.Composite
 {
     using System.Security.Permissions;
-    using Lorvara.Core.Attributes;
     using Lorvara.Core;
     using Lorvara.Core.Base;
     using Lorvara.Core.Model;
     using Lorvara.Core.Utility;
-    using Lorvara.Core.Serializer;
     using Lorvara.Core.Enums;
 
 

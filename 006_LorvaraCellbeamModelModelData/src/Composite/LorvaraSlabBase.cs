@@ -4,7 +4,6 @@ namespace Lorvara.CellbeamModel.ModelData.Composite
     using System.Security.Permissions;
     using Lorvara.Core;
     using Lorvara.Core.Base;
-    using Lorvara.Core.Serializer;
     using System.Linq.Expressions;
     using Lorvara.Core.Utility;
     using Lorvara.Core.Model;

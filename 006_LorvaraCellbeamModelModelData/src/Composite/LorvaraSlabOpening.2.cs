@@ -3,7 +3,6 @@ namespace Lorvara.CellbeamModel.ModelData.Composite
     using System.Security.Permissions;
     using Lorvara.Core;
     using Lorvara.Core.Base;
-    using Lorvara.Core.Serializer;
     using Lorvara.Core.Utility;
     using Lorvara.Core.Enums;
     using System.Xml.Serialization;

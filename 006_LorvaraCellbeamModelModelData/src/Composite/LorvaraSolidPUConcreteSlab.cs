@@ -4,10 +4,8 @@ namespace Lorvara.CellbeamModel.ModelData.Composite
     using System.Security.Permissions;
     using Lorvara.Core;
     using Lorvara.Core.Base;
-    using Lorvara.Core.Serializer;
     using Lorvara.Core.Enums;
     using Lorvara.Core.Utility;
-    using Lorvara.Core.Attributes;
 
 
 

@@ -1,5 +1,4 @@
 using Lorvara.Core;
-using Lorvara.Core.Attributes;
 using Lorvara.Core.Base;
 using Lorvara.Core.Enums;
 using Lorvara.Core.Model;

@@ -2,14 +2,12 @@ using System;
 using System.Xml.Serialization;
 
 using Lorvara.Core;
-using Lorvara.Core.Attributes;
 using Lorvara.Core.Base;
 using Lorvara.Core.Enums;
 using Lorvara.Core.Exceptions;
 using Lorvara.Core.Math;
 using Lorvara.Core.Model;
 using Lorvara.Core.Utility;
-using Lorvara.Serialization;
 
 namespace Lorvara.CellbeamModel.ModelData.Profiles
 {

@@ -15,7 +15,6 @@ namespace Lorvara.Core.Enums
         BS5950, 
         [LorvaraEnumStringValue("Eurocodes")]
         EC
-        , Eurocode = EC
         , EC4Plus = 10
         , LORVARA_P350 = 11
         , BS = BS5950, BritishStandards = BS5950, Eurocode = EC, Eurocodes = EC

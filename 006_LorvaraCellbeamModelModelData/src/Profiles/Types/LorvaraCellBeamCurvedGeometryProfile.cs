@@ -1,6 +1,5 @@
 using System.Linq.Expressions;
 using Lorvara.Core;
-using Lorvara.Core.Attributes;
 using Lorvara.Core.Enums;
 using Lorvara.Core.Model;
 using Lorvara.Core.Utility;

@@ -7,7 +7,6 @@ using Lorvara.Core.Model;
 using Lorvara.Core.Utility;
 using Lorvara.CellbeamModel.ModelData.Profiles;
 using Lorvara.CellbeamModel.ModelData.Profiles.Types;
-using Lorvara.Core.Attributes;
 
 namespace Lorvara.CellbeamModel.ModelData.Profiles.Types
 {

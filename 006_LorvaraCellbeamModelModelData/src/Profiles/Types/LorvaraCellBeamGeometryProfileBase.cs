@@ -1,7 +1,6 @@
 using System;
 using System.Collections.Generic;
 using Lorvara.Core;
-using Lorvara.Core.Attributes;
 using Lorvara.Core.Enums;
 using Lorvara.Core.Model;
 using Lorvara.CellbeamModel.ModelData.Profiles;

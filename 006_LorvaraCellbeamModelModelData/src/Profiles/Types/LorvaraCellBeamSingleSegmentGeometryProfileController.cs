@@ -4,7 +4,6 @@ namespace Lorvara.CellbeamModel.ModelData.Profiles.Types
     using System.Collections.Generic;
     using System.Linq.Expressions;
     using Core;
-    using Core.Attributes;
     using Core.Base;
     using Core.Enums;
     using Core.Exceptions;
