@@ -12,5 +12,6 @@ namespace Lorvara.Core.Enums
         MidSpan
         , LEFT = 2
         , RIGHT = 3
+        , Left = Support, CST_LEFT = Support
     }
 }

@@ -30,5 +30,6 @@ namespace Lorvara.Core.Enums
         , DOUBLY_TAPERED = DoubleTaper
         , BI_CURVED = 6
         , Inverted_Double_Tapered = 7
+        , WebOpenings = SinglePrismatic, WebOpenings_Tapered = SingleTaper, WebOpenings_DoubleTapered = DoubleTaper, WebOpenings_Curved = Curved
     }
 }

@@ -10,5 +10,6 @@ namespace Lorvara.Core.Enums
         , Plate = PlateBeam
         , Compsite = Cellbeam
         , Steel = 10
+        , UBPFC = Cellbeam, CELLBEAM = Cellbeam, USFLOORBEAM = FENVAVIA
     }
 }

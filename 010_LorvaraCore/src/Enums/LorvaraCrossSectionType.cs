@@ -55,5 +55,6 @@ namespace Lorvara.Core.Enums
         , CHS = CHSColdFormed
         , SHS = SHSColdFormed
         , Custom = General
+        , WB = UB, WC = UC, WBAutomatic = AdvanceUKB, WBNonAutomatic = NonAdvanceUB, WCAutomatic = AdvanceUKC, WCNonAutomatic = NonAdvanceUC, RibbonCut = UB, RibbonCut_SinglebeamSingleSided = UB, Invalid = Undefined
     }
 }

@@ -12,5 +12,6 @@ namespace Lorvara.Core.Enums
         Bar, Mesh
         , PCUBars = Bar
         , PCUMeshandBar = Mesh
+        , Punched = Bar
     }
 }

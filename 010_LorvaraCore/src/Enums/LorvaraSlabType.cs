@@ -20,7 +20,6 @@ namespace Lorvara.Core.Enums
         [LorvaraEnumStringValue("No Slab")]
         NoSlab = 4,
         Unkown = -1
-        , Deck = Decking
         , ConcreteDecking = Decking
         , ConcreteSlabOnDeckingShearConnection = Decking
         , SolidConcreteSlab = Solid
@@ -28,6 +27,6 @@ namespace Lorvara.Core.Enums
         , SolidPUConcreteSlab = PCSolidUnit
         , HollowCore = PCHollowCoreUnit
         , HollowCoreConcreteSlab = PCHollowCoreUnit
-        , None = NoSlab
+        , Deck = Decking, Hollowcore = PCHollowCoreUnit, Beam = PCSolidUnit, Continuous = NoSlab, None = Unkown
     }
 }

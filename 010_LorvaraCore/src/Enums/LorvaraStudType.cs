@@ -19,7 +19,7 @@ namespace Lorvara.Core.Enums
         , Unknown = Unkwon
         , Hilti = HVB
         , CustomWelded = PreWelded
-        , Standard = 4
         , Halfen = 5
+        , Standard = Nelson, Welded = Nelson, HRC = PreWelded, Timber = 4
     }
 }
