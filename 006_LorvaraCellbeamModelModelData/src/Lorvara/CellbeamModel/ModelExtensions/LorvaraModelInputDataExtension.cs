@@ -66,6 +66,10 @@ namespace Lorvara.CellbeamModel.ModelExtensions
         {
             return model.ModelBeamType.IsCellOrPlate();
         }
+        public static bool IsCellOrPlate(this LorvaraCellBeamSingleBeamModelType beamModelType)
+        {
+            return beamModelType == LorvaraCellBeamSingleBeamModelType.Cell || beamModelType == LorvaraCellBeamSingleBeamModelType.Plate;
+        }
         /// <summary>
         /// Returns true if typeof(model) is LorvaraSingleBeamModelType.Plate
         /// </summary>
