@@ -10,6 +10,8 @@ namespace Lorvara.Core.Enums
     {
         Support,
         MidSpan
+        , LEFT = 2
+        , RIGHT = 3
         , Left = Support, CST_LEFT = Support
     }
 }

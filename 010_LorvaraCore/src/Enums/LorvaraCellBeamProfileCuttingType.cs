@@ -14,5 +14,10 @@ namespace Lorvara.Core.Enums
         [LorvaraEnumStringValue("Ribbon Cut")]
         RibbonCut = 1
         , PARALLEL_TOPFLANGE = RibbonCut, Single = 4
+        , NONE = NonStandard
+        , RIBBON_CUT = RibbonCut
+        , Standard = 2
+        , User = 3
+        , PARALLEL_TOPFLANGE = RibbonCut, Single = 2
     }
 }

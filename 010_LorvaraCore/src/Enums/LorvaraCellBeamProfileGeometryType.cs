@@ -19,6 +19,17 @@ namespace Lorvara.Core.Enums
         DoubleTaper = 3,
         Curved = 4,
         UnKown = 5
+        , SINGLEPRISMATIC = SinglePrismatic
+        , PRISMATIC = SinglePrismatic
+        , DOUBLEPRISMATIC = DoublePrismatic
+        , CURVED = Curved
+        , Single_Tapered = SingleTaper
+        , MONO_TAPERED = SingleTaper
+        , DOUBLETAPERED = DoubleTaper
+        , Double_Tapered = DoubleTaper
+        , DOUBLY_TAPERED = DoubleTaper
+        , BI_CURVED = 6
+        , Inverted_Double_Tapered = 7
         , WebOpenings = SinglePrismatic, WebOpenings_Tapered = SingleTaper, WebOpenings_DoubleTapered = DoubleTaper, WebOpenings_Curved = Curved
     }
 }

@@ -6,6 +6,10 @@ namespace Lorvara.Core.Enums
     public enum LorvaraCellBeamSingleBeamModelType
     {
         Cellbeam, FENVAVIA, PlateBeam, Undefined
+        , Cell = Cellbeam
+        , Plate = PlateBeam
+        , Compsite = Cellbeam
+        , Steel = 10
         , UBPFC = Cellbeam, CELLBEAM = Cellbeam, USFLOORBEAM = FENVAVIA
     }
 }

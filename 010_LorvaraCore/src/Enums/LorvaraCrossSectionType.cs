@@ -49,6 +49,12 @@ namespace Lorvara.Core.Enums
         CHSColdFormed = 518,
         CHSHotFinished = 519,
         Undefined = -1
+        , UNIVERSAL_BEAM = UB
+        , I = UB | IPE
+        , H = UC | HE | HD | HL
+        , CHS = CHSColdFormed
+        , SHS = SHSColdFormed
+        , Custom = General
         , WB = UB, WC = UC, WBAutomatic = AdvanceUKB, WBNonAutomatic = NonAdvanceUB, WCAutomatic = AdvanceUKC, WCNonAutomatic = NonAdvanceUC, RibbonCut = UB, RibbonCut_SinglebeamSingleSided = UB, Invalid = Undefined
     }
 }

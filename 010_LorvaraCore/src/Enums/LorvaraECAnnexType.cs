@@ -15,6 +15,7 @@ namespace Lorvara.Core.Enums
         Ireland = 1, 
         [LorvaraEnumStringValue("Netherlands")]
         Netherlands = 2
+        , Annex_Advance = 3
         , Netherland = Netherlands
     }
 }

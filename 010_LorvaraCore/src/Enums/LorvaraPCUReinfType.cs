@@ -10,6 +10,8 @@ namespace Lorvara.Core.Enums
 
     {
         Bar, Mesh
+        , PCUBars = Bar
+        , PCUMeshandBar = Mesh
         , Punched = Bar
     }
 }

@@ -20,6 +20,13 @@ namespace Lorvara.Core.Enums
         [LorvaraEnumStringValue("No Slab")]
         NoSlab = 4,
         Unkown = -1
+        , ConcreteDecking = Decking
+        , ConcreteSlabOnDeckingShearConnection = Decking
+        , SolidConcreteSlab = Solid
+        , Precast = PCSolidUnit
+        , SolidPUConcreteSlab = PCSolidUnit
+        , HollowCore = PCHollowCoreUnit
+        , HollowCoreConcreteSlab = PCHollowCoreUnit
         , Deck = Decking, Hollowcore = PCHollowCoreUnit, Beam = PCSolidUnit, Continuous = NoSlab, None = Unkown
     }
 }

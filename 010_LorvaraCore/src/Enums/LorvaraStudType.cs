@@ -16,6 +16,10 @@ namespace Lorvara.Core.Enums
         HVB = 2, 
         [LorvaraEnumStringValue("Pre-Welded")]
         PreWelded = 3
+        , Unknown = Unkwon
+        , Hilti = HVB
+        , CustomWelded = PreWelded
+        , Halfen = 5
         , Standard = Nelson, Welded = Nelson, HRC = PreWelded, Timber = 4
     }
 }
