@@ -332,7 +332,7 @@ namespace Lorvara.BeamModelCommands.ModelCommands
         /// <summary>
         /// 私有构造函数
         /// </summary>
-        private LorvaraCellBeamCommandManager() { }
+        private LorvaraCellBeamCommandManager() { LorvaraCellBeamModelCommand.Templates ??= new BeamConfigurations.LorvaraCellBeamDefaultTemplateManager(); }
 
 
         /// <summary>

@@ -24,8 +24,8 @@ namespace Lorvara.BeamModelCommands.ModelCommands {
         public abstract string Key { get; }
 
         /// <summary>
-        /// Shared by every command. It must be set before any command that reads templates runs, or
-        /// those commands fail.
+        /// Shared by every command. LorvaraCellBeamCommandManager sets it from the default template
+        /// manager unless a caller has set it first.
         /// </summary>
         public static LorvaraCellBeamDefaultTemplateManager Templates { get; set; }
 
