@@ -8,11 +8,5 @@ namespace Lorvara.Core.Enums
         UnDefined = -1, FULL = 1, HALFLEFT = 2, HALFTOP = 3, HALFRIGHT = 4, HALFBTM = 5
         , None = UnDefined, Invalid = UnDefined, Full = FULL, HalfLeft = HALFLEFT, HalfTop = HALFTOP, HalfRight = HALFRIGHT, HalfBottom = HALFBTM
         , InfillRigid1 = FULL, InfillNonRigid2 = HALFLEFT, InfillNonRigid3 = HALFTOP, InfillNonRigid4 = HALFRIGHT, InfillRigid3 = HALFBTM
-        , None = UnDefined
-        , InfillRigid1 = FULL
-        , InfillRigid3 = HALFTOP
-        , InfillNonRigid2 = HALFLEFT
-        , InfillNonRigid3 = HALFRIGHT
-        , InfillNonRigid4 = HALFBTM
     }
 }

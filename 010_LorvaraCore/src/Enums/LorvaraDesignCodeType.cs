@@ -16,7 +16,6 @@ namespace Lorvara.Core.Enums
         [LorvaraEnumStringValue("Eurocodes")]
         EC
         , BS = BS5950, BritishStandards = BS5950, Eurocode = EC, Eurocodes = EC
-        , Eurocode = EC
         , EC4Plus = 10
         , LORVARA_P350 = 11
     }
