@@ -167,6 +167,12 @@ namespace Lorvara.BeamConfigurations
                 case 'E':
                     psi = new[] { 1.0, 0.9, 0.8 };
                     break;
+                case 'F':
+                    psi = new[] { 0.7, 0.7, 0.6 };
+                    break;
+                case 'G':
+                    psi = new[] { 0.7, 0.5, 0.3 };
+                    break;
                 case 'H':
                     psi = annex == LorvaraECAnnexType.UK ? new[] { 0.7, 0, 0.0 } : new[] { 0.0, 0, 0 };
                     break;

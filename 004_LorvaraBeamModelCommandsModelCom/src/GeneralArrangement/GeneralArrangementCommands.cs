@@ -15,7 +15,7 @@ namespace Lorvara.BeamModelCommands.ModelCommands.GeneralArrangement
     /// </summary>
     public class LorvaraCellBeamCommandChangeSpan : LorvaraCellBeamModelCommand
     {
-        public static readonly string KEY = LorvaraCellBeamSingleSegmentGeometryProfile.__Span;
+        public static readonly string KEY = LorvaraBeamElement.__Span;
 
         public override string Key => KEY;
 
