@@ -18,6 +18,5 @@ namespace Lorvara.Core.Enums
         , RIBBON_CUT = RibbonCut
         , Standard = 2
         , User = 3
-        , PARALLEL_TOPFLANGE = RibbonCut, Single = 2
     }
 }
