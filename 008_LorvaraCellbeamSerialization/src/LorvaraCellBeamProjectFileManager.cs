@@ -28,6 +28,7 @@ namespace Lorvara.CellbeamSerialization
       LorvaraCellBeamProject project = null;
       //Could do this by testing against the files xsd, but this should be quicker
       bool parse = false;
+      LorvaraCellbeamFileInfo fileInfo = new LorvaraCellbeamFileInfo() { FileSerializationVersion = "1.0" };
       XmlTextReader test = new XmlTextReader(filename);
       // A null resolver keeps external resources such as DTDs from being fetched while the root is
       // probed.
@@ -41,6 +42,8 @@ namespace Lorvara.CellbeamSerialization
             if (test.Name == "Project")
             {
               parse = true;
+              fileInfo.FileSoftwareVersion = test.GetAttribute("CellbeamVer") ?? "";
+              fileInfo.FileBuildNo = test.GetAttribute("Build");
             }
             // Stops at the first element, because only the root name matters.
             break;
@@ -58,9 +61,9 @@ namespace Lorvara.CellbeamSerialization
       {
         project = new LorvaraCellBeamProject();
         LorvaraCellbeamXmlProjectHandler.Load(project, filename);
-        // The legacy XML carries no file info, so serialization version "1.0" is supplied with
-        // other fields null, and the upgrade messages are discarded.
-        var upgradeLog2 = LorvaraProjectFileUpdateHelper.Update(project, new LorvaraCellbeamFileInfo() { FileSerializationVersion = "1.0" });
+        // The legacy XML is updated as serialization version "1.0" with the software version and
+        // build of its root, and the upgrade messages are discarded.
+        var upgradeLog2 = LorvaraProjectFileUpdateHelper.Update(project, fileInfo);
       }
       else
       {
@@ -208,7 +211,7 @@ namespace Lorvara.CellbeamSerialization
     {
       XmlSerializer serializer = new XmlSerializer(typeof(LorvaraCellBeamProjectLog));
       // The log sits beside the project file, with the same base name and a .log extension.
-      TextWriter writer = new StreamWriter(Path.GetDirectoryName(projectName) + "\\" + Path.GetFileNameWithoutExtension(projectName) + ".log");
+      TextWriter writer = new StreamWriter(Path.ChangeExtension(projectName, ".log"));
       LorvaraCellBeamProjectLog log = new LorvaraCellBeamProjectLog();
       foreach (var model in models)
       {
@@ -230,7 +233,7 @@ namespace Lorvara.CellbeamSerialization
       try
       {
         XmlSerializer serializer = new XmlSerializer(typeof(LorvaraCellBeamProjectLog));
-        StreamReader reader = new StreamReader(Path.GetDirectoryName(projectName) + "\\" + Path.GetFileNameWithoutExtension(projectName) + ".log");
+        StreamReader reader = new StreamReader(Path.ChangeExtension(projectName, ".log"));
         LorvaraCellBeamProjectLog log = (LorvaraCellBeamProjectLog)serializer.Deserialize(reader);
         reader.Close();
 

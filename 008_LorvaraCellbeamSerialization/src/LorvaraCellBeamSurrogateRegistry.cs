@@ -6,7 +6,7 @@ using Lorvara.CellbeamModel.ModelData.Bay;
 using Lorvara.CellbeamModel.ModelData.Load;
 using Lorvara.CellbeamModel.ModelData.Composite;
 using Lorvara.CellbeamModel.ModelData.Profiles;
-using Lorvara.CellbeamModel.ModelData.Profiles.LorvaraCellBeamElongatedWebOpening;
+using static Lorvara.CellbeamModel.ModelData.Profiles.LorvaraCellBeamElongatedWebOpening;
 using Lorvara.Core.Base;
 using Lorvara.Engineering;
 using Lorvara.Engineering.Eurocode;

@@ -148,7 +148,7 @@ namespace Lorvara.CellbeamSerialization
               double[] studNumber = cellbeamModel.GetStud().NumberInTroughOrGroup;
               // Every entry is replaced, not only the fractional ones: 1.5 becomes 2, 0.5 becomes
               // 1, and 3 becomes 2.
-              cellbeamModel.GetStud().NumberInTroughOrGroup = studNumber.Select((x => x <= 1 ? 1 : 2)).ToArray();
+              cellbeamModel.GetStud().NumberInTroughOrGroup = studNumber.Select((x => x <= 1 ? 1.0 : 2.0)).ToArray();
             }
           }
 

@@ -49,10 +49,10 @@ namespace Lorvara.CellbeamSerialization.Surrogate
             ReadVersion(r);
             o.FileType = (LorvaraCellBeamAttachmentFileType)r.ReadEnum(typeof(LorvaraCellBeamAttachmentFileType), "FileType");
             o.FileFormat = (LorvaraCellBeamAttachmentFileFormat)r.ReadEnum(typeof(LorvaraCellBeamAttachmentFileFormat), "FileFormat");
-            // A binary attachment is stored as a string through GetBytes and GetString. Other
-            // formats are stored as a raw byte array. FileFormat must be read first to choose the
+            // A text attachment is stored as a string through GetBytes and GetString. Other
+            // formats are stored as a raw byte array, byte for byte. FileFormat must be read first to choose the
             // branch.
-            if (o.FileFormat == LorvaraCellBeamAttachmentFileFormat.Binary)
+            if (o.FileFormat == LorvaraCellBeamAttachmentFileFormat.Text)
                 o.Data = GetBytes(r.ReadString("Data"));
             else
                 o.Data = r.ReadByteArray("Data");
@@ -68,7 +68,7 @@ namespace Lorvara.CellbeamSerialization.Surrogate
             w.Write(o.FileFormat, "FileFormat");
             // This branch must stay the same as the one in ReadData, or the Data field will be
             // decoded in the wrong form.
-            if (o.FileFormat == LorvaraCellBeamAttachmentFileFormat.Binary)
+            if (o.FileFormat == LorvaraCellBeamAttachmentFileFormat.Text)
                 w.Write(GetString(o.Data), "Data");
             else
                 w.Write(o.Data, "Data");

@@ -1,4 +1,3 @@
-using Lorvara.CellbeamModel.ModelData.Base;
 using Lorvara.CellbeamModel.ModelData.Load;
 using Lorvara.Core.Enums;
 using Lorvara.Core.Model;

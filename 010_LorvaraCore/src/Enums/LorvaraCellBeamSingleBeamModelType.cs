@@ -11,5 +11,6 @@ namespace Lorvara.Core.Enums
         , Compsite = Cellbeam
         , Steel = 10
         , UBPFC = Cellbeam, CELLBEAM = Cellbeam, USFLOORBEAM = FENVAVIA
+        , Composite = Cellbeam, SECTION_ASSESSMENT = Cellbeam, BBeam = Cellbeam
     }
 }

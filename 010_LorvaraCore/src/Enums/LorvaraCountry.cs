@@ -21,5 +21,6 @@ namespace Lorvara.Core.Enums
         Netherlands,
         Undefined = -1
         , Unknown = Undefined
+        , Invalid = Undefined
     }
 }

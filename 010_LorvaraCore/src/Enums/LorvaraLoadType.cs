@@ -8,5 +8,6 @@ namespace Lorvara.Core.Enums
         Force, Moment, Torque, UnDefined = -1
         , Point = Force
         , Uniform = Force
+        , CharacteristicValue = Force, DesignValue = Moment, DirectLoad = Force
     }
 }

@@ -13,5 +13,6 @@ namespace Lorvara.Core.Enums
         , PCUBars = Bar
         , PCUMeshandBar = Mesh
         , Punched = Bar
+        , crControlled = Bar
     }
 }

@@ -28,5 +28,6 @@ namespace Lorvara.Core.Enums
         , HollowCore = PCHollowCoreUnit
         , HollowCoreConcreteSlab = PCHollowCoreUnit
         , Deck = Decking, Hollowcore = PCHollowCoreUnit, Beam = PCSolidUnit, Continuous = NoSlab, None = Unkown
+        , LORVARA_BESPOKE_SLAB = NoSlab
     }
 }

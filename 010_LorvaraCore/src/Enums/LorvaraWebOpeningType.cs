@@ -26,5 +26,6 @@ namespace Lorvara.Core.Enums
         , Elongated3CellElongated = Elongated3
         , Elongated_Rounded = Elongated3
         , Elongated3CellToothed = 4
+        , ElongatedRef6 = Elongated2
     }
 }

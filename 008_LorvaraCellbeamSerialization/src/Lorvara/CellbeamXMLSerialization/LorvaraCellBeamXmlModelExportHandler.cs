@@ -2,11 +2,9 @@ using Lorvara.CellbeamModel.ModelData.Bay;
 using Lorvara.CellbeamModel.ModelData.Composite;
 using Lorvara.CellbeamModel.ModelData.Load;
 using Lorvara.CellbeamModel.ModelData.Profiles;
-using Lorvara.CellbeamModel.ModelData.Profiles.Stiffeners;
 using Lorvara.CellbeamModel.ModelData.Profiles.Types;
 using Lorvara.CellbeamModel.ModelExtensions;
 using Lorvara.Core.Enums;
-using Lorvara.ProductData.Types;
 using System;
 
 

@@ -547,8 +547,8 @@ namespace Lorvara.CellbeamXMLSerialization
             {
                 op = new LorvaraCellBeamElongatedWebOpening();
                 (op as LorvaraCellBeamElongatedWebOpening).ElongatationType = xmlOp.OpeningType == LorvaraWebOpeningType.ElongatedRef3 ?
-                    LorvaraCellBeamElongatedWebOpening.LorvaraElongatationType.long_3D :
-                    LorvaraCellBeamElongatedWebOpening.LorvaraElongatationType.long_6D;
+                    LorvaraCellBeamElongatedWebOpening.LorvaraElongatationType.ThreeCells :
+                    LorvaraCellBeamElongatedWebOpening.LorvaraElongatationType.TwoCells;
                 // A horizontal plate stiffener is created only for elongated openings. On a
                 // circular opening, a stored HORIZPLATE stiffener type is ignored.
                 if (xmlOp.stif_Type == LorvaraXmlStiffTypes.HORIZPLATE)
