@@ -1,13 +1,4 @@
-using Lorvara.Bim.BeamConfigurations;
-using Lorvara.Bim.BeamDataTemplates;
-using Lorvara.Bim.BeamDataTemplates.LorvaraStandardSectionDatabase;
-using Lorvara.Bim.BeamModelCommands.CbxFileCommand.Utility;
-using Lorvara.Bim.CellbeamModel.Model;
-using Lorvara.Bim.CellbeamModel.ModelCommands.GetCustomDataCommand;
-using Lorvara.Bim.CellbeamModel.Models;
-using Lorvara.Bim.ProductDataResources;
 using Lorvara.Core;
-using Lorvara.Core.UIInterface;
 using System.Collections.Generic;
 using System.Data.Common;
 using System.Runtime.CompilerServices;

@@ -1,6 +1,5 @@
 using System;
 using System.Collections.Generic;
-using Lorvara.BeamDataTemplates.LorvaraBeamDataTemplates;
 using Lorvara.CellbeamModel.ModelData.Bay;
 using Lorvara.CellbeamModel.ModelData.Composite;
 using Lorvara.CellbeamModel.ModelData.Load;

@@ -19,7 +19,7 @@ namespace Lorvara.CellbeamCbxFileHandler
    using Lorvara.Core.Model;
    using Lorvara.Core.Utility;
    using Lorvara.Core.Base;
-   using Lorvara.Core.LorvaraCommDelegates;
+   using static Lorvara.Core.LorvaraCommDelegates;
    using Lorvara.ProductDataResources;
    using Lorvara.CellbeamModel.ModelExtensions;
 
