@@ -7,5 +7,6 @@ namespace Lorvara.CellbeamCbxFileHandler
     {
         INTERNAL = 0,
         EDGE = 1
+        , MIDBAY = INTERNAL
     }
 }

@@ -9,5 +9,6 @@ namespace Lorvara.CellbeamCbxFileHandler
         RIBBON = 1,   //! ribbon beam
         NONSTANDARD = 2,   //! nonstandard beam
         TAPERED = 3   //! tapered beam
+        , STANDARDS = STANDARD
     }
 }

@@ -12,5 +12,6 @@ namespace Lorvara.CellbeamCbxFileHandler
         Education = 4,
         NoFireDesign = 5,
         Other = 6
+        , Normal = Office
     }
 }

@@ -7,5 +7,6 @@ namespace Lorvara.CellbeamCbxFileHandler
     {
         NWC = 0, /* Normal weight concrete */
         LWC = 1  /* Light weight concrete */
+        , Normal = NWC, LightWeight = LWC
     }
 }

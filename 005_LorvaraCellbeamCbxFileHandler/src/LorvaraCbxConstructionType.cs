@@ -10,5 +10,6 @@ namespace Lorvara.CellbeamCbxFileHandler
         FLOORBEAM = 0,
         //!< Floor Composite Beam Type 
         ROOFBEAM = 1 //!< Roof Beam Construction Type 
+        , FLOOR = FLOORBEAM
     }
 }

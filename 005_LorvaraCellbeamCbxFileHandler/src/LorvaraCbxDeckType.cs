@@ -7,5 +7,6 @@ namespace Lorvara.CellbeamCbxFileHandler
     {
         STANDARD = 0,
         NONSTANDARD = 1
+        , Standard = STANDARD, UserDefined = NONSTANDARD
     }
 }

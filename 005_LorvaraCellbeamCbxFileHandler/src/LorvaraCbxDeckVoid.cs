@@ -7,5 +7,6 @@ namespace Lorvara.CellbeamCbxFileHandler
     {
         Unfilled = 0,
         Filled = 1
+        , NotFilled = Unfilled
     }
 }

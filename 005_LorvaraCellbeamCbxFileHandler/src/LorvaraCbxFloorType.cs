@@ -9,5 +9,6 @@ namespace Lorvara.CellbeamCbxFileHandler
         PRECAST = 1,
         SOLID = 2,
         NOSLAB = 3,
+        STEEL = DECKING
     }
 }

@@ -8,5 +8,6 @@ namespace Lorvara.CellbeamCbxFileHandler
         CIRCULAR = 0,
         RECTANGULAR = 1,
         ELONGATED = 2
+        , Closed = CIRCULAR, Open = ELONGATED
     }
 }

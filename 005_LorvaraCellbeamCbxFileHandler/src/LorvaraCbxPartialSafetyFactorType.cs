@@ -8,5 +8,6 @@ namespace Lorvara.CellbeamCbxFileHandler
         LIMITSTATE = 0, /* Limit State partial safety factor */
         FIRE = 1, /* Fire partial safety factor */
         SERVICIBILITY = 2 /* Servicibility partial safety factor */
+        , ULTIMATE = LIMITSTATE
     }
 }

@@ -8,5 +8,6 @@ namespace Lorvara.CellbeamCbxFileHandler
         NONE = 0,//!< Unrestrained at top for the length of the beam
         PARTIAL = 1,//!< Restrained at top in one or more sections along the length
         FULL = 2//!< Full restrained along the full length
+        , OFF = NONE
     }
 }

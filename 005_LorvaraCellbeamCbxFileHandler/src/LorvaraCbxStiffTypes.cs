@@ -10,5 +10,6 @@ namespace Lorvara.CellbeamCbxFileHandler
         WELDTEE = 8, /*! use weld TEE */
         HORIZPLATE = 7, /*! use horizontal plate */
         RING = 6 /*! use ring stiffener */
+        , NONE = None
     }
 }

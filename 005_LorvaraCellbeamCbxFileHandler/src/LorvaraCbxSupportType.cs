@@ -8,5 +8,6 @@ namespace Lorvara.CellbeamCbxFileHandler
         CONTINUOUS = 0,//!< continuous beam
         SIMPLE = 1,//!< simple beam
         CANTILEVER = 2//!< cantilever beam
+        , BEAM = SIMPLE
     }
 }

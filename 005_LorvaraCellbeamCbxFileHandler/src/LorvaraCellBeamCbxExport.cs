@@ -525,7 +525,7 @@ namespace Lorvara.CellbeamCbxFileHandler
         {
             message = "Writng cells data";
             // The cell count is written first. The geometry of the first cell then stands for all
-            // cells, so its line is written only when there is at least one cell.
+            // cells; with no cells the readers still expect the line, so it is written as zeros.
             wr.WriteLine(GetLine(cbxFileData.Cells.Count));
             if (cbxFileData.Cells.Count > 0)
             {
@@ -534,6 +534,8 @@ namespace Lorvara.CellbeamCbxFileHandler
                     cbxFileData.Cells[0].DistanceFromLeftCell,
                     cbxFileData.Cells[0].DistanceFromRightCell));
             }
+            else
+                wr.WriteLine(GetLine(0, 0, 0, 0));
 
             wr.WriteLine(GetLine(cbxFileData.WeldedTeeStiff.RolledBeamType,
                 cbxFileData.WeldedTeeStiff.indexSec,

@@ -387,7 +387,7 @@ namespace Lorvara.CellbeamCbxFileHandler
             ((LorvaraConcreteSlabBase)m_Model.SlabDetails).MeshArea = cbxFileData.ConcreteSlab_MeshArea;
             ((LorvaraConcreteSlabBase)m_Model.SlabDetails).Meshpy = cbxFileData.ConcreteSlab_Meshpy;
             ((LorvaraConcreteSlabBase)m_Model.SlabDetails).ConcreteType = cbxFileData.ConcreteSlab_ConcreteType == LorvaraCbxConcreteType.LWC ? LorvaraConcreteType.Lightweight : LorvaraConcreteType.Normal;
-            ((LorvaraConcreteSlabBase)m_Model.SlabDetails).EnPlugType = cbxFileData.fenvavia_plug_type == LorvaraCbxPlugType.Raised ? true : false;
+            ((LorvaraConcreteSlabBase)m_Model.SlabDetails).EnPlugType = cbxFileData.fenvavia_plug_type == LorvaraFenvavia_en_plug_type.EnlargedPlugs ? true : false;
          }
 
          // A null opening list counts as no openings. Openings are appended to any collection the
@@ -407,8 +407,8 @@ namespace Lorvara.CellbeamCbxFileHandler
                opening.Width = cbxFileData.SlabOpenings[i].Width;
                opening.Length = cbxFileData.SlabOpenings[i].Length;
                opening.Y = cbxFileData.SlabOpenings[i].Y;
-               // Side 1 means left, and any other stored value means right.
-               opening.Side = cbxFileData.SlabOpenings[i].Side == 1 ? LorvaraSlabOpeningSide.Left : LorvaraSlabOpeningSide.Right;
+               // Side 1 as the export writes it, and any other stored value means side 2.
+               opening.Side = cbxFileData.SlabOpenings[i].Side == 1 ? LorvaraSlabOpeningSide.Side1 : LorvaraSlabOpeningSide.Side2;
                m_Model.SlabDetails.SlabOpenings.Add(opening);
             }
          }
@@ -782,16 +782,17 @@ namespace Lorvara.CellbeamCbxFileHandler
          }
 
          // The arguments come in triples of axial force, left end moment and right end moment. The
-         // order is dead, live, superimposed dead, construction, snow, then a triple of zeros for
-         // which the file has no data, then wind up and wind down. Forces go from kN to N and
-         // moments from kNm to Nmm.
+         // order is dead, live, superimposed dead, snow, then a triple of zeros (exceptional snow)
+         // for which the file has no data, then construction, wind up and wind down. Forces go from
+         // kN to N and moments from kNm to Nmm.
          beam.SetSupportForcesAndMoments(LorvaraUnitConverter.kNToN(cbxFileData.BeamLoad_Axial_Dead), LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_LeftEndMoment_Dead),
             LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_RightEndMoment_Dead), LorvaraUnitConverter.kNToN(cbxFileData.BeamLoad_Axial_Live), LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_LeftEndMoment_Live),
             LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_RightEndMoment_Live), LorvaraUnitConverter.kNToN(cbxFileData.BeamLoad_Axial_SuperDead),
             LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_LeftEndMoment_SuperDead), LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_RightEndMoment_SuperDead),
-            LorvaraUnitConverter.kNToN(cbxFileData.BeamLoad_Axial_Construction), LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_LeftEndMoment_Construction),
-            LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_RightEndMoment_Construction), LorvaraUnitConverter.kNToN(cbxFileData.BeamLoad_Axial_Snow),
+            LorvaraUnitConverter.kNToN(cbxFileData.BeamLoad_Axial_Snow),
             LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_LeftEndMoment_Snow), LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_RightEndMoment_Snow), 0, 0, 0,
+            LorvaraUnitConverter.kNToN(cbxFileData.BeamLoad_Axial_Construction), LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_LeftEndMoment_Construction),
+            LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_RightEndMoment_Construction),
             LorvaraUnitConverter.kNToN(cbxFileData.BeamLoad_Axial_WindUp), LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_LeftEndMoment_WindUp),
             LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_RightEndMoment_WindUp), LorvaraUnitConverter.kNToN(cbxFileData.BeamLoad_Axial_WindDown),
             LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_LeftEndMoment_WindDown), LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_RightEndMoment_WindDown));
@@ -1241,17 +1242,18 @@ namespace Lorvara.CellbeamCbxFileHandler
 
       static LorvaraCountry GetCountry(Int32 con)
       {
-         // Stored country codes 0 to 4 are NL, NO, SE, FI and DK. Any other code aborts.
+         // Stored country codes 0 to 4 are those the export writes: UK, United States, Brazil,
+         // India and Czech. Any other code aborts.
          if (con == 0)
-            return LorvaraCountry.NL;
+            return LorvaraCountry.UnitedKingdom;
          else if (con == 1)
-            return LorvaraCountry.NO;
+            return LorvaraCountry.UnitedStates;
          else if (con == 2)
-            return LorvaraCountry.SE;
+            return LorvaraCountry.Brazil;
          else if (con == 3)
-            return LorvaraCountry.FI;
+            return LorvaraCountry.India;
          else if (con == 4)
-            return LorvaraCountry.DK;
+            return LorvaraCountry.Czech;
          else
             throw new NotSupportedException();
       }

@@ -7,5 +7,6 @@ namespace Lorvara.CellbeamCbxFileHandler
     {
         MaxX = 0, // maximum shear resists
         FixedX = 1 // fixed number of shear connectors per row
+        , FixedL = MaxX
     }
 }

@@ -8,5 +8,6 @@ namespace Lorvara.CellbeamCbxFileHandler
         NoXLimit = 0, //!< no limitation in number of shear connectors
         SmallXLimit = 1, //!< small number of shear connectors
         BigXlimit = 2 //!< high number of shear connectors
+        , LightInfill = NoXLimit
     }
 }

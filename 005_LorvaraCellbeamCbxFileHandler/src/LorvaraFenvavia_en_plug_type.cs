@@ -7,5 +7,6 @@ namespace Lorvara.CellbeamCbxFileHandler
     {
         plug_reinforced = 0, //!< reinforced plug : check plug capacity
         plug_unreinforced = 1 //!< unreinforced plug : skips plug capacity check
+        , StraightBars = plug_reinforced, EnlargedPlugs = plug_unreinforced
     }
 }

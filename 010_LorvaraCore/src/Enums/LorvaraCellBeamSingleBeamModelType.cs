@@ -12,5 +12,6 @@ namespace Lorvara.Core.Enums
         , Steel = 10
         , UBPFC = Cellbeam, CELLBEAM = Cellbeam, USFLOORBEAM = FENVAVIA
         , Composite = Cellbeam, SECTION_ASSESSMENT = Cellbeam, BBeam = Cellbeam
+        , Cbx = Cellbeam
     }
 }

@@ -22,5 +22,6 @@ namespace Lorvara.Core.Enums
         Undefined = -1
         , Unknown = Undefined
         , Invalid = Undefined
+        , UnitedKingdom = UK
     }
 }

@@ -9,5 +9,6 @@ namespace Lorvara.Core.Enums
         , Point = Force
         , Uniform = Force
         , CharacteristicValue = Force, DesignValue = Moment, DirectLoad = Force
+        , External = Force
     }
 }

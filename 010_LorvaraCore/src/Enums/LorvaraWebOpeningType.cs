@@ -27,5 +27,6 @@ namespace Lorvara.Core.Enums
         , Elongated_Rounded = Elongated3
         , Elongated3CellToothed = 4
         , ElongatedRef6 = Elongated2
+        , Partly = Elongated3
     }
 }
