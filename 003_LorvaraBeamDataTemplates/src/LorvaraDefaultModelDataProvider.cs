@@ -346,7 +346,7 @@ namespace Lorvara.BeamDataTemplates
                 studData.NumberInTroughOrGroup[1] = 1;
                 studData.NumberInTroughOrGroup[2] = 2;
             }
-            else if (modelTemplate == LorvaraCellBeamSingleBeamModelTemplate.FloorNonCompositeFENVAVIA &&
+            else if (modelTemplate == LorvaraCellBeamSingleBeamModelTemplate.FloorNonComposite &&
                      designCode == LorvaraDesignCodeType.BritishStandards)
             {
                 studData.ZoneLengthsOverSpan = new double[3];
@@ -372,7 +372,7 @@ namespace Lorvara.BeamDataTemplates
                 studData.NumberInTroughOrGroup[1] = 1;
                 studData.NumberInTroughOrGroup[2] = 1;
             }
-            else if (modelTemplate == LorvaraCellBeamSingleBeamModelTemplate.FloorNonCompositeFENVAVIA &&
+            else if (modelTemplate == LorvaraCellBeamSingleBeamModelTemplate.FloorNonComposite &&
                      designCode == LorvaraDesignCodeType.Eurocodes)
             {
                 studData.ZoneLengthsOverSpan = new double[3];
@@ -831,7 +831,7 @@ namespace Lorvara.BeamDataTemplates
             // FENVAVIA non-composite floor for British Standards. It has no studs, so GetStudData
             // returns null for it.
             LorvaraCellBeamModelResourceData res = new LorvaraCellBeamModelResourceData();
-            res.Template = LorvaraCellBeamSingleBeamModelTemplate.FloorNonCompositeFENVAVIA;
+            res.Template = LorvaraCellBeamSingleBeamModelTemplate.FloorNonComposite;
             res.BeamModelType = LorvaraCellBeamSingleBeamModelType.FENVAVIA;
             res.DesignCode = LorvaraDesignCodeType.BritishStandards;
             res.ECAnnexType = LorvaraECAnnexType.UK;
@@ -861,7 +861,7 @@ namespace Lorvara.BeamDataTemplates
             // Stud data
             res.StudData = null;
             //Geometry Profile
-            res.ProfileData.Template = LorvaraCellBeamSingleBeamModelTemplate.FloorNonCompositeFENVAVIA;
+            res.ProfileData.Template = LorvaraCellBeamSingleBeamModelTemplate.FloorNonComposite;
             res.ProfileData.ProfileGeometryType = LorvaraCellBeamProfileGeometryType.WebOpenings;
             // A bottom tee with a different section type and depth from the top tee makes the
             // profile asymmetric.
@@ -898,7 +898,7 @@ namespace Lorvara.BeamDataTemplates
             // BeamModelType key is what separates it from the FENVAVIA entry with the same template.
             LorvaraCellBeamModelResourceData res = new LorvaraCellBeamModelResourceData();
             // Globals.
-            res.Template = LorvaraCellBeamSingleBeamModelTemplate.FloorNonCompositeFENVAVIA;
+            res.Template = LorvaraCellBeamSingleBeamModelTemplate.FloorNonComposite;
             res.BeamModelType = LorvaraCellBeamSingleBeamModelType.UBPFC;
             res.DesignCode = LorvaraDesignCodeType.BritishStandards;
             res.ECAnnexType = LorvaraECAnnexType.UK;
@@ -939,10 +939,10 @@ namespace Lorvara.BeamDataTemplates
             res.SlabData = GetDefaultSlabSettings(LorvaraCellBeamSingleBeamModelType.UBPFC,
                 LorvaraSlabType.Deck, res.DesignCode, res.ECAnnexType);
             // Stud data
-            res.StudData = GetDefaultStudDetails(LorvaraStudType.Welded, LorvaraCellBeamSingleBeamModelTemplate.FloorNonCompositeFENVAVIA,
+            res.StudData = GetDefaultStudDetails(LorvaraStudType.Welded, LorvaraCellBeamSingleBeamModelTemplate.FloorNonComposite,
                         LorvaraDesignCodeType.BritishStandards, LorvaraECAnnexType.UK);
             //Geometry Profile
-            res.ProfileData.Template = LorvaraCellBeamSingleBeamModelTemplate.FloorNonCompositeFENVAVIA;
+            res.ProfileData.Template = LorvaraCellBeamSingleBeamModelTemplate.FloorNonComposite;
             res.ProfileData.ProfileGeometryType = LorvaraCellBeamProfileGeometryType.WebOpenings;
             res.ProfileData.Diameter = 400;
             res.ProfileData.Spacing = 750;
@@ -987,7 +987,7 @@ namespace Lorvara.BeamDataTemplates
             // is Continuous, no concrete, deck or studs are set for it.
             LorvaraCellBeamModelResourceData res = new LorvaraCellBeamModelResourceData();
             // Globals.
-            res.Template = LorvaraCellBeamSingleBeamModelTemplate.StandardRafter;
+            res.Template = LorvaraCellBeamSingleBeamModelTemplate.RoofStandardRafter;
             res.BeamModelType = LorvaraCellBeamSingleBeamModelType.UBPFC;
             res.DesignCode = LorvaraDesignCodeType.BritishStandards;
             res.ECAnnexType = LorvaraECAnnexType.UK;
@@ -1019,7 +1019,7 @@ namespace Lorvara.BeamDataTemplates
             // type.
             res.SlabData.SlabType = LorvaraSlabType.Continuous;
             //Geometry Profile
-            res.ProfileData.Template = LorvaraCellBeamSingleBeamModelTemplate.StandardRafter;
+            res.ProfileData.Template = LorvaraCellBeamSingleBeamModelTemplate.RoofStandardRafter;
             res.ProfileData.ProfileGeometryType = LorvaraCellBeamProfileGeometryType.WebOpenings;
             res.ProfileData.Diameter = 625;
             res.ProfileData.Spacing = 835;
@@ -1081,7 +1081,7 @@ namespace Lorvara.BeamDataTemplates
             // 37000, and the first opening sits at a non-round distance of 706.6.
             LorvaraCellBeamModelResourceData res = new LorvaraCellBeamModelResourceData();
             // Globals.
-            res.Template = LorvaraCellBeamSingleBeamModelTemplate.CurvedRafter;
+            res.Template = LorvaraCellBeamSingleBeamModelTemplate.RoofCurvedBeam;
             res.BeamModelType = LorvaraCellBeamSingleBeamModelType.UBPFC;
             res.DesignCode = LorvaraDesignCodeType.BritishStandards;
             res.ECAnnexType = LorvaraECAnnexType.UK;
@@ -1113,7 +1113,7 @@ namespace Lorvara.BeamDataTemplates
             res.SlabData.SlabType = LorvaraSlabType.Continuous;
             //Geometry Profile
 
-            res.ProfileData.Template = LorvaraCellBeamSingleBeamModelTemplate.CurvedRafter;
+            res.ProfileData.Template = LorvaraCellBeamSingleBeamModelTemplate.RoofCurvedBeam;
             // Curved geometry reads Radius. The other templates do not set it.
             res.ProfileData.ProfileGeometryType = LorvaraCellBeamProfileGeometryType.WebOpenings_Curved;
             res.ProfileData.Diameter = 625;
@@ -1576,7 +1576,7 @@ namespace Lorvara.BeamDataTemplates
             // load and the category, it matches the British Standards FENVAVIA entry.
             LorvaraCellBeamModelResourceData res = new LorvaraCellBeamModelResourceData();
             // Globals.
-            res.Template = LorvaraCellBeamSingleBeamModelTemplate.FloorNonCompositeFENVAVIA;
+            res.Template = LorvaraCellBeamSingleBeamModelTemplate.FloorNonComposite;
             res.BeamModelType = LorvaraCellBeamSingleBeamModelType.FENVAVIA;
             res.DesignCode = LorvaraDesignCodeType.Eurocodes;
             res.ECAnnexType = annex;
@@ -1607,7 +1607,7 @@ namespace Lorvara.BeamDataTemplates
             // Stud data
             res.StudData = null;
             //Geometry Profile
-            res.ProfileData.Template = LorvaraCellBeamSingleBeamModelTemplate.FloorNonCompositeFENVAVIA;
+            res.ProfileData.Template = LorvaraCellBeamSingleBeamModelTemplate.FloorNonComposite;
             res.ProfileData.ProfileGeometryType = LorvaraCellBeamProfileGeometryType.WebOpenings;
             res.ProfileData.Diameter = 150;
             res.ProfileData.Spacing = 300;
@@ -1643,7 +1643,7 @@ namespace Lorvara.BeamDataTemplates
             // GetDefaultStudDetails, so only the zones and counts are set.
             LorvaraCellBeamModelResourceData res = new LorvaraCellBeamModelResourceData();
             // Globals.
-            res.Template = LorvaraCellBeamSingleBeamModelTemplate.FloorNonCompositeFENVAVIA;
+            res.Template = LorvaraCellBeamSingleBeamModelTemplate.FloorNonComposite;
             res.BeamModelType = LorvaraCellBeamSingleBeamModelType.UBPFC;
             res.DesignCode = LorvaraDesignCodeType.Eurocodes;
             res.ECAnnexType = annex;
@@ -1697,7 +1697,7 @@ namespace Lorvara.BeamDataTemplates
             res.StudData.NumberInTroughOrGroup[2] = 1;
 
             //Geometry Profile
-            res.ProfileData.Template = LorvaraCellBeamSingleBeamModelTemplate.FloorNonCompositeFENVAVIA;
+            res.ProfileData.Template = LorvaraCellBeamSingleBeamModelTemplate.FloorNonComposite;
             res.ProfileData.ProfileGeometryType = LorvaraCellBeamProfileGeometryType.WebOpenings;
             res.ProfileData.Diameter = 400;
             res.ProfileData.Spacing = 750;
@@ -1740,7 +1740,7 @@ namespace Lorvara.BeamDataTemplates
             // section, 29, with shallower tees than the British Standards rafter.
             LorvaraCellBeamModelResourceData res = new LorvaraCellBeamModelResourceData();
             // Globals.
-            res.Template = LorvaraCellBeamSingleBeamModelTemplate.StandardRafter;
+            res.Template = LorvaraCellBeamSingleBeamModelTemplate.RoofStandardRafter;
             res.BeamModelType = LorvaraCellBeamSingleBeamModelType.UBPFC;
             res.DesignCode = LorvaraDesignCodeType.Eurocodes;
             res.ECAnnexType = LorvaraECAnnexType.UK;
@@ -1773,7 +1773,7 @@ namespace Lorvara.BeamDataTemplates
             res.SlabData = new LorvaraCellBeamSlabResourceData();
             res.SlabData.SlabType = LorvaraSlabType.Continuous;
             //Geometry Profile
-            res.ProfileData.Template = LorvaraCellBeamSingleBeamModelTemplate.StandardRafter;
+            res.ProfileData.Template = LorvaraCellBeamSingleBeamModelTemplate.RoofStandardRafter;
             res.ProfileData.ProfileGeometryType = LorvaraCellBeamProfileGeometryType.WebOpenings;
             res.ProfileData.Diameter = 625;
             res.ProfileData.Spacing = 835;
@@ -1828,7 +1828,7 @@ namespace Lorvara.BeamDataTemplates
             // Eurocode curved rafter, reused by the Ireland and Netherland annexes.
             LorvaraCellBeamModelResourceData res = new LorvaraCellBeamModelResourceData();
             // Globals.
-            res.Template = LorvaraCellBeamSingleBeamModelTemplate.CurvedRafter;
+            res.Template = LorvaraCellBeamSingleBeamModelTemplate.RoofCurvedBeam;
             res.BeamModelType = LorvaraCellBeamSingleBeamModelType.UBPFC;
             res.DesignCode = LorvaraDesignCodeType.Eurocodes;
             res.ECAnnexType = LorvaraECAnnexType.UK;
@@ -1862,7 +1862,7 @@ namespace Lorvara.BeamDataTemplates
             res.SlabData.SlabType = LorvaraSlabType.Continuous;
             //Geometry Profile
 
-            res.ProfileData.Template = LorvaraCellBeamSingleBeamModelTemplate.CurvedRafter;
+            res.ProfileData.Template = LorvaraCellBeamSingleBeamModelTemplate.RoofCurvedBeam;
             res.ProfileData.ProfileGeometryType = LorvaraCellBeamProfileGeometryType.WebOpenings_Curved;
             res.ProfileData.Diameter = 625;
             res.ProfileData.Spacing = 835;

@@ -1246,7 +1246,7 @@ namespace Lorvara.CellbeamCbxFileHandler
         /// </summary>
         private static int GetCountry(LorvaraCountry con)
         {
-            if (con == LorvaraCountry.UnitedKingdom)
+            if (con == LorvaraCountry.UK)
             {
                 return 0;
             }

@@ -1243,7 +1243,7 @@ namespace Lorvara.CellbeamCbxFileHandler
       {
          // Stored country codes 0 to 4 are NL, NO, SE, FI and DK. Any other code aborts.
          if (con == 0)
-            return LorvaraCountry.NL;
+            return LorvaraCountry.Netherlands;
          else if (con == 1)
             return LorvaraCountry.NO;
          else if (con == 2)

@@ -217,7 +217,7 @@ namespace Lorvara.CellbeamModel.ModelData.Composite
         /// <summary>
         /// Starts as Unknown until a country is assigned.
         /// </summary>
-        private LorvaraCountry m_Country = LorvaraCountry.Unknown;
+        private LorvaraCountry m_Country = LorvaraCountry.Undefined;
         public LorvaraCountry Country
         {
             get

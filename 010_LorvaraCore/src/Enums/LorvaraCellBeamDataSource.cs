@@ -21,5 +21,6 @@ namespace Lorvara.Core.Enums
         TSD = 4,
         [LorvaraEnumStringValue("Scia Engineer")]
         SciaEngineer = 5
+        , Default = CELLBEAM, OASYS = CELLBEAM, DefinedByCellbeam = CELLBEAM, DefinedByWizard = CELLBEAM
     }
 }

@@ -11,5 +11,6 @@ namespace Lorvara.Core.Enums
         NoXLimit,
         SmallXLimit,
         BigXlimit
+        , BigXLimit = BigXlimit, BigL = BigXlimit, SmallL = SmallXLimit
     }
 }

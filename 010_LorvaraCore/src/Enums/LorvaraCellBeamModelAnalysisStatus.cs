@@ -15,5 +15,6 @@ namespace Lorvara.Core.Enums
         Passed,
         Failed,
         NotAnalysed
+        , NoAnalysis = NotAnalysed, Analysed = Passed, ANALYSIS_SUCCEED = Passed, WarningsExist = Passed, ANALYSIS_FAILED = Failed
     }
 }

@@ -13,5 +13,6 @@ namespace Lorvara.Core.Enums
         NonStandard = 0,
         [LorvaraEnumStringValue("Ribbon Cut")]
         RibbonCut = 1
+        , NONE = NonStandard, Manual = NonStandard, User = NonStandard, RIBBON_CUT = RibbonCut, Rib = RibbonCut, FromSection = RibbonCut, Standard = RibbonCut, SectionOfStandardDepth = RibbonCut, PARALLEL_TOPFLANGE = RibbonCut, Single = RibbonCut
     }
 }

@@ -9,5 +9,6 @@ namespace Lorvara.Core.Enums
     public enum LorvaraCellBeamReportingOptions
     {
         InputDataOnly = 0, SummaryOutput = 1, FullOutput = 2, BeamSummary = 3
+        , InputOnly = InputDataOnly, Moderate = SummaryOutput, Detailed = FullOutput
     }
 }

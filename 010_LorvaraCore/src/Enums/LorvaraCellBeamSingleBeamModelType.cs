@@ -6,5 +6,6 @@ namespace Lorvara.Core.Enums
     public enum LorvaraCellBeamSingleBeamModelType
     {
         Cellbeam, FENVAVIA, PlateBeam, Undefined
+        , UBPFC = Cellbeam, CELLBEAM = Cellbeam, Cell = Cellbeam, Compsite = Cellbeam, USFLOORBEAM = FENVAVIA, UltraSlimFloorBeam = FENVAVIA, Plate = PlateBeam, HaunchedPlateGirder = PlateBeam, Steel = 4
     }
 }

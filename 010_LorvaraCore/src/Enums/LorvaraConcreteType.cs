@@ -14,5 +14,6 @@ namespace Lorvara.Core.Enums
         [LorvaraEnumStringValue("Light Weight")]
         LightWeight = 1,
         Undefined = -1
+        , Normal = NormalWeight, Lightweight = LightWeight, Invalid = Undefined
     }
 }

@@ -54,7 +54,8 @@ namespace Lorvara.Core.Enums
         /// </summary>
         public static bool IsCorE(this LorvaraWebOpeningType type)
         {
-            return type == LorvaraWebOpeningType.Circular || type == LorvaraWebOpeningType.Elongated2 || type == LorvaraWebOpeningType.Elongated3;
+            return type == LorvaraWebOpeningType.Circular || type == LorvaraWebOpeningType.Elongated2 || type == LorvaraWebOpeningType.Elongated3
+                || type == LorvaraWebOpeningType.Elongated3CellToothed;
         }
     }
 }

@@ -10,5 +10,6 @@ namespace Lorvara.Core.Enums
     public enum LorvaraLimitState
     {
         Ultimate, Serviceability
+        , ULS = Ultimate, SLS = Serviceability, Servicibility = Serviceability, ULS_Flexural = Ultimate
     }
 }

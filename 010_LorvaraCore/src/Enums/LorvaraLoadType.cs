@@ -6,5 +6,6 @@ namespace Lorvara.Core.Enums
     public enum LorvaraLoadType
     {
         Force, Moment, Torque, UnDefined = -1
+        , LT_Force = Force, LtMoment = Moment, EnumConcentratedMoment = Moment, LtTorsion = Torque, EnumNone = UnDefined
     }
 }

@@ -10,5 +10,6 @@ namespace Lorvara.Core.Enums
 
     {
         Bar, Mesh
+        , Bars = Bar, PCUBars = Bar, PCUMeshandBar = Mesh
     }
 }

@@ -16,5 +16,7 @@ namespace Lorvara.Core.Enums
         HVB = 2, 
         [LorvaraEnumStringValue("Pre-Welded")]
         PreWelded = 3
+        , Hilti = HVB, Welded = Nelson, Standard = Nelson, CustomWelded = PreWelded, Unknown = Unkwon, Invalid = Unkwon
+        , HRC = 4, Timber = 5
     }
 }

@@ -277,7 +277,7 @@ namespace Lorvara.CellbeamXMLSerialization
         public string MeshType;
         public int DeckPublicId;
         public int DeckCountryId;
-        public LorvaraCountry DeckCountry = LorvaraCountry.Invalid;
+        public LorvaraCountry DeckCountry = LorvaraCountry.Undefined;
         public bool ProppedDeck;
         public bool StandardDeck;
         public double DeckSheetThickness;
