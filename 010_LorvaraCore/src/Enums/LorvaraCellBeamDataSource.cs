@@ -22,5 +22,6 @@ namespace Lorvara.Core.Enums
         [LorvaraEnumStringValue("Scia Engineer")]
         SciaEngineer = 5
         , Default = CELLBEAM, OASYS = CELLBEAM, DefinedByCellbeam = CELLBEAM, DefinedByWizard = CELLBEAM
+        , CellbeamXadded = 6, Diaphragm = 7, AddedArticulated = 8, EN1993 = 9, NDS = 10
     }
 }

@@ -17,5 +17,6 @@ namespace Lorvara.Core.Enums
         /// FENVAVIA all beams are FENVAVIA.
         /// </summary>
         FENVAVIA, Mixed
+        , ContinuousBeam = Cellbeam
     }
 }

@@ -13,5 +13,6 @@ namespace Lorvara.Core.Enums
         /// set.
         /// </summary>
         GLOBALX, GLOBALY, GLOBALZ, LOCALX, LOCALY, LOCALZ, UnKnown
+        , XYZ = 7
     }
 }

@@ -7,5 +7,6 @@ namespace Lorvara.Core.Enums
     {
         Force, Moment, Torque, UnDefined = -1
         , LT_Force = Force, LtMoment = Moment, EnumConcentratedMoment = Moment, LtTorsion = Torque, EnumNone = UnDefined
+        , Point = 3, Uniform = 4
     }
 }

@@ -16,7 +16,8 @@ namespace Lorvara.Core.Enums
         HVB = 2, 
         [LorvaraEnumStringValue("Pre-Welded")]
         PreWelded = 3
-        , Hilti = HVB, Welded = Nelson, Standard = Nelson, CustomWelded = PreWelded, Unknown = Unkwon, Invalid = Unkwon
+        , Hilti = HVB, Welded = Nelson, Standard = PreWelded, CustomWelded = PreWelded, Unknown = Unkwon, Invalid = Unkwon
         , HRC = 4, Timber = 5
+        , Halfen = 6
     }
 }
