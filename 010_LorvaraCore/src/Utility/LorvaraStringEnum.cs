@@ -10,17 +10,21 @@ namespace Lorvara.Core.Utility
     {
         /// <summary>
         /// The member's text; a member without the attribute gives its name. Of several names for
-        /// one value, the first that carries the attribute gives the text.
+        /// one value, the first that carries the attribute gives the text, else the first declared.
         /// </summary>
         public static string GetStringValue(this Enum value)
         {
+            string name = null;
             foreach (FieldInfo field in value.GetType().GetFields(BindingFlags.Public | BindingFlags.Static))
             {
+                if (!Equals(field.GetValue(null), value))
+                    continue;
                 var attribute = field.GetCustomAttribute<LorvaraEnumStringValueAttribute>();
-                if (attribute != null && Equals(field.GetValue(null), value))
+                if (attribute != null)
                     return attribute.Value;
+                name = name ?? field.Name;
             }
-            return value.ToString();
+            return name ?? value.ToString();
         }
 
         /// <summary>
