@@ -1,8 +1,7 @@
 using System.Globalization;
 using System.Linq;
-using Lorvara.Core.Enums;
 
-namespace Lorvara.Core.Utility
+namespace Lorvara.Core.Enums
 {
     /// <summary>
     /// Reinforcement meshes, each held as "name|area" with the area in mm²/m: the square A meshes
