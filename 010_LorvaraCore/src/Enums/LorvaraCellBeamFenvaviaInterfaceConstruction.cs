@@ -12,5 +12,6 @@ namespace Lorvara.Core.Enums
         SmallXLimit,
         BigXlimit
         , BigXLimit = BigXlimit, BigL = BigXlimit, SmallL = SmallXLimit
+        , LightInfill = NoXLimit
     }
 }

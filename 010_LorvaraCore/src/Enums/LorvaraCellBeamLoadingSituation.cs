@@ -31,5 +31,6 @@ namespace Lorvara.Core.Enums
         BalancedMaxLoading, 
         Cellbeam_MinShearDegree,
         Undefined,
+        Serviceability = Ser_NORMAL, Factored = BalancedMaxLoading,
     }
 }

@@ -12,5 +12,6 @@ namespace Lorvara.Core.Enums
         Bottom, 
         Full
         , Both = Full, WholeBeam = Full
+        , WeakAxis = Full
     }
 }

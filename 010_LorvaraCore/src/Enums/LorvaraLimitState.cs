@@ -11,5 +11,6 @@ namespace Lorvara.Core.Enums
     {
         Ultimate, Serviceability
         , ULS = Ultimate, SLS = Serviceability, Servicibility = Serviceability, ULS_Flexural = Ultimate
+        , SrAbove = Ultimate
     }
 }

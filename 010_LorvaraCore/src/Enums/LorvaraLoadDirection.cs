@@ -14,5 +14,6 @@ namespace Lorvara.Core.Enums
         /// </summary>
         GLOBALX, GLOBALY, GLOBALZ, LOCALX, LOCALY, LOCALZ, UnKnown
         , XYZ = 7
+        , LD_VERT = GLOBALZ, LD_HORZ = GLOBALY, LD_Torsion = LOCALX
     }
 }

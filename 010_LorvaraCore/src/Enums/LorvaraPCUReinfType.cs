@@ -12,5 +12,6 @@ namespace Lorvara.Core.Enums
         Bar, Mesh
         , Bars = Bar, PCUBars = Bar, PCUMeshandBar = Mesh
         , Punched = Bar
+        , crControlled = Bar
     }
 }
