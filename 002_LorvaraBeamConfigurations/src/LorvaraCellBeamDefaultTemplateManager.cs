@@ -254,7 +254,7 @@ namespace Lorvara.BeamConfigurations
                 foreach (LorvaraCellBeamSingleBeamModelTemplate template in Enum.GetValues(typeof(LorvaraCellBeamSingleBeamModelTemplate)))
                 {
                     // The user defined model can ignore this check.
-                    if (template == LorvaraCellBeamSingleBeamModelTemplate.UserDefined)
+                    if (template == LorvaraCellBeamSingleBeamModelTemplate.Empty)
                         continue;
 
                     var found = false;
@@ -266,7 +266,7 @@ namespace Lorvara.BeamConfigurations
                         if (tm.ModelBeamType == LorvaraCellBeamSingleBeamModelType.BritishSteel && tm.Template == template)
                             found = true;
 
-                        if (tm.ModelBeamType == LorvaraCellBeamSingleBeamModelType.FENVAVIA && tm.Template == LorvaraCellBeamSingleBeamModelTemplate.UniformlyLoadedBeam)
+                        if (tm.ModelBeamType == LorvaraCellBeamSingleBeamModelType.FENVAVIA && tm.Template == LorvaraCellBeamSingleBeamModelTemplate.FloorNonComposite)
                             found = true;
                     }
 

@@ -19,19 +19,19 @@ namespace Lorvara.BeamConfigurations
         {
             LorvaraCellBeamSingleSegmentGeometryProfileController profile;
 
-            if (modelTemplate == LorvaraCellBeamSingleBeamModelTemplate.FlatSoffit || modelTemplate == LorvaraCellBeamSingleBeamModelTemplate.Os || modelTemplate == LorvaraCellBeamSingleBeamModelTemplate.TwsCompact || modelTemplate == LorvaraCellBeamSingleBeamModelTemplate.Fireline)
+            if (modelTemplate == LorvaraCellBeamSingleBeamModelTemplate.FloorComposite || modelTemplate == LorvaraCellBeamSingleBeamModelTemplate.FloorNonComposite || modelTemplate == LorvaraCellBeamSingleBeamModelTemplate.RoofStandardRafter || modelTemplate == LorvaraCellBeamSingleBeamModelTemplate.CantileverStandard)
             {
                 profile = new LorvaraCellBeamSinglePrismaticGeometryProfileController();
             }
-            else if (modelTemplate == LorvaraCellBeamSingleBeamModelTemplate.Sh || modelTemplate == LorvaraCellBeamSingleBeamModelTemplate.Bic)
+            else if (modelTemplate == LorvaraCellBeamSingleBeamModelTemplate.CantileverTapered || modelTemplate == LorvaraCellBeamSingleBeamModelTemplate.RoofMonoPitch)
             {
                 profile = new LorvaraCellBeamSingleTaperedGeometryProfileController();
             }
-            else if (modelTemplate == LorvaraCellBeamSingleBeamModelTemplate.Tub)
+            else if (modelTemplate == LorvaraCellBeamSingleBeamModelTemplate.RoofDoubleTaper)
             {
                 profile = new LorvaraCellBeamDoubleTaperedGeometryProfileController();
             }
-            else if (modelTemplate == LorvaraCellBeamSingleBeamModelTemplate.Curved)
+            else if (modelTemplate == LorvaraCellBeamSingleBeamModelTemplate.RoofCurvedBeam)
             {
                 profile = new LorvaraCellBeamCurvedGeometryProfileController();
             }

@@ -27,7 +27,7 @@ namespace Lorvara.BeamConfigurations
             foreach (LorvaraCellBeamSingleBeamModelTemplate template in
               System.Enum.GetValues(typeof(LorvaraCellBeamSingleBeamModelTemplate)))
             {
-                if (template != LorvaraCellBeamSingleBeamModelTemplate.GenericUserDefined)
+                if (template != LorvaraCellBeamSingleBeamModelTemplate.Empty)
                 {
                     LorvaraSingleBeamModel beamModel = this.CreateNew(
                         template, LorvaraCellBeamSingleBeamModelType.General, code, annex);
@@ -48,7 +48,7 @@ namespace Lorvara.BeamConfigurations
             project.DesignCode = code;
             project.ECAnnexType = annex;
             LorvaraSingleBeamModel beamModel = this.CreateNew(
-                LorvaraCellBeamSingleBeamModelTemplate.FENVAVIAComposite, LorvaraCellBeamSingleBeamModelType.OptimizedBeam, code, annex);
+                LorvaraCellBeamSingleBeamModelTemplate.FloorNonComposite, LorvaraCellBeamSingleBeamModelType.OptimizedBeam, code, annex);
             project.AddNewModel(null, beamModel);
             return project;
         }
