@@ -95,7 +95,7 @@ namespace Lorvara.BeamConfigurations
             }
             // Any combination not matched above, including plate girder with other geometries,
             // falls to UserDefined.
-            return LorvaraCellBeamSingleBeamModelTemplate.UserDefined;
+            return LorvaraCellBeamSingleBeamModelTemplate.Empty;
         }
 
         /// <summary>
