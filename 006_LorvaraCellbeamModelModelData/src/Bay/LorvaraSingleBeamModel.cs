@@ -1085,6 +1085,7 @@ namespace Lorvara.CellbeamModel.ModelData.Bay
         public void SetCellElement(LorvaraBeamElement element)
         {
             m_Model.ModelElementBase[0] = element;
+            ConnectToChildChangeEvents();
 
             // Negated test: true for Compsite and any other type except Steel.
             element.GeometryProfile.UniformSpacing = ! (m_Model.ModelBeamType == LorvaraCellBeamSingleBeamModelType.Steel);
