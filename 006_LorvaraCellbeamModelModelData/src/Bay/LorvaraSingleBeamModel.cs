@@ -8,7 +8,6 @@ using Lorvara.CellbeamModel.Log;
 using System.Xml;
 using Lorvara.Core.Utility;
 using System.IO;
-using Lorvara.Core.NumberUtils;
 using Lorvara.CellbeamModel.ModelData.Load;
 using Lorvara.Engineering.Eurocode;
 using Lorvara.Core.Validation;
@@ -17,8 +16,6 @@ using Lorvara.CellbeamModel.ModelData;
 using Lorvara.Core.Model;
 using Lorvara.CommonData.Output;
 
-using Lorvara.CellbeamModel.Common.ModelData;
-using Lorvara.Core.Extension;
 using Lorvara.CellbeamModel.ModelData.Composite;
 using Lorvara.Core;
 
@@ -1088,6 +1085,7 @@ namespace Lorvara.CellbeamModel.ModelData.Bay
         public void SetCellElement(LorvaraBeamElement element)
         {
             m_Model.ModelElementBase[0] = element;
+            ConnectToChildChangeEvents();
 
             // Negated test: true for Compsite and any other type except Steel.
             element.GeometryProfile.UniformSpacing = ! (m_Model.ModelBeamType == LorvaraCellBeamSingleBeamModelType.Steel);

@@ -1,10 +1,8 @@
 using System.Security.Permissions;
-using Lorvara.Engineering.CommonData.Interface.Object;
 using Lorvara.Core;
 using Lorvara.Core.Base;
 using Lorvara.Core.Enums;
 using Lorvara.Core.Utility;
-using Lorvara.Core.Serializer;
 
 namespace Lorvara.CellbeamModel.ModelData.Composite
 {

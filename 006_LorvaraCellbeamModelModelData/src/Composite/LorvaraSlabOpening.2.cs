@@ -3,7 +3,6 @@ namespace Lorvara.CellbeamModel.ModelData.Composite
     using System.Security.Permissions;
     using Lorvara.Core;
     using Lorvara.Core.Base;
-    using Lorvara.Core.Serializer;
     using Lorvara.Core.Utility;
     using Lorvara.Core.Enums;
     using System.Xml.Serialization;
@@ -13,7 +12,7 @@ namespace Lorvara.CellbeamModel.ModelData.Composite
     /// Class to define an opening in a generalslab class for analytical purpose
     /// </summary>
     [LorvaraObjectVersion("1.0", "")]
-    public class LorvaraSlabOpening : LorvaraObjectBase
+    public partial class LorvaraSlabOpening : LorvaraObjectBase
     {
         #region Declarations
         private double m_Length;

@@ -40,5 +40,7 @@ namespace Lorvara.Core.Enums
         DesignLoadOnBeamWindLoad = 114, DesignLoadScaffoldingOnBeamNoOccupancyLoad = 115, DesignLoadUnloadedDeckLiveLoad = 116,
         FullLoad = 117, LoadIncrease = 118, Overview_VMinLoad = 119,
         PartialLoad = 120, ReducedOverview_VMinLoad = 121, ScaffoldingLoad = 122,
+        Factored = 100,
+        Serviceability = 101,
     }
 }

@@ -16,5 +16,10 @@ namespace Lorvara.Core.Enums
         Failed,
         NotAnalysed
         , NoAnalysis = NotAnalysed, Analysed = Passed, ANALYSIS_SUCCEED = Passed, WarningsExist = Passed, ANALYSIS_FAILED = Failed
+        , ANALYSIS_SUCCEED = Passed
+        , ANALYSIS_FAILED = Failed
+        , Analysed = Passed
+        , NoAnalysis = NotAnalysed
+        , WarningsExist = 3
     }
 }

@@ -13,5 +13,6 @@ namespace Lorvara.Core.Enums
         NotApplicable, 
         Unknown
         , Success = Available, Passed = Available, Undefined = Unknown
+        , Passed = Available
     }
 }

@@ -15,5 +15,10 @@ namespace Lorvara.Core.Enums
         RibbonCut = 1
         , NONE = NonStandard, Manual = NonStandard, User = NonStandard, RIBBON_CUT = RibbonCut, Rib = RibbonCut, FromSection = RibbonCut, Standard = RibbonCut, SectionOfStandardDepth = RibbonCut, PARALLEL_TOPFLANGE = RibbonCut, Single = RibbonCut
         , PARALLEL_TOPFLANGE = RibbonCut, Single = 4
+        , NONE = NonStandard
+        , RIBBON_CUT = RibbonCut
+        , Standard = 2
+        , User = 3
+        , PARALLEL_TOPFLANGE = RibbonCut, Single = 2
     }
 }

@@ -13,5 +13,6 @@ namespace Lorvara.Core.Enums
         Full
         , Both = Full, WholeBeam = Full
         , WeakAxis = Full
+        , Both = Full
     }
 }

@@ -15,5 +15,7 @@ namespace Lorvara.Core.Enums
         PlugCompo = 1,
         Stud = 2
         , Composite = Stud, PlugComposite = PlugCompo
+        , Composite = Stud
+        , PlugComposite = PlugCompo
     }
 }

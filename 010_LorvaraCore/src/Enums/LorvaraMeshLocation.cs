@@ -10,5 +10,7 @@ namespace Lorvara.Core.Enums
     {
         AboveStudHead, BelowStudHead
         , ABOVE_RIB = AboveStudHead, BELOW_RIB = BelowStudHead
+        , ABOVE_RIB = AboveStudHead
+        , BELOW_RIB = BelowStudHead
     }
 }

@@ -13,6 +13,8 @@ namespace Lorvara.Core.Enums
         , Bars = Bar, PCUBars = Bar, PCUMeshandBar = Mesh
         , Punched = Bar
         , crControlled = Bar
+        , PCUBars = Bar
+        , PCUMeshandBar = Mesh
         , Punched = Bar
     }
 }
