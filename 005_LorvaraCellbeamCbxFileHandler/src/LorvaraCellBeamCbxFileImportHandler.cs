@@ -1245,7 +1245,7 @@ namespace Lorvara.CellbeamCbxFileHandler
          // Stored country codes 0 to 4 are those the export writes: UK, United States, Brazil,
          // India and Czech. Any other code aborts.
          if (con == 0)
-            return LorvaraCountry.UnitedKingdom;
+            return LorvaraCountry.UK;
          else if (con == 1)
             return LorvaraCountry.UnitedStates;
          else if (con == 2)

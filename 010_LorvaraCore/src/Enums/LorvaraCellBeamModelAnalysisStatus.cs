@@ -15,10 +15,7 @@ namespace Lorvara.Core.Enums
         Passed,
         Failed,
         NotAnalysed
-        , ANALYSIS_SUCCEED = Passed
+        , NoAnalysis = NotAnalysed, Analysed = Passed, ANALYSIS_SUCCEED = Passed, WarningsExist = 3
         , ANALYSIS_FAILED = Failed
-        , Analysed = Passed
-        , NoAnalysis = NotAnalysed
-        , WarningsExist = 3
     }
 }

@@ -13,10 +13,8 @@ namespace Lorvara.Core.Enums
         NonStandard = 0,
         [LorvaraEnumStringValue("Ribbon Cut")]
         RibbonCut = 1
+        , NONE = NonStandard, Manual = NonStandard, User = 3, RIBBON_CUT = RibbonCut
+        , Rib = RibbonCut, FromSection = RibbonCut, Standard = 2, SectionOfStandardDepth = RibbonCut
         , PARALLEL_TOPFLANGE = RibbonCut, Single = 4
-        , NONE = NonStandard
-        , RIBBON_CUT = RibbonCut
-        , Standard = 2
-        , User = 3
     }
 }

@@ -9,7 +9,7 @@ namespace Lorvara.Core.Enums
     }
 
     /// <summary>
-    /// Questions the callers ask of section and opening types.
+    /// Questions the callers ask of section, model and opening types.
     /// </summary>
     public static class LorvaraEnumExtensions
     {
@@ -50,11 +50,20 @@ namespace Lorvara.Core.Enums
         }
 
         /// <summary>
+        /// A cellular or a plate beam.
+        /// </summary>
+        public static bool IsCellOrPlate(this LorvaraCellBeamSingleBeamModelType type)
+        {
+            return type == LorvaraCellBeamSingleBeamModelType.Cellbeam || type == LorvaraCellBeamSingleBeamModelType.PlateBeam;
+        }
+
+        /// <summary>
         /// A circular or an elongated opening, whose edges are rounded.
         /// </summary>
         public static bool IsCorE(this LorvaraWebOpeningType type)
         {
-            return type == LorvaraWebOpeningType.Circular || type == LorvaraWebOpeningType.Elongated2 || type == LorvaraWebOpeningType.Elongated3;
+            return type == LorvaraWebOpeningType.Circular || type == LorvaraWebOpeningType.Elongated2 || type == LorvaraWebOpeningType.Elongated3
+                || type == LorvaraWebOpeningType.Elongated3CellToothed;
         }
     }
 }

@@ -6,9 +6,8 @@ namespace Lorvara.Core.Enums
     public enum LorvaraLoadType
     {
         Force, Moment, Torque, UnDefined = -1
-        , Point = Force
-        , Uniform = Force
-        , CharacteristicValue = Force, DesignValue = Moment, DirectLoad = Force
-        , External = Force
+        , LT_Force = Force, LtMoment = Moment, EnumConcentratedMoment = Moment, LtTorsion = Torque
+        , EnumNone = UnDefined, Point = Force, Uniform = Force, Direct = 5
+        , DirectLoad = Direct, External = Direct, CharacteristicValue = 6, DesignValue = 7
     }
 }

@@ -10,9 +10,7 @@ namespace Lorvara.Core.Enums
 
     {
         Bar, Mesh
-        , PCUBars = Bar
-        , PCUMeshandBar = Mesh
-        , Punched = Bar
+        , Bars = Bar, PCUBars = Bar, PCUMeshandBar = Mesh, Punched = Bar
         , crControlled = Bar
     }
 }

@@ -16,10 +16,8 @@ namespace Lorvara.Core.Enums
         HVB = 2, 
         [LorvaraEnumStringValue("Pre-Welded")]
         PreWelded = 3
-        , Unknown = Unkwon
-        , Hilti = HVB
-        , CustomWelded = PreWelded
+        , Hilti = HVB, Welded = Nelson, Standard = Nelson, CustomWelded = PreWelded
+        , Unknown = Unkwon, Invalid = Unkwon, HRC = PreWelded, Timber = 4
         , Halfen = 5
-        , Standard = Nelson, Welded = Nelson, HRC = PreWelded, Timber = 4
     }
 }
