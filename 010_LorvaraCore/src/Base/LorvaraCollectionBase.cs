@@ -22,7 +22,17 @@ namespace Lorvara.Core.Base
     private readonly LorvaraObjectBase m_Identity = new LorvaraObjectBase();
     private List<ILorvaraObjectBase> m_ConnectedItems = new List<ILorvaraObjectBase>();
 
-    public event LorvaraCommDelegates.LorvaraChangeEventHandler Changed;
+    private LorvaraCommDelegates.LorvaraChangeEventHandler m_Changed;
+
+    /// <summary>
+    /// Subscribing also connects to the items now held, however they were put in (a reader may
+    /// fill the list through IList).
+    /// </summary>
+    public event LorvaraCommDelegates.LorvaraChangeEventHandler Changed
+    {
+      add { m_Changed += value; ConnectToItems(); }
+      remove { m_Changed -= value; }
+    }
 
     public LorvaraGUID GUID => m_Identity.GUID;
     public string SerializableGUID { get => m_Identity.SerializableGUID; set => m_Identity.SerializableGUID = value; }
@@ -93,7 +103,7 @@ namespace Lorvara.Core.Base
     private void OnItemChanged(object sender, LorvaraChangeEventArgs e)
     {
       LastModified = DateTime.Now;
-      Changed?.Invoke(sender, e);
+      m_Changed?.Invoke(sender, e);
     }
   }
 }
