@@ -131,7 +131,7 @@ namespace Lorvara.CellbeamXMLSerialization
 					}
 				}
 
-				if (this.m_Model.SlabDetails.SlabType == LorvaraSlabType.LORVARA_BESPOKE_SLAB)
+				if (this.m_Model.SlabDetails.SlabType == LorvaraSlabType.NoSlab)
 				{
 					// Bespoke slabs export no slab object, so the concrete property block below is
 					// skipped for them.
@@ -141,7 +141,7 @@ namespace Lorvara.CellbeamXMLSerialization
 				// The concrete properties are copied only when a slab object exists and the slab
 				// is not bespoke. This assumes the slab details derive from
 				// LorvaraConcreteSlabBase.
-				if (xmlModel.Slab != null && this.m_Model.SlabDetails.SlabType != LorvaraSlabType.LORVARA_BESPOKE_SLAB)
+				if (xmlModel.Slab != null && this.m_Model.SlabDetails.SlabType != LorvaraSlabType.NoSlab)
 				{
 					var slab = (LorvaraConcreteSlabBase)this.m_Model.SlabDetails;
 					xmlModel.Slab.ConcreteGrade = slab.ConcreteGrade;
@@ -253,7 +253,7 @@ namespace Lorvara.CellbeamXMLSerialization
 			// A non-composite beam or a bespoke slab exports no stud arrangement, so the Studs
 			// object keeps its default values.
 			if (this.m_Model.ConstructionType == LorvaraCellBeamConstructionType.NON_COMPOSITE ||
-				this.m_Model.SlabDetails.SlabType == LorvaraSlabType.LORVARA_BESPOKE_SLAB)
+				this.m_Model.SlabDetails.SlabType == LorvaraSlabType.NoSlab)
 			{
 				//no studs if non-composite or bespoke slab
 				return;
