@@ -1,15 +1,11 @@
 namespace Lorvara.CellbeamModel.ModelData.Composite
 {
     using System.Security.Permissions;
-    using Lorvara.Core.Attributes;
     using Lorvara.Core;
     using Lorvara.Core.Base;
     using Lorvara.Core.Model;
     using Lorvara.Core.Utility;
-    using Lorvara.Core.Serializer;
     using Lorvara.Core.Enums;
-    using Lorvara.Engineering.CommonData.Interface.Utility;
-    using Lorvara.Engineering.CommonData.Interface.ProductData;
 
 
     /// <summary>

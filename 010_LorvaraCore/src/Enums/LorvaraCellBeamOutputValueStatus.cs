@@ -12,5 +12,7 @@ namespace Lorvara.Core.Enums
         NotAvailable, 
         NotApplicable, 
         Unknown
+        , Success = Available, Passed = Available, Undefined = Unknown
+        , Passed = Available
     }
 }

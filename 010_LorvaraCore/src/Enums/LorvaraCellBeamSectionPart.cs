@@ -11,5 +11,8 @@ namespace Lorvara.Core.Enums
         Top, 
         Bottom, 
         Full
+        , Both = Full, WholeBeam = Full
+        , WeakAxis = Full
+        , Both = Full
     }
 }

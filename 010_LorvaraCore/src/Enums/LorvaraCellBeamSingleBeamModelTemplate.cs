@@ -17,5 +17,7 @@ namespace Lorvara.Core.Enums
         RoofDoubleTaper,
         CantileverStandard, 
         CantileverTapered
+        , SteelI = Empty
+        , StandardRafter = RoofStandardRafter, CurvedRafter = RoofCurvedBeam, FloorNonCompositeFENVAVIA = FloorNonComposite
     }
 }

@@ -15,5 +15,8 @@ namespace Lorvara.Core.Enums
         Ireland = 1, 
         [LorvaraEnumStringValue("Netherlands")]
         Netherlands = 2
+        , Netherland = Netherlands, UnitedKingdom = UK, Annex_Advance = 3
+        , Annex_Advance = 3
+        , Netherland = Netherlands
     }
 }

@@ -9,5 +9,8 @@ namespace Lorvara.Core.Enums
     public enum LorvaraMeshLocation
     {
         AboveStudHead, BelowStudHead
+        , ABOVE_RIB = AboveStudHead, BELOW_RIB = BelowStudHead
+        , ABOVE_RIB = AboveStudHead
+        , BELOW_RIB = BelowStudHead
     }
 }

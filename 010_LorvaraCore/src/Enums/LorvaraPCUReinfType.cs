@@ -10,5 +10,11 @@ namespace Lorvara.Core.Enums
 
     {
         Bar, Mesh
+        , Bars = Bar, PCUBars = Bar, PCUMeshandBar = Mesh
+        , Punched = Bar
+        , crControlled = Bar
+        , PCUBars = Bar
+        , PCUMeshandBar = Mesh
+        , Punched = Bar
     }
 }
