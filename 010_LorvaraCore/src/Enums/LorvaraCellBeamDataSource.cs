@@ -22,10 +22,7 @@ namespace Lorvara.Core.Enums
         [LorvaraEnumStringValue("Scia Engineer")]
         SciaEngineer = 5
         , Default = CELLBEAM, OASYS = CELLBEAM, DefinedByCellbeam = CELLBEAM, DefinedByWizard = CELLBEAM
-        , CellbeamXadded = 6, Diaphragm = 7, AddedArticulated = 8, EN1993 = 9, NDS = 10
-        , OASYS = 6
-        , CellbeamXadded = 7
-        , Diaphragm = 8
-        , AddedArticulated = 9
+        , CellbeamXadded = 6, Diaphragm = 7, AddedArticulated = 8, EN1993 = 9
+        , NDS = 10
     }
 }

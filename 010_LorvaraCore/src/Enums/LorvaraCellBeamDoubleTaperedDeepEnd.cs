@@ -10,9 +10,7 @@ namespace Lorvara.Core.Enums
     {
         Support,
         MidSpan
-        , LEFT = Support, Left = Support, CST_LEFT = Support, RIGHT = MidSpan, Right = MidSpan
-        , LEFT = 2
-        , RIGHT = 3
-        , Left = Support, CST_LEFT = Support
+        , LEFT = Support, Left = Support, CST_LEFT = Support, RIGHT = MidSpan
+        , Right = MidSpan
     }
 }

@@ -11,7 +11,6 @@ namespace Lorvara.Core.Enums
         NoXLimit,
         SmallXLimit,
         BigXlimit
-        , BigXLimit = BigXlimit, BigL = BigXlimit, SmallL = SmallXLimit
-        , LightInfill = NoXLimit
+        , BigXLimit = BigXlimit, BigL = BigXlimit, SmallL = SmallXLimit, LightInfill = NoXLimit
     }
 }

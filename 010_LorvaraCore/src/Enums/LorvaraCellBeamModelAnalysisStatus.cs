@@ -15,11 +15,7 @@ namespace Lorvara.Core.Enums
         Passed,
         Failed,
         NotAnalysed
-        , NoAnalysis = NotAnalysed, Analysed = Passed, ANALYSIS_SUCCEED = Passed, WarningsExist = Passed, ANALYSIS_FAILED = Failed
-        , ANALYSIS_SUCCEED = Passed
+        , NoAnalysis = NotAnalysed, Analysed = Passed, ANALYSIS_SUCCEED = Passed, WarningsExist = 3
         , ANALYSIS_FAILED = Failed
-        , Analysed = Passed
-        , NoAnalysis = NotAnalysed
-        , WarningsExist = 3
     }
 }

@@ -18,7 +18,5 @@ namespace Lorvara.Core.Enums
         [LorvaraEnumStringValue("Replaced [Modified Externally]")]
         ModifiedExternally = 3
         , Normal = CreatedInternally, Converted = ModifiedInternally
-        , Normal = CreatedInternally
-        , Converted = ModifiedInternally
     }
 }

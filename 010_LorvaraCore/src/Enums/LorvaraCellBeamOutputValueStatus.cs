@@ -13,6 +13,5 @@ namespace Lorvara.Core.Enums
         NotApplicable, 
         Unknown
         , Success = Available, Passed = Available, Undefined = Unknown
-        , Passed = Available
     }
 }

@@ -10,8 +10,5 @@ namespace Lorvara.Core.Enums
     {
         InputDataOnly = 0, SummaryOutput = 1, FullOutput = 2, BeamSummary = 3
         , InputOnly = InputDataOnly, Moderate = SummaryOutput, Detailed = FullOutput
-        , Detailed = FullOutput
-        , Moderate = SummaryOutput
-        , InputOnly = InputDataOnly
     }
 }

@@ -17,7 +17,6 @@ namespace Lorvara.Core.Enums
         RoofDoubleTaper,
         CantileverStandard, 
         CantileverTapered
-        , SteelI = Empty
-        , StandardRafter = RoofStandardRafter, CurvedRafter = RoofCurvedBeam, FloorNonCompositeFENVAVIA = FloorNonComposite
+        , SteelI = Empty, StandardRafter = RoofStandardRafter, CurvedRafter = RoofCurvedBeam, FloorNonCompositeFENVAVIA = FloorNonComposite
     }
 }

@@ -15,7 +15,5 @@ namespace Lorvara.Core.Enums
         PlugCompo = 1,
         Stud = 2
         , Composite = Stud, PlugComposite = PlugCompo
-        , Composite = Stud
-        , PlugComposite = PlugCompo
     }
 }

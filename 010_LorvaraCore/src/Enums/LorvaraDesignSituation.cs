@@ -6,6 +6,8 @@ namespace Lorvara.Core.Enums
     public enum LorvaraDesignSituation
     {
         Construction, Normal, Fire
-        , Persistent = Normal, Persistant = Normal, Permanent = Normal, Base = Normal, DS_Accidental = Fire, AccidentalLoading = Fire, ACD = Fire, Transient = Construction, Constuction = Construction
+        , Persistent = Normal, Persistant = Normal, Permanent = Normal, Base = Normal
+        , DS_Accidental = Fire, AccidentalLoading = Fire, ACD = Fire, Transient = Construction
+        , Constuction = Construction
     }
 }

@@ -10,7 +10,5 @@ namespace Lorvara.Core.Enums
     {
         AboveStudHead, BelowStudHead
         , ABOVE_RIB = AboveStudHead, BELOW_RIB = BelowStudHead
-        , ABOVE_RIB = AboveStudHead
-        , BELOW_RIB = BelowStudHead
     }
 }

@@ -10,11 +10,7 @@ namespace Lorvara.Core.Enums
 
     {
         Bar, Mesh
-        , Bars = Bar, PCUBars = Bar, PCUMeshandBar = Mesh
-        , Punched = Bar
+        , Bars = Bar, PCUBars = Bar, PCUMeshandBar = Mesh, Punched = Bar
         , crControlled = Bar
-        , PCUBars = Bar
-        , PCUMeshandBar = Mesh
-        , Punched = Bar
     }
 }
