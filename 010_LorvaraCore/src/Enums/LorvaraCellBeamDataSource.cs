@@ -25,5 +25,7 @@ namespace Lorvara.Core.Enums
         , CellbeamXadded = 7
         , Diaphragm = 8
         , AddedArticulated = 9
+        , Default = CELLBEAM, OASYS = CELLBEAM, DefinedByCellbeam = CELLBEAM, DefinedByWizard = CELLBEAM
+        , CellbeamXadded = 6, Diaphragm = 7, AddedArticulated = 8, EN1993 = 9, NDS = 10
     }
 }

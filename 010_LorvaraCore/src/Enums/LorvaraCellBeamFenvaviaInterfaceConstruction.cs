@@ -11,5 +11,7 @@ namespace Lorvara.Core.Enums
         NoXLimit,
         SmallXLimit,
         BigXlimit
+        , BigXLimit = BigXlimit, BigL = BigXlimit, SmallL = SmallXLimit
+        , LightInfill = NoXLimit
     }
 }

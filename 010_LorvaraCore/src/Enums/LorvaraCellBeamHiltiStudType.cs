@@ -26,5 +26,6 @@ namespace Lorvara.Core.Enums
         HDG = 103,
         HDM = 104,
         HDLSnoopy = 105,
+        HVB = HVB50, HVM = HVB80, HVL = HVB95, HDG = HVB110, HDM = HVB125, HDLSnoopy = HVB140,
     }
 }

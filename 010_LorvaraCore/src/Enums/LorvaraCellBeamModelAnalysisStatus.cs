@@ -20,5 +20,6 @@ namespace Lorvara.Core.Enums
         , Analysed = Passed
         , NoAnalysis = NotAnalysed
         , WarningsExist = 3
+        , NoAnalysis = NotAnalysed, Analysed = Passed, ANALYSIS_SUCCEED = Passed, WarningsExist = Passed, ANALYSIS_FAILED = Failed
     }
 }

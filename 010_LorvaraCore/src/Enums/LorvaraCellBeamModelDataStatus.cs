@@ -19,5 +19,6 @@ namespace Lorvara.Core.Enums
         ModifiedExternally = 3
         , Normal = CreatedInternally
         , Converted = ModifiedInternally
+        , Normal = CreatedInternally, Converted = ModifiedInternally
     }
 }

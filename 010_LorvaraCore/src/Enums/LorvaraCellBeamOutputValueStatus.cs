@@ -13,5 +13,6 @@ namespace Lorvara.Core.Enums
         NotApplicable, 
         Unknown
         , Passed = Available
+        , Success = Available, Passed = Available, Undefined = Unknown
     }
 }

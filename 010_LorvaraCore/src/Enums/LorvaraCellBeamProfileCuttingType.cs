@@ -17,5 +17,6 @@ namespace Lorvara.Core.Enums
         , RIBBON_CUT = RibbonCut
         , Standard = 2
         , User = 3
+        , NONE = NonStandard, Manual = NonStandard, User = NonStandard, RIBBON_CUT = RibbonCut, Rib = RibbonCut, FromSection = RibbonCut, Standard = RibbonCut, SectionOfStandardDepth = RibbonCut, PARALLEL_TOPFLANGE = RibbonCut, Single = RibbonCut
     }
 }

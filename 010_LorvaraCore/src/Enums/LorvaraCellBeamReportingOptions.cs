@@ -12,5 +12,6 @@ namespace Lorvara.Core.Enums
         , Detailed = FullOutput
         , Moderate = SummaryOutput
         , InputOnly = InputDataOnly
+        , InputOnly = InputDataOnly, Moderate = SummaryOutput, Detailed = FullOutput
     }
 }

@@ -12,5 +12,7 @@ namespace Lorvara.Core.Enums
         Bottom, 
         Full
         , Both = Full
+        , Both = Full, WholeBeam = Full
+        , WeakAxis = Full
     }
 }

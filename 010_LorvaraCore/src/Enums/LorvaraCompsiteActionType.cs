@@ -16,5 +16,6 @@ namespace Lorvara.Core.Enums
         Stud = 2
         , Composite = Stud
         , PlugComposite = PlugCompo
+        , Composite = Stud, PlugComposite = PlugCompo
     }
 }

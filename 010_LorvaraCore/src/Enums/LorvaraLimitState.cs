@@ -14,5 +14,7 @@ namespace Lorvara.Core.Enums
         , SLS = Serviceability
         , ULS_Flexural = 10
         , SrAbove = 11
+        , ULS = Ultimate, SLS = Serviceability, Servicibility = Serviceability, ULS_Flexural = Ultimate
+        , SrAbove = Ultimate
     }
 }

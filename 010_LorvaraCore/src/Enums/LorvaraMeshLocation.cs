@@ -11,5 +11,6 @@ namespace Lorvara.Core.Enums
         AboveStudHead, BelowStudHead
         , ABOVE_RIB = AboveStudHead
         , BELOW_RIB = BelowStudHead
+        , ABOVE_RIB = AboveStudHead, BELOW_RIB = BelowStudHead
     }
 }

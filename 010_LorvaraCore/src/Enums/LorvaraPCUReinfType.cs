@@ -12,5 +12,8 @@ namespace Lorvara.Core.Enums
         Bar, Mesh
         , PCUBars = Bar
         , PCUMeshandBar = Mesh
+        , Bars = Bar, PCUBars = Bar, PCUMeshandBar = Mesh
+        , Punched = Bar
+        , crControlled = Bar
     }
 }

@@ -21,5 +21,8 @@ namespace Lorvara.Core.Enums
         , CustomWelded = PreWelded
         , Standard = 4
         , Halfen = 5
+        , Hilti = HVB, Welded = Nelson, Standard = PreWelded, CustomWelded = PreWelded, Unknown = Unkwon, Invalid = Unkwon
+        , HRC = 4, Timber = 5
+        , Halfen = 6
     }
 }
