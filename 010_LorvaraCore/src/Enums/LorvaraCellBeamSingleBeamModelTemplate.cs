@@ -18,5 +18,6 @@ namespace Lorvara.Core.Enums
         CantileverStandard, 
         CantileverTapered
         , SteelI = Empty
+        , StandardRafter = RoofStandardRafter, CurvedRafter = RoofCurvedBeam, FloorNonCompositeFENVAVIA = FloorNonComposite
     }
 }

@@ -56,5 +56,6 @@ namespace Lorvara.Core.Enums
         , SHS = SHSColdFormed
         , Custom = General
         , WB = UB, WC = UC, WBAutomatic = AdvanceUKB, WBNonAutomatic = NonAdvanceUB, WCAutomatic = AdvanceUKC, WCNonAutomatic = NonAdvanceUC, UKB = NonAdvanceUB, UKC = NonAdvanceUC, UNIVERSAL_BEAM = UB, Asymmetric = ASTM, Invalid = Undefined, Custom = General, I = UB, H = UC, CHS = CHSColdFormed, SHS = SHSColdFormed, RibbonCut = 1024, RibbonCut_SinglebeamSingleSided = 2048
+        , WB = UB, WC = UC, WBAutomatic = AdvanceUKB, WBNonAutomatic = NonAdvanceUB, WCAutomatic = AdvanceUKC, WCNonAutomatic = NonAdvanceUC, RibbonCut = UB, RibbonCut_SinglebeamSingleSided = UB, Invalid = Undefined
     }
 }

@@ -17,5 +17,6 @@ namespace Lorvara.Core.Enums
         Netherlands = 2
         , Annex_Advance = 3
         , Netherland = Netherlands, UnitedKingdom = UK, Annex_Advance = 3
+        , Netherland = Netherlands
     }
 }
