@@ -20,7 +20,6 @@ namespace Lorvara.Core.Enums
         [LorvaraEnumStringValue("No Slab")]
         NoSlab = 4,
         Unkown = -1
-        , Deck = Decking
         , ConcreteDecking = Decking
         , ConcreteSlabOnDeckingShearConnection = Decking
         , SolidConcreteSlab = Solid

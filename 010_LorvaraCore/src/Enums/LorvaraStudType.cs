@@ -19,7 +19,6 @@ namespace Lorvara.Core.Enums
         , Unknown = Unkwon
         , Hilti = HVB
         , CustomWelded = PreWelded
-        , Standard = 4
         , Halfen = 5
         , Hilti = HVB, Welded = Nelson, Standard = PreWelded, CustomWelded = PreWelded, Unknown = Unkwon, Invalid = Unkwon
         , HRC = 4, Timber = 5
