@@ -21,10 +21,6 @@ namespace Lorvara.Core.Enums
         TSD = 4,
         [LorvaraEnumStringValue("Scia Engineer")]
         SciaEngineer = 5
-        , OASYS = 6
-        , CellbeamXadded = 7
-        , Diaphragm = 8
-        , AddedArticulated = 9
         , Default = CELLBEAM, OASYS = CELLBEAM, DefinedByCellbeam = CELLBEAM, DefinedByWizard = CELLBEAM
         , CellbeamXadded = 6, Diaphragm = 7, AddedArticulated = 8, EN1993 = 9, NDS = 10
     }

@@ -10,9 +10,6 @@ namespace Lorvara.Core.Enums
     {
         Support,
         MidSpan
-        , LEFT = 2
-        , RIGHT = 3
         , LEFT = Support, Left = Support, CST_LEFT = Support, RIGHT = MidSpan, Right = MidSpan
-        , Left = Support, CST_LEFT = Support
     }
 }

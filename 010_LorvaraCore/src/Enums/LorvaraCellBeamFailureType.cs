@@ -45,18 +45,6 @@ namespace Lorvara.Core.Enums
         [LorvaraEnumStringValue("Longitudinal Shear in Slab")]
         LongitudinalSlabShear,
         Unknown = -1
-        , Vertical_Shear = VerticalShear
-        , Horizontal_Shear = HorizontalShear
-        , MVInteraction = MomentShearInteraction
-        , Web_Post_Buckling = WebPostBuckling
-        , Vierendeel_Bending = VierendeelBending
-        , Concrete_Shear = ConcreteShear
-        , Lateral_Torsional_Buckling = LateralTorsionalBuckling
-        , Imposed_Deflection = ImposedDeflection
-        , Top_Flange_Stress = SteelTopStress
-        , Bottom_Flange_Stress = SteelBotStress
-        , Concrete_Stress_Deck = ConcreteStress
-        , Longitudial_Shear = LongitudinalSlabShear
         , ConShear = ConcreteShear, Vertical_Shear = VerticalShear, Horizontal_Shear = HorizontalShear, Web_Post_Buckling = WebPostBuckling, Vierendeel_Bending = VierendeelBending, Concrete_Shear = ConcreteShear, Lateral_Torsional_Buckling = LateralTorsionalBuckling, Imposed_Deflection = ImposedDeflection, Longitudial_Shear = LongitudinalSlabShear, MVInteraction = MomentShearInteraction, Top_Flange_Stress = SteelTopStress, Bottom_Flange_Stress = SteelBotStress, Concrete_Stress_Deck = ConcreteStress
     }
 }

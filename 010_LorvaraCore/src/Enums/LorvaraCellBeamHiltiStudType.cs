@@ -20,12 +20,6 @@ namespace Lorvara.Core.Enums
         HVB125,
         [LorvaraEnumStringValue("X-HVB 140")]
         HVB140,
-        HVB = 100,
-        HVM = 101,
-        HVL = 102,
-        HDG = 103,
-        HDM = 104,
-        HDLSnoopy = 105,
         HVB = HVB50, HVM = HVB80, HVL = HVB95, HDG = HVB110, HDM = HVB125, HDLSnoopy = HVB140,
     }
 }

@@ -31,8 +31,6 @@ namespace Lorvara.Core.Enums
         BalancedMaxLoading, 
         Cellbeam_MinShearDegree,
         Undefined,
-        Factored = 100,
-        Serviceability = 101,
         Serviceability = Ser_NORMAL, Factored = BalancedMaxLoading,
         CBLS_None = Undefined, ConstSLSwAdDLatCompositeUnpropAfterHardeningOfConcrete = 100, ConstSLSwAdDLatCompositeUnpropFirstStagePcConLifting = 101,
         ConstULSwAdDEccLatCompositeUnpropAfterHardeningOfConcrete = 102, ConstULSwAdDLatCompositeUnpropAfterHardeningOfConcrete = 103, ConstULSwAdDLatCompositeUnpropFirstStagePcConLiftingHC1Way = 104,

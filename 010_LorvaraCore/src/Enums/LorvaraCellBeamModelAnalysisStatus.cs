@@ -15,11 +15,6 @@ namespace Lorvara.Core.Enums
         Passed,
         Failed,
         NotAnalysed
-        , ANALYSIS_SUCCEED = Passed
-        , ANALYSIS_FAILED = Failed
-        , Analysed = Passed
-        , NoAnalysis = NotAnalysed
-        , WarningsExist = 3
         , NoAnalysis = NotAnalysed, Analysed = Passed, ANALYSIS_SUCCEED = Passed, WarningsExist = Passed, ANALYSIS_FAILED = Failed
     }
 }

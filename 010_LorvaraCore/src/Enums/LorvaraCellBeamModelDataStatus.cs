@@ -17,8 +17,6 @@ namespace Lorvara.Core.Enums
         CreatedExternally = 2, 
         [LorvaraEnumStringValue("Replaced [Modified Externally]")]
         ModifiedExternally = 3
-        , Normal = CreatedInternally
-        , Converted = ModifiedInternally
         , Normal = CreatedInternally, Converted = ModifiedInternally
     }
 }

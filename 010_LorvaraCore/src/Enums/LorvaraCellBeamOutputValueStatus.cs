@@ -12,7 +12,6 @@ namespace Lorvara.Core.Enums
         NotAvailable, 
         NotApplicable, 
         Unknown
-        , Passed = Available
         , Success = Available, Passed = Available, Undefined = Unknown
     }
 }

@@ -13,11 +13,6 @@ namespace Lorvara.Core.Enums
         NonStandard = 0,
         [LorvaraEnumStringValue("Ribbon Cut")]
         RibbonCut = 1
-        , NONE = NonStandard
-        , RIBBON_CUT = RibbonCut
-        , Standard = 2
-        , User = 3
         , NONE = NonStandard, Manual = NonStandard, User = NonStandard, RIBBON_CUT = RibbonCut, Rib = RibbonCut, FromSection = RibbonCut, Standard = RibbonCut, SectionOfStandardDepth = RibbonCut, PARALLEL_TOPFLANGE = RibbonCut, Single = RibbonCut
-        , PARALLEL_TOPFLANGE = RibbonCut, Single = 4
     }
 }

@@ -9,9 +9,6 @@ namespace Lorvara.Core.Enums
     public enum LorvaraCellBeamReportingOptions
     {
         InputDataOnly = 0, SummaryOutput = 1, FullOutput = 2, BeamSummary = 3
-        , Detailed = FullOutput
-        , Moderate = SummaryOutput
-        , InputOnly = InputDataOnly
         , InputOnly = InputDataOnly, Moderate = SummaryOutput, Detailed = FullOutput
     }
 }

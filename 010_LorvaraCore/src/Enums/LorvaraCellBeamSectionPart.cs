@@ -11,7 +11,6 @@ namespace Lorvara.Core.Enums
         Top, 
         Bottom, 
         Full
-        , Both = Full
         , Both = Full, WholeBeam = Full
         , WeakAxis = Full
     }

@@ -6,12 +6,7 @@ namespace Lorvara.Core.Enums
     public enum LorvaraCellBeamSingleBeamModelType
     {
         Cellbeam, FENVAVIA, PlateBeam, Undefined
-        , Cell = Cellbeam
-        , Plate = PlateBeam
-        , Compsite = Cellbeam
-        , Steel = 10
         , UBPFC = Cellbeam, CELLBEAM = Cellbeam, Cell = Cellbeam, Compsite = Cellbeam, USFLOORBEAM = FENVAVIA, UltraSlimFloorBeam = FENVAVIA, Plate = PlateBeam, HaunchedPlateGirder = PlateBeam, Steel = 4
         , General = Cellbeam, BritishSteel = Cellbeam, Bare = Cellbeam, Default = Cellbeam, Cbx = Cellbeam, BBeam = Cellbeam, Composite = Cellbeam, OptimizedBeam = FENVAVIA, EN = FENVAVIA, Plug = FENVAVIA, TransverseBeam = 5, SECTION_ASSESSMENT = 6
-        , UBPFC = Cellbeam, CELLBEAM = Cellbeam, USFLOORBEAM = FENVAVIA
     }
 }

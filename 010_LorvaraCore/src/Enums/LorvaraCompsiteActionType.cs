@@ -14,8 +14,6 @@ namespace Lorvara.Core.Enums
         [LorvaraEnumStringValue("Plug Composite")]
         PlugCompo = 1,
         Stud = 2
-        , Composite = Stud
-        , PlugComposite = PlugCompo
         , Composite = Stud, PlugComposite = PlugCompo
     }
 }

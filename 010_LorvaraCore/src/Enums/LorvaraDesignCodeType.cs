@@ -16,8 +16,6 @@ namespace Lorvara.Core.Enums
         [LorvaraEnumStringValue("Eurocodes")]
         EC
         , BS = BS5950, BritishStandards = BS5950, Eurocode = EC, Eurocodes = EC
-        , EC4Plus = 10
-        , LORVARA_P350 = 11
         , DC_PD6687_2010 = EC, EC4Plus = EC, LORVARA_P350 = BS5950
     }
 }

@@ -15,8 +15,6 @@ namespace Lorvara.Core.Enums
         Ireland = 1, 
         [LorvaraEnumStringValue("Netherlands")]
         Netherlands = 2
-        , Annex_Advance = 3
         , Netherland = Netherlands, UnitedKingdom = UK, Annex_Advance = 3
-        , Netherland = Netherlands
     }
 }

@@ -10,10 +10,6 @@ namespace Lorvara.Core.Enums
     public enum LorvaraLimitState
     {
         Ultimate, Serviceability
-        , ULS = Ultimate
-        , SLS = Serviceability
-        , ULS_Flexural = 10
-        , SrAbove = 11
         , ULS = Ultimate, SLS = Serviceability, Servicibility = Serviceability, ULS_Flexural = Ultimate
         , SrAbove = Ultimate
     }

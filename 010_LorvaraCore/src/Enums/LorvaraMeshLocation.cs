@@ -9,8 +9,6 @@ namespace Lorvara.Core.Enums
     public enum LorvaraMeshLocation
     {
         AboveStudHead, BelowStudHead
-        , ABOVE_RIB = AboveStudHead
-        , BELOW_RIB = BelowStudHead
         , ABOVE_RIB = AboveStudHead, BELOW_RIB = BelowStudHead
     }
 }

@@ -10,11 +10,8 @@ namespace Lorvara.Core.Enums
 
     {
         Bar, Mesh
-        , PCUBars = Bar
-        , PCUMeshandBar = Mesh
         , Bars = Bar, PCUBars = Bar, PCUMeshandBar = Mesh
         , Punched = Bar
         , crControlled = Bar
-        , Punched = Bar
     }
 }

@@ -16,13 +16,8 @@ namespace Lorvara.Core.Enums
         HVB = 2, 
         [LorvaraEnumStringValue("Pre-Welded")]
         PreWelded = 3
-        , Unknown = Unkwon
-        , Hilti = HVB
-        , CustomWelded = PreWelded
-        , Halfen = 5
         , Hilti = HVB, Welded = Nelson, Standard = PreWelded, CustomWelded = PreWelded, Unknown = Unkwon, Invalid = Unkwon
         , HRC = 4, Timber = 5
         , Halfen = 6
-        , Standard = Nelson, Welded = Nelson, HRC = PreWelded, Timber = 4
     }
 }
