@@ -1,10 +1,8 @@
 using Lorvara.BeamDataTemplates;
-using Lorvara.CellbeamModel.ElementExtensions;
 using Lorvara.CellbeamModel.ModelData;
 using Lorvara.CellbeamModel.ModelData.Bay;
 using Lorvara.CellbeamModel.ModelData.Composite;
 using Lorvara.CellbeamModel.ModelData.Profiles.Types;
-using Lorvara.CellbeamModel.ModelData.Studs;
 using Lorvara.Core.Enums;
 using System;
 

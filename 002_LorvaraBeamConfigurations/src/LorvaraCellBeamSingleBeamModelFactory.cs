@@ -1,7 +1,6 @@
 using System;
 using Lorvara.BeamDataTemplates;
 using Lorvara.CellbeamModel.ModelData.Bay;
-using Lorvara.Core.Engineering;
 using Lorvara.Core.Enums;
 
 namespace Lorvara.BeamConfigurations

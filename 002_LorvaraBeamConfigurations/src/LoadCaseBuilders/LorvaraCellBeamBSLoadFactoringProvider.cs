@@ -1,5 +1,4 @@
 using Lorvara.Core.Enums;
-using Lorvara.Core.UnitSystems;
 namespace Lorvara.BeamConfigurations.LoadCaseBuilders
 {
     /// <summary>

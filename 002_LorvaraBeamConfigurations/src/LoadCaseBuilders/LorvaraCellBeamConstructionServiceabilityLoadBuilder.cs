@@ -4,13 +4,8 @@ using Lorvara.Core.Model;
 using Lorvara.CellbeamModel.ModelData;
 using Lorvara.CellbeamModel.ModelData.Load;
 using Lorvara.CellbeamModel.ModelData.Bay;
-using Lorvara.CellbeamModel.ModelComputing.Bay.ConstructionStageChecking;
-using Lorvara.CellbeamModel.ModelComputing.Bay.LimitStateDeflectionChecking;
-using Lorvara.CellbeamModel.ModelComputing.Bay;
-using Lorvara.Core.MathDivision;
 using Lorvara.CellbeamModel.ModelExtensions;
 using Lorvara.Core.Base;
-using Lorvara.Engineering.LorvaraCellBeamDesign.Physics;
 
 namespace Lorvara.BeamConfigurations.LoadCaseBuilders
 {

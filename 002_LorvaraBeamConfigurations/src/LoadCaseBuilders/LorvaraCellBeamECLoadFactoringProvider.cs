@@ -1,8 +1,6 @@
-using Lorvara.CellbeamModel.LoadFactorProvider;
 using Lorvara.CellbeamModel.ModelData.Load;
 using Lorvara.CellbeamModel.ModelExtensions;
 using Lorvara.Core.Enums;
-using Lorvara.Core.UnitSystems;
 namespace Lorvara.BeamConfigurations.LoadCaseBuilders
 {
     /// <summary>
