@@ -11,5 +11,6 @@ namespace Lorvara.Core.Enums
         Support,
         MidSpan
         , LEFT = Support, Left = Support, CST_LEFT = Support, RIGHT = MidSpan, Right = MidSpan
+        , Left = Support, CST_LEFT = Support
     }
 }

@@ -13,5 +13,6 @@ namespace Lorvara.Core.Enums
         , Bars = Bar, PCUBars = Bar, PCUMeshandBar = Mesh
         , Punched = Bar
         , crControlled = Bar
+        , Punched = Bar
     }
 }
