@@ -11,6 +11,5 @@ namespace Lorvara.Core.Enums
         Support,
         MidSpan
         , LEFT = Support, Left = Support, CST_LEFT = Support, RIGHT = MidSpan, Right = MidSpan
-        , Left = Support, CST_LEFT = Support
     }
 }

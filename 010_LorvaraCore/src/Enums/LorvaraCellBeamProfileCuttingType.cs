@@ -14,6 +14,5 @@ namespace Lorvara.Core.Enums
         [LorvaraEnumStringValue("Ribbon Cut")]
         RibbonCut = 1
         , NONE = NonStandard, Manual = NonStandard, User = NonStandard, RIBBON_CUT = RibbonCut, Rib = RibbonCut, FromSection = RibbonCut, Standard = RibbonCut, SectionOfStandardDepth = RibbonCut, PARALLEL_TOPFLANGE = RibbonCut, Single = RibbonCut
-        , PARALLEL_TOPFLANGE = RibbonCut, Single = 4
     }
 }

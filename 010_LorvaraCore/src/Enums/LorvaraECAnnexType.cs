@@ -16,6 +16,5 @@ namespace Lorvara.Core.Enums
         [LorvaraEnumStringValue("Netherlands")]
         Netherlands = 2
         , Netherland = Netherlands, UnitedKingdom = UK, Annex_Advance = 3
-        , Netherland = Netherlands
     }
 }

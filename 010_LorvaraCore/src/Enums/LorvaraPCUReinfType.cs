@@ -13,6 +13,5 @@ namespace Lorvara.Core.Enums
         , Bars = Bar, PCUBars = Bar, PCUMeshandBar = Mesh
         , Punched = Bar
         , crControlled = Bar
-        , Punched = Bar
     }
 }

@@ -19,6 +19,5 @@ namespace Lorvara.Core.Enums
         , Hilti = HVB, Welded = Nelson, Standard = PreWelded, CustomWelded = PreWelded, Unknown = Unkwon, Invalid = Unkwon
         , HRC = 4, Timber = 5
         , Halfen = 6
-        , Standard = Nelson, Welded = Nelson, HRC = PreWelded, Timber = 4
     }
 }
