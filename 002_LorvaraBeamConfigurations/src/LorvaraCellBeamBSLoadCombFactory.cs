@@ -28,7 +28,7 @@ namespace Lorvara.BeamConfigurations
             // Cantilever and uniformly loaded templates get one ultimate case, an optional fire
             // case and one serviceability case. Wind and snow factors are zero in every one of
             // these.
-            if (model.Template == LorvaraCellBeamSingleBeamModelTemplate.UnpropppedCantilever || model.Template == LorvaraCellBeamSingleBeamModelTemplate.UniformlyLoadedBeam)
+            if (model.Template == LorvaraCellBeamSingleBeamModelTemplate.CantileverStandard || model.Template == LorvaraCellBeamSingleBeamModelTemplate.FloorComposite)
             {
                 comb = new LorvaraLoadCombination();
                 comb.DesignSituation = LorvaraDesignSituation.Persistent;
@@ -51,7 +51,7 @@ namespace Lorvara.BeamConfigurations
                 {
                     // This repeats the outer template check, so it is always true inside this
                     // branch.
-                    if (model.Template == LorvaraCellBeamSingleBeamModelTemplate.UnpropppedCantilever || model.Template == LorvaraCellBeamSingleBeamModelTemplate.UniformlyLoadedBeam)
+                    if (model.Template == LorvaraCellBeamSingleBeamModelTemplate.CantileverStandard || model.Template == LorvaraCellBeamSingleBeamModelTemplate.FloorComposite)
                     {
                         comb = new LorvaraLoadCombination();
                         comb.DesignSituation = LorvaraDesignSituation.AccidentalLoading;
@@ -84,10 +84,10 @@ namespace Lorvara.BeamConfigurations
                 comb.UseMinDeadLoad = false;
                 combs.Add(comb);
             }
-            else if (model.Template == LorvaraCellBeamSingleBeamModelTemplate.SimpleSpan
-                    || model.Template == LorvaraCellBeamSingleBeamModelTemplate.DoubleSpan
-                    || model.Template == LorvaraCellBeamSingleBeamModelTemplate.MultiSpanSimpleSpanEnds
-                    || model.Template == LorvaraCellBeamSingleBeamModelTemplate.MultiSpanContinuousEnds)
+            else if (model.Template == LorvaraCellBeamSingleBeamModelTemplate.RoofStandardRafter
+                    || model.Template == LorvaraCellBeamSingleBeamModelTemplate.RoofDoubleTaper
+                    || model.Template == LorvaraCellBeamSingleBeamModelTemplate.RoofMonoPitch
+                    || model.Template == LorvaraCellBeamSingleBeamModelTemplate.RoofCurvedBeam)
             {
                 comb = new LorvaraLoadCombination();
                 comb.DesignSituation = LorvaraDesignSituation.Persistent;
@@ -175,8 +175,8 @@ namespace Lorvara.BeamConfigurations
                 comb.UseMinDeadLoad = true;
                 combs.Add(comb);
             }
-            else if (model.Template == LorvaraCellBeamSingleBeamModelTemplate.UnpropppedCantileverShearCritical
-                    || model.Template == LorvaraCellBeamSingleBeamModelTemplate.UniformlyLoadedBeamShearCritical)
+            else if (model.Template == LorvaraCellBeamSingleBeamModelTemplate.CantileverTapered
+                    || model.Template == LorvaraCellBeamSingleBeamModelTemplate.FloorNonComposite)
             {
                 comb = new LorvaraLoadCombination();
                 comb.DesignSituation = LorvaraDesignSituation.Persistent;

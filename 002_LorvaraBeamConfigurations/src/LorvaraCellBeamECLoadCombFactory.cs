@@ -33,7 +33,7 @@ namespace Lorvara.BeamConfigurations
             double gG = GetGammaGSup(annex);
             double gGb = GetGammaGSupB(annex);
             bool split = UsesEq610aAnd610b(annex);
-            if (model.Template == LorvaraCellBeamSingleBeamModelTemplate.UnpropppedCantilever || model.Template == LorvaraCellBeamSingleBeamModelTemplate.UniformlyLoadedBeam)
+            if (model.Template == LorvaraCellBeamSingleBeamModelTemplate.CantileverStandard || model.Template == LorvaraCellBeamSingleBeamModelTemplate.FloorComposite)
             {
                 // Gravity loads only: 6.10, or the pair 6.10a/6.10b, then the characteristic SLS case.
                 if (split)
@@ -46,12 +46,12 @@ namespace Lorvara.BeamConfigurations
                 AddFire(combs, model);
                 Add(combs, "EN1990 6.14b", LorvaraLimitState.Serviceability, 1, 1, 0, 0, 0, false);
             }
-            else if (model.Template == LorvaraCellBeamSingleBeamModelTemplate.SimpleSpan
-                    || model.Template == LorvaraCellBeamSingleBeamModelTemplate.DoubleSpan
-                    || model.Template == LorvaraCellBeamSingleBeamModelTemplate.MultiSpanSimpleSpanEnds
-                    || model.Template == LorvaraCellBeamSingleBeamModelTemplate.MultiSpanContinuousEnds
-                    || model.Template == LorvaraCellBeamSingleBeamModelTemplate.UnpropppedCantileverShearCritical
-                    || model.Template == LorvaraCellBeamSingleBeamModelTemplate.UniformlyLoadedBeamShearCritical)
+            else if (model.Template == LorvaraCellBeamSingleBeamModelTemplate.RoofStandardRafter
+                    || model.Template == LorvaraCellBeamSingleBeamModelTemplate.RoofDoubleTaper
+                    || model.Template == LorvaraCellBeamSingleBeamModelTemplate.RoofMonoPitch
+                    || model.Template == LorvaraCellBeamSingleBeamModelTemplate.RoofCurvedBeam
+                    || model.Template == LorvaraCellBeamSingleBeamModelTemplate.CantileverTapered
+                    || model.Template == LorvaraCellBeamSingleBeamModelTemplate.FloorNonComposite)
             {
                 // Imposed load leading, then wind down leading, each with the other variable
                 // actions at psi0; snow accompanies both. Uplift takes the favourable dead load.

@@ -61,40 +61,47 @@ namespace Lorvara.BeamConfigurations
             // cantilever are ignored.
             if (ConstructionType == LorvaraCellBeamConstructionType.HotRolled && CompositeDesign)
             {
-                return LorvaraCellBeamSingleBeamModelTemplate.HotRolledComposite;
+                return LorvaraCellBeamSingleBeamModelTemplate.FloorComposite;
             }
             if (ConstructionType == LorvaraCellBeamConstructionType.HotRolled && !CompositeDesign)
             {
-                return LorvaraCellBeamSingleBeamModelTemplate.HotRolledBareSteel;
+                return LorvaraCellBeamSingleBeamModelTemplate.FloorNonComposite;
             }
             if (ConstructionType == LorvaraCellBeamConstructionType.PlateGirder && ProfileGeometryType == LorvaraCellBeamProfileGeometryType.WeldedSymmetric && !Cantilever)
             {
-                return LorvaraCellBeamSingleBeamModelTemplate.PlateGirderWeldedSymm;
+                return LorvaraCellBeamSingleBeamModelTemplate.FloorNonComposite;
             }
             if (ConstructionType == LorvaraCellBeamConstructionType.PlateGirder && ProfileGeometryType == LorvaraCellBeamProfileGeometryType.WeldedSymmetric && Cantilever)
             {
-                return LorvaraCellBeamSingleBeamModelTemplate.PlateGirderWeldedSymmCantilever;
+                return LorvaraCellBeamSingleBeamModelTemplate.CantileverStandard;
             }
             // Asymmetric and angle welded profiles share one template, with no cantilever variant.
             if (ConstructionType == LorvaraCellBeamConstructionType.PlateGirder && (ProfileGeometryType == LorvaraCellBeamProfileGeometryType.WeldedAsymmetric || ProfileGeometryType == LorvaraCellBeamProfileGeometryType.WeldedAngle))
             {
-                return LorvaraCellBeamSingleBeamModelTemplate.PlateGirderWeldedAsymm;
+                return LorvaraCellBeamSingleBeamModelTemplate.FloorNonComposite;
             }
             if (ConstructionType == LorvaraCellBeamConstructionType.PlateGirder && ProfileGeometryType == LorvaraCellBeamProfileGeometryType.WeldedTee && !Cantilever)
             {
-                return LorvaraCellBeamSingleBeamModelTemplate.PlateGirderWeldedTee;
+                return LorvaraCellBeamSingleBeamModelTemplate.FloorNonComposite;
             }
             if (ConstructionType == LorvaraCellBeamConstructionType.PlateGirder && ProfileGeometryType == LorvaraCellBeamProfileGeometryType.WeldedTee && Cantilever)
             {
-                return LorvaraCellBeamSingleBeamModelTemplate.PlateGirderWeldedTeeCantilever;
+                return LorvaraCellBeamSingleBeamModelTemplate.CantileverStandard;
             }
             if (ConstructionType == LorvaraCellBeamConstructionType.PlateGirder && ProfileGeometryType == LorvaraCellBeamProfileGeometryType.HotRolled)
             {
-                return LorvaraCellBeamSingleBeamModelTemplate.PlateGirderHotRolled;
+                return LorvaraCellBeamSingleBeamModelTemplate.FloorNonComposite;
             }
-            // Any combination not matched above, including plate girder with other geometries,
-            // falls to UserDefined.
-            return LorvaraCellBeamSingleBeamModelTemplate.Empty;
+            // Any other beam takes the template of its use: a cantilever, a roof beam by its
+            // geometry, or a floor beam by its composite flag.
+            if (Cantilever)
+                return ProfileGeometryType == LorvaraCellBeamProfileGeometryType.SingleTaper ? LorvaraCellBeamSingleBeamModelTemplate.CantileverTapered : LorvaraCellBeamSingleBeamModelTemplate.CantileverStandard;
+            if (ConstructionType == LorvaraCellBeamConstructionType.Individual)
+                return ProfileGeometryType == LorvaraCellBeamProfileGeometryType.Curved ? LorvaraCellBeamSingleBeamModelTemplate.RoofCurvedBeam
+                    : ProfileGeometryType == LorvaraCellBeamProfileGeometryType.SingleTaper ? LorvaraCellBeamSingleBeamModelTemplate.RoofMonoPitch
+                    : ProfileGeometryType == LorvaraCellBeamProfileGeometryType.DoubleTaper ? LorvaraCellBeamSingleBeamModelTemplate.RoofDoubleTaper
+                    : LorvaraCellBeamSingleBeamModelTemplate.RoofStandardRafter;
+            return CompositeDesign ? LorvaraCellBeamSingleBeamModelTemplate.FloorComposite : LorvaraCellBeamSingleBeamModelTemplate.FloorNonComposite;
         }
 
         /// <summary>
