@@ -279,18 +279,18 @@ namespace Lorvara.BeamModelCommands.ModelCommands.BeamGeneralInfo
             // Template-specific flags are forced here: plug composite is always composite and
             // never a cantilever, and the cantilever templates are never composite.
             if (model.Template ==
-                LorvaraCellBeamSingleBeamModelTemplate.SimplySupportedPlugCompositeV1)
+                LorvaraCellBeamSingleBeamModelTemplate.FloorComposite)
             {
                 beam.Cantilever = false;
                 beam.CompositeDesign = true;
             }
             else if (model.Template ==
-                LorvaraCellBeamSingleBeamModelTemplate.SimplySupportedNonPlugCompositeV1)
+                LorvaraCellBeamSingleBeamModelTemplate.FloorNonComposite)
             {
                 beam.CompositeDesign = false;
             }
-            else if (model.Template == LorvaraCellBeamSingleBeamModelTemplate.CantileverV1 ||
-                model.Template == LorvaraCellBeamSingleBeamModelTemplate.CanilverRStummpudV1)
+            else if (model.Template == LorvaraCellBeamSingleBeamModelTemplate.CantileverStandard ||
+                model.Template == LorvaraCellBeamSingleBeamModelTemplate.CantileverTapered)
             {
                 beam.Cantilever = true;
                 beam.CompositeDesign = false;

@@ -2,7 +2,6 @@ namespace Lorvara.BeamModelCommands.ModelCommands.Profile
 {
     using Lorvara.CellbeamModel.ModelData.Bay;
     using Lorvara.CellbeamModel.ModelData.Profiles.Types;
-    using Lorvara.CellbeamModel.ModelData.WebOpenings;
     using Lorvara.CellbeamModel.ModelExtensions;
     using Lorvara.Core.Enums;
 

@@ -5,7 +5,6 @@ using Lorvara.CellbeamModel.ModelData.Bay;
 using Lorvara.CellbeamModel.ModelData.Composite;
 using Lorvara.CellbeamModel.ModelExtensions;
 using Lorvara.CellbeamModel.ModelData.Profiles.Types;
-using Lorvara.CellbeamModel.ModelData.Profiles.Webs;
 using Lorvara.Core.Enums;
 
 namespace Lorvara.BeamModelCommands.ModelCommands.SlabDetails
@@ -33,7 +32,7 @@ namespace Lorvara.BeamModelCommands.ModelCommands.SlabDetails
             LorvaraCellBeamChangesLogger.PauseLogging = true;
 
             LorvaraSlabBase slab = LorvaraCellBeamSlabDataFactory.CreateNew((LorvaraSlabType) parameter, model.Template, model.ModelBeamType,
-                                                               model.DesignCode, model.ECAnnexType);
+                                                               model.DesignCode, model.ECAnnexType, null);
 
             LorvaraCellBeamChangesLogger.PauseLogging = false;
 
