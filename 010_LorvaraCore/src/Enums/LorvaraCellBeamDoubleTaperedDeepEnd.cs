@@ -12,5 +12,6 @@ namespace Lorvara.Core.Enums
         MidSpan
         , LEFT = Support, Left = Support, CST_LEFT = Support, RIGHT = MidSpan
         , Right = MidSpan
+        , LEFT = Support, Left = Support, CST_LEFT = Support, RIGHT = MidSpan, Right = MidSpan
     }
 }
