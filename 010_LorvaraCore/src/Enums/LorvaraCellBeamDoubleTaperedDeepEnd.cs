@@ -12,6 +12,5 @@ namespace Lorvara.Core.Enums
         MidSpan
         , LEFT = Support, Left = Support, CST_LEFT = Support, RIGHT = MidSpan
         , Right = MidSpan
-        , LEFT = Support, Left = Support, CST_LEFT = Support, RIGHT = MidSpan, Right = MidSpan
     }
 }

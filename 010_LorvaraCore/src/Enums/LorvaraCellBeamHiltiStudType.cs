@@ -22,6 +22,5 @@ namespace Lorvara.Core.Enums
         HVB140,
         HVB = HVB50, HVM = HVB80, HVL = HVB95, HDG = HVB110,
         HDM = HVB125, HDLSnoopy = HVB140,
-        HVB = HVB50, HVM = HVB80, HVL = HVB95, HDG = HVB110, HDM = HVB125, HDLSnoopy = HVB140,
     }
 }

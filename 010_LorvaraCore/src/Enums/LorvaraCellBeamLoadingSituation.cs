@@ -38,14 +38,5 @@ namespace Lorvara.Core.Enums
         DesignLoadOnBeamSnowLoad = 213, DesignLoadOnBeamWindLoad = 214, DesignLoadScaffoldingOnBeamNoOccupancyLoad = 215, DesignLoadUnloadedDeckLiveLoad = 216,
         FullLoad = 217, LoadIncrease = 218, Overview_VMinLoad = 219, PartialLoad = 220,
         ReducedOverview_VMinLoad = 221, ScaffoldingLoad = 222,
-        Serviceability = Ser_NORMAL, Factored = BalancedMaxLoading,
-        CBLS_None = Undefined, ConstSLSwAdDLatCompositeUnpropAfterHardeningOfConcrete = 100, ConstSLSwAdDLatCompositeUnpropFirstStagePcConLifting = 101,
-        ConstULSwAdDEccLatCompositeUnpropAfterHardeningOfConcrete = 102, ConstULSwAdDLatCompositeUnpropAfterHardeningOfConcrete = 103, ConstULSwAdDLatCompositeUnpropFirstStagePcConLiftingHC1Way = 104,
-        ConstULSwAdDLatCompositeUnpropFirstStagePcConLiftingHC2Way = 105, ConstULSwAdDLatCompositeUnpropTransBeamNormalToHCBeam = 106, ConstULSwAdDLatCompositeUnpropTransBeamNormalToSpan = 107,
-        ConstULSwAdDLatCompositeUnpropTransBeamParallelToHCBeam = 108, ConstULSwAdDLatCompositeUnpropTransBeamParallelToSpan = 109, DeadLoad = 110,
-        DesignLoadOnBeamNoOccupancyLoad = 111, DesignLoadOnBeamOccupancyLoad = 112, DesignLoadOnBeamSnowLoad = 113,
-        DesignLoadOnBeamWindLoad = 114, DesignLoadScaffoldingOnBeamNoOccupancyLoad = 115, DesignLoadUnloadedDeckLiveLoad = 116,
-        FullLoad = 117, LoadIncrease = 118, Overview_VMinLoad = 119,
-        PartialLoad = 120, ReducedOverview_VMinLoad = 121, ScaffoldingLoad = 122,
     }
 }

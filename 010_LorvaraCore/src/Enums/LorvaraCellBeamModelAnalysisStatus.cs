@@ -17,6 +17,5 @@ namespace Lorvara.Core.Enums
         NotAnalysed
         , NoAnalysis = NotAnalysed, Analysed = Passed, ANALYSIS_SUCCEED = Passed, WarningsExist = 3
         , ANALYSIS_FAILED = Failed
-        , NoAnalysis = NotAnalysed, Analysed = Passed, ANALYSIS_SUCCEED = Passed, WarningsExist = Passed, ANALYSIS_FAILED = Failed
     }
 }

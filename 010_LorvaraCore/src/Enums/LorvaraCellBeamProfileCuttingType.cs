@@ -16,6 +16,5 @@ namespace Lorvara.Core.Enums
         , NONE = NonStandard, Manual = NonStandard, User = 3, RIBBON_CUT = RibbonCut
         , Rib = RibbonCut, FromSection = RibbonCut, Standard = 2, SectionOfStandardDepth = RibbonCut
         , PARALLEL_TOPFLANGE = RibbonCut, Single = 4
-        , NONE = NonStandard, Manual = NonStandard, User = NonStandard, RIBBON_CUT = RibbonCut, Rib = RibbonCut, FromSection = RibbonCut, Standard = RibbonCut, SectionOfStandardDepth = RibbonCut, PARALLEL_TOPFLANGE = RibbonCut, Single = RibbonCut
     }
 }

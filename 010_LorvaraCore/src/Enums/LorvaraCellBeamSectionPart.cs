@@ -12,7 +12,5 @@ namespace Lorvara.Core.Enums
         Bottom, 
         Full
         , Both = Full, WholeBeam = Full, WeakAxis = Full
-        , Both = Full, WholeBeam = Full
-        , WeakAxis = Full
     }
 }

@@ -12,7 +12,5 @@ namespace Lorvara.Core.Enums
         , Default = Cellbeam, Cbx = Cellbeam, BBeam = Cellbeam, Composite = Cellbeam
         , OptimizedBeam = FENVAVIA, EN = FENVAVIA, Plug = FENVAVIA, TransverseBeam = 5
         , SECTION_ASSESSMENT = 6
-        , UBPFC = Cellbeam, CELLBEAM = Cellbeam, Cell = Cellbeam, Compsite = Cellbeam, USFLOORBEAM = FENVAVIA, UltraSlimFloorBeam = FENVAVIA, Plate = PlateBeam, HaunchedPlateGirder = PlateBeam, Steel = 4
-        , General = Cellbeam, BritishSteel = Cellbeam, Bare = Cellbeam, Default = Cellbeam, Cbx = Cellbeam, BBeam = Cellbeam, Composite = Cellbeam, OptimizedBeam = FENVAVIA, EN = FENVAVIA, Plug = FENVAVIA, TransverseBeam = 5, SECTION_ASSESSMENT = 6
     }
 }

@@ -54,6 +54,5 @@ namespace Lorvara.Core.Enums
         , UNIVERSAL_BEAM = UB, Asymmetric = ASTM, Invalid = Undefined, Custom = General
         , I = UB | IPE, H = UC | HE | HD | HL, CHS = CHSColdFormed, SHS = SHSColdFormed
         , RibbonCut = UB, RibbonCut_SinglebeamSingleSided = UB
-        , WB = UB, WC = UC, WBAutomatic = AdvanceUKB, WBNonAutomatic = NonAdvanceUB, WCAutomatic = AdvanceUKC, WCNonAutomatic = NonAdvanceUC, UKB = NonAdvanceUB, UKC = NonAdvanceUC, UNIVERSAL_BEAM = UB, Asymmetric = ASTM, Invalid = Undefined, Custom = General, I = UB, H = UC, CHS = CHSColdFormed, SHS = SHSColdFormed, RibbonCut = 1024, RibbonCut_SinglebeamSingleSided = 2048
     }
 }

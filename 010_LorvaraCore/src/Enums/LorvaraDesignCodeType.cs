@@ -17,7 +17,5 @@ namespace Lorvara.Core.Enums
         EC
         , EC4Plus = 10, LORVARA_P350 = 11, BS = BS5950, BritishStandards = BS5950
         , Eurocode = EC, Eurocodes = EC, DC_PD6687_2010 = EC
-        , BS = BS5950, BritishStandards = BS5950, Eurocode = EC, Eurocodes = EC
-        , DC_PD6687_2010 = EC, EC4Plus = EC, LORVARA_P350 = BS5950
     }
 }

@@ -12,7 +12,5 @@ namespace Lorvara.Core.Enums
         Ultimate, Serviceability
         , ULS = Ultimate, SLS = Serviceability, Servicibility = Serviceability, ULS_Flexural = 10
         , SrAbove = 11
-        , ULS = Ultimate, SLS = Serviceability, Servicibility = Serviceability, ULS_Flexural = Ultimate
-        , SrAbove = Ultimate
     }
 }

@@ -14,7 +14,5 @@ namespace Lorvara.Core.Enums
         /// </summary>
         GLOBALX, GLOBALY, GLOBALZ, LOCALX, LOCALY, LOCALZ, UnKnown
         , XYZ = 10, LD_VERT = GLOBALZ, LD_HORZ = GLOBALY, LD_Torsion = LOCALX
-        , XYZ = 7
-        , LD_VERT = GLOBALZ, LD_HORZ = GLOBALY, LD_Torsion = LOCALX
     }
 }

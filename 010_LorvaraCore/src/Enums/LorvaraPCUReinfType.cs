@@ -11,8 +11,6 @@ namespace Lorvara.Core.Enums
     {
         Bar, Mesh
         , Bars = Bar, PCUBars = Bar, PCUMeshandBar = Mesh, Punched = Bar
-        , Bars = Bar, PCUBars = Bar, PCUMeshandBar = Mesh
-        , Punched = Bar
         , crControlled = Bar
     }
 }

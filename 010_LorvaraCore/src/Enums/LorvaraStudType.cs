@@ -19,8 +19,5 @@ namespace Lorvara.Core.Enums
         , Hilti = HVB, Welded = Nelson, Standard = Nelson, CustomWelded = PreWelded
         , Unknown = Unkwon, Invalid = Unkwon, HRC = PreWelded, Timber = 4
         , Halfen = 5
-        , Hilti = HVB, Welded = Nelson, Standard = PreWelded, CustomWelded = PreWelded, Unknown = Unkwon, Invalid = Unkwon
-        , HRC = 4, Timber = 5
-        , Halfen = 6
     }
 }
