@@ -57,7 +57,7 @@ namespace Lorvara.CellbeamSerialization.Surrogate
 
 		public override object ReadDirect(ILorvaraReader r, object graph)
 		{
-			var lorvaraObjectBase = (LorvaraObjectBase)graph;
+			var lorvaraObjectBase = (ILorvaraObjectBase)graph;
 			ReadLorvaraObject(r, lorvaraObjectBase);
 			ReadData(r, lorvaraObjectBase);
 			// LastModified is set after ReadData, so any change that data reading makes to the
@@ -68,7 +68,7 @@ namespace Lorvara.CellbeamSerialization.Surrogate
 
 		public override void WriteDirect(ILorvaraWriter w, object graph)
 		{
-			var lorvaraObjectBase = (LorvaraObjectBase)graph;
+			var lorvaraObjectBase = (ILorvaraObjectBase)graph;
 			WriteLorvaraObject(w, lorvaraObjectBase);
 			WriteData(w, lorvaraObjectBase);
 		}
@@ -82,7 +82,7 @@ namespace Lorvara.CellbeamSerialization.Surrogate
 		{
 		}
 
-		protected void ReadLorvaraObject(ILorvaraReader r, LorvaraObjectBase obj)
+		protected void ReadLorvaraObject(ILorvaraReader r, ILorvaraObjectBase obj)
 		{
 			// Version 1 files always carry the full header: version, name, GUID, description, tag
 			// and time, whatever the overrides say.
@@ -104,8 +104,9 @@ namespace Lorvara.CellbeamSerialization.Surrogate
 			}
 			if (LorvaraCellbeamSerializationManager.Equal_SerializationVersion1)
 			{
-				// The tag appears only in version 1 files and is never written.
-				obj.Tag = r.ReadObject();
+				// The tag appears only in version 1 files and is never written; a collection has none.
+				object tag = r.ReadObject();
+				if (obj is LorvaraObjectBase o) o.Tag = tag;
 			}
 			if (LorvaraCellbeamSerializationManager.Equal_SerializationVersion1 || SerializeLastModified())
 			{
@@ -113,9 +114,9 @@ namespace Lorvara.CellbeamSerialization.Surrogate
 			}
 		}
 
-		protected void WriteLorvaraObject(ILorvaraWriter w, LorvaraObjectBase graph)
+		protected void WriteLorvaraObject(ILorvaraWriter w, ILorvaraObjectBase graph)
 		{
-			LorvaraObjectBase lorvaraObjectBase = graph;
+			ILorvaraObjectBase lorvaraObjectBase = graph;
 			if (SerializeName())
 			{
 				w.Write(lorvaraObjectBase.Name, "Name");

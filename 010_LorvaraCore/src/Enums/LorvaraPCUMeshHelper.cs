@@ -15,11 +15,11 @@ namespace Lorvara.Core.Enums
         private static readonly string[] s_NLAMeshes = { "P188A|188", "P335A|335" };
 
         /// <summary>
-        /// The area of a mesh given as "name|area", or of a plain number.
+        /// The area of a mesh given as "name|area", or of a plain number; 0 for a slab with no mesh.
         /// </summary>
         public static double AsDouble(this string mesh)
         {
-            return double.Parse(mesh.Substring(mesh.LastIndexOf('|') + 1), CultureInfo.InvariantCulture);
+            return string.IsNullOrEmpty(mesh) ? 0 : double.Parse(mesh.Substring(mesh.LastIndexOf('|') + 1), CultureInfo.InvariantCulture);
         }
 
         /// <summary>
