@@ -1,13 +1,17 @@
 using System;
 using System.IO;
 using System.Linq;
-using System.Text;
 using Lorvara.BeamConfigurations;
 using Lorvara.BeamModelCommands;
+using Lorvara.BeamModelCommands.ModelCommands;
 using Lorvara.CellbeamModel.ModelData;
 using Lorvara.CellbeamModel.ModelData.Bay;
+using Lorvara.CellbeamModel.ModelData.Load;
+using Lorvara.CellbeamModel.ModelExtensions;
 using Lorvara.CellbeamSerialization;
+using Lorvara.CellbeamXMLSerialization;
 using Lorvara.Core.Enums;
+using Lorvara.Core.Exceptions;
 using Lorvara.Serialization;
 using Xunit;
 
@@ -15,36 +19,107 @@ namespace Lorvara.Tests
 {
     public class ProjectFileTests
     {
-        internal static readonly LorvaraCellBeamDefaultTemplateManager Templates = new LorvaraCellBeamDefaultTemplateManager();
+        private static readonly LorvaraSerializationManager.LorvaraSerializationType Xml = LorvaraSerializationManager.LorvaraSerializationType.Xml;
+        private static readonly LorvaraCellBeamDefaultTemplateManager Templates = new LorvaraCellBeamDefaultTemplateManager();
 
-        internal static LorvaraSingleBeamModel NewModel(LorvaraCellBeamSingleBeamModelType type, LorvaraDesignCodeType code = LorvaraDesignCodeType.BS5950)
+        /// <summary>
+        /// A model from the default templates, as a host builds it: the surrogates are registered
+        /// first, since the template is copied through them.
+        /// </summary>
+        internal static LorvaraSingleBeamModel NewModel(LorvaraCellBeamSingleBeamModelType type, string name)
         {
             LorvaraCellBeamSurrogateRegistry.Register();
-            return new LorvaraCellBeamSingleBeamModelFactory(Templates).CreateNew(LorvaraCellBeamSingleBeamModelTemplate.FloorComposite,
-                type, code, LorvaraECAnnexType.UK, true);
+            var model = new LorvaraCellBeamSingleBeamModelFactory(Templates).CreateNew(type == LorvaraCellBeamSingleBeamModelType.FENVAVIA
+                ? LorvaraCellBeamSingleBeamModelTemplate.FloorNonComposite : LorvaraCellBeamSingleBeamModelTemplate.FloorComposite, type, LorvaraDesignCodeType.BS5950, LorvaraECAnnexType.UK, true);
+            model.Name = name;
+            return model;
+        }
+
+        internal static string TempFile(string extension)
+        {
+            return Path.Combine(Path.GetTempPath(), Guid.NewGuid() + extension);
+        }
+
+        private static void AssertSameModels(LorvaraCellBeamProject expected, LorvaraCellBeamProject actual)
+        {
+            Assert.Equal(expected.Models.Select(m => m.Name), actual.Models.Select(m => m.Name));
+            for (int i = 0; i < expected.Models.Count; i++)
+                Assert.True(LorvaraCellbeamModelComparer.Instance.Compare(expected.Models[i], actual.Models[i], out string summary), summary);
+        }
+
+        private static LorvaraCellBeamProject TwoBeamProject()
+        {
+            var project = new LorvaraCellBeamProject { Name = "Two beams", Description = "level 1\r\n<north> & south" };
+            var first = NewModel(LorvaraCellBeamSingleBeamModelType.Cellbeam, "B1");
+            LorvaraCellBeamCommandManager.Instance.CommandChangeSpan.Execute(first, 10500.0);
+            first.CellBeam.AddAdditionalLoad(new LorvaraPointLoad { Value = 12000, Location = 2500, LoadSource = LorvaraLoadSource.Dead });
+            project.AddNewModel(null, first);
+            project.AddNewModel(null, NewModel(LorvaraCellBeamSingleBeamModelType.FENVAVIA, "B2"));
+            return project;
         }
 
         [Fact]
-        public void SavedProjectOpensEqual()
+        public void SavedProjectOpensEqualWithItsHeaderAndRefusesUnknownVersions()
         {
-            var project = new LorvaraCellBeamProject { Name = "Two beams", Description = "first\r\nsecond" };
-            var a = NewModel(LorvaraCellBeamSingleBeamModelType.Cellbeam);
-            a.Name = "B1";
-            a.CellBeam.Span = 9000;
-            var b = NewModel(LorvaraCellBeamSingleBeamModelType.Cellbeam);
-            b.Name = "B2";
-            project.AddNewModel(null, a);
-            project.AddNewModel(null, b);
-            string file = Path.Combine(Path.GetTempPath(), Guid.NewGuid() + ".cbxx");
+            var project = TwoBeamProject();
+            byte[] bytes = Enumerable.Range(0, 256).Select(i => (byte)i).ToArray();
+            project.Attachments.Add(new LorvaraCellBeamAttachment { Name = "cxl", FileFormat = LorvaraCellBeamAttachment.LorvaraCellBeamAttachmentFileFormat.Bin, Data = bytes });
+            string file = TempFile(".cbxx");
             var manager = new LorvaraCellBeamProjectFileManager();
-            manager.SaveProject(project, LorvaraSerializationManager.LorvaraSerializationType.Xml, file);
+            manager.SaveProject(project, Xml, file);
 
-            var opened = manager.OpenProject(file, LorvaraSerializationManager.LorvaraSerializationType.Xml);
+            var opened = manager.OpenProject(file, Xml, out LorvaraCellbeamFileInfo info, out string upgradeLog);
+            manager.GetProjectHeaderInfo(file, Xml, out string header, out string version, out string build);
 
-            Assert.Equal(new[] { "B1", "B2" }, opened.Models.Select(m => m.Name));
-            Assert.Equal(9000, opened.Models[0].CellBeam.Span);
-            Assert.True(LorvaraCellbeamModelComparer.Instance.Compare(a, opened.Models[0], out string summary), summary);
-            Assert.True(LorvaraCellbeamModelComparer.Instance.Compare(b, opened.Models[1], out summary), summary);
+            AssertSameModels(project, opened);
+            Assert.Equal(10500, opened.Models[0].CellBeam.Span);
+            Assert.Equal(project.Description, opened.Description);
+            Assert.Equal(bytes, opened.Attachments[0].Data);
+            Assert.Equal("6.0", info.FileSerializationVersion);
+            Assert.Equal("", upgradeLog);
+            Assert.Equal(new[] { "10.3.1", "170" }, new[] { version, build });
+            Assert.Contains("Project Name:Two beams", header);
+            Assert.Contains("Total Units:2", header);
+
+            File.WriteAllText(file, File.ReadAllText(file).Replace("<Version>6.0</Version>", "<Version>2.0</Version>"));
+            Assert.Throws<LorvaraCellBeamVersionException>(() => manager.OpenProject(file, Xml));
+            Assert.False(LorvaraCellBeamProjectFileManager.IsXml(file));
+            File.Delete(file);
+        }
+
+        [Fact]
+        public void CopyToGivesAnEqualModel()
+        {
+            var model = NewModel(LorvaraCellBeamSingleBeamModelType.Cellbeam, "B1");
+            model.CellBeam.Span = 7200;
+            model.CellBeam.SetSupportForcesAndMoments(1, 2, 3, 4, 5, 6, 7, 8, 9, 10, 11, 12, 13, 14, 15, 16, 17, 18, 19, 20, 21, 22, 23, 24);
+            var copy = new LorvaraSingleBeamModel();
+
+            model.CopyTo(copy);
+
+            Assert.True(LorvaraCellbeamModelComparer.Instance.Compare(model, copy, out string summary), summary);
+            Assert.Equal(7200, copy.CellBeam.Span);
+            Assert.Equal(17, copy.CellBeam.LeftEndMoment_construction.Value);
+            Assert.NotSame(model.CellBeam, copy.CellBeam);
+        }
+
+        [Fact]
+        public void LegacyXmlProjectExportsAndImports()
+        {
+            var project = TwoBeamProject();
+            project.Models.RemoveAt(1);
+            string file = TempFile(".xml");
+            LorvaraCellbeamXmlProjectHandler.Save(project, file);
+
+            var imported = new LorvaraCellBeamProjectFileManager().ReadProjectFromXML(file);
+
+            var expected = project.Models[0];
+            var actual = imported.Models.Single();
+            Assert.Equal(expected.Name, actual.Name);
+            Assert.Equal(10500, actual.CellBeam.Span);
+            Assert.Equal(expected.GetProfile().GetTopSecName(), actual.GetProfile().GetTopSecName());
+            Assert.Equal(expected.GetProfile().Diameter, actual.GetProfile().Diameter);
+            Assert.Equal(12000, ((LorvaraPointLoad)actual.CellBeam.Loads.Single()).Value);
             File.Delete(file);
         }
     }
