@@ -285,8 +285,11 @@ namespace Lorvara.CellbeamCbxFileHandler
                slab.Deck.Continuous = cbxFileData.SteelDeck_Continuous;
                // The deck is counted as reinforcement exactly when the file marks it continuous.
                slab.Deck.IncludeAsReinf = cbxFileData.SteelDeck_Continuous;
-               if (cellbeam == false)
+               if (cellbeam == false && slab.Deck.IncludeAsReinf)
+               {
+                  slab.Deck.IncludeAsReinf = false;
                   MessageBox.Show("The saved data assume the deck as reinforcement. This is not allowed in FENVAVIA. Value changed.", m_FileName);
+               }
             }
             else
             {
@@ -829,11 +832,14 @@ namespace Lorvara.CellbeamCbxFileHandler
          profile.Span = beam.Span;
          profile.TopSecGradeType = (SteelGrade)GetGrade(cbxFileData.BeamTopTeeSection_Grade_Name);
          profile.BotSecGradeType = (SteelGrade)GetGrade(cbxFileData.BeamBotTeeSection_Grade_Name);
-         // Diameter, spacing and first opening position come from the first cell. A file with no
-         // cells fails here.
-         profile.Diameter = (Double)cbxFileData.Cells[0].Diameter;
-         profile.Spacing = (Double)cbxFileData.Cells[0].Spacing;
-         profile.FirstWebOpeningDistanceToLeftSupport = (Double)cbxFileData.Cells[0].DistanceFromLeftSupport;
+         // Diameter, spacing and first opening position come from the first cell; a beam with no
+         // cells keeps those of the new profile.
+         if (cbxFileData.Cells.Count > 0)
+         {
+            profile.Diameter = (Double)cbxFileData.Cells[0].Diameter;
+            profile.Spacing = (Double)cbxFileData.Cells[0].Spacing;
+            profile.FirstWebOpeningDistanceToLeftSupport = (Double)cbxFileData.Cells[0].DistanceFromLeftSupport;
+         }
          // The profile derives its own opening layout. Line 876 checks that its count still
          // matches the file.
          profile.WebOpeningTotalNumber = cbxFileData.Cells.Count;
@@ -989,7 +995,8 @@ namespace Lorvara.CellbeamCbxFileHandler
          //2. Collect each opening beam web properties
          SteelGrade Grading = GetGrade(cbxFileData.InfilStiff.grade);
          // The first cell's infill thickness is used for the whole profile.
-         profile.InfilStiffThk = (Double)cbxFileData.Cells[0].InfilStiff.t;
+         if (cbxFileData.Cells.Count > 0)
+            profile.InfilStiffThk = (Double)cbxFileData.Cells[0].InfilStiff.t;
          profile.InfilStiffGrade = (SteelGrade)Grading;
 
          // The minimum depends on the web thicknesses, so it must follow SetSecDim.

@@ -9,12 +9,12 @@ namespace Lorvara.Core.Enums
         MinimumOnly = 1, AutomateMin = MinimumOnly,
         MaximumOnly = 2, AutomateMax = MaximumOnly,
         FixedPoint = 3, AutomateFixed = FixedPoint,
-        Auto = 4,
-        Restricted = 5,
-        Limited = 6,
-        Both = 7,
+        Auto = NotAutomated,
+        Restricted = MaximumOnly,
+        Limited = MinimumOnly,
+        Both = FixedPoint,
         MaxWeb = 8,
         MinEdge = 9,
-        ChangeInMultiplesOf = 10
+        ChangeInMultiplesOf = FixedPoint
     }
 }

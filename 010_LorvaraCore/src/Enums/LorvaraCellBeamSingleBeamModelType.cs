@@ -10,7 +10,7 @@ namespace Lorvara.Core.Enums
         , USFLOORBEAM = FENVAVIA, UltraSlimFloorBeam = FENVAVIA, Plate = PlateBeam, HaunchedPlateGirder = PlateBeam
         , Steel = 10, General = Cellbeam, BritishSteel = Cellbeam, Bare = Cellbeam
         , Default = Cellbeam, Cbx = Cellbeam, BBeam = Cellbeam, Composite = Cellbeam
-        , OptimizedBeam = FENVAVIA, EN = FENVAVIA, Plug = FENVAVIA, TransverseBeam = 5
+        , OptimizedBeam = FENVAVIA, EN = FENVAVIA, Plug = FENVAVIA, TransverseBeam = FENVAVIA
         , SECTION_ASSESSMENT = 6
     }
 }

@@ -1,0 +1,107 @@
+using System.IO;
+using System.Linq;
+using System.Windows.Forms;
+using Lorvara.BeamModelCommands.ModelCommands;
+using Lorvara.CellbeamCbxFileHandler;
+using Lorvara.CellbeamModel.ModelData.Bay;
+using Lorvara.CellbeamModel.ModelData.Composite;
+using Lorvara.CellbeamModel.ModelData.Load;
+using Lorvara.CellbeamModel.ModelExtensions;
+using Lorvara.Core.Enums;
+using Xunit;
+
+namespace Lorvara.Tests
+{
+    public class CbxTests
+    {
+        private static LorvaraSingleBeamModel Loaded(LorvaraCellBeamSingleBeamModelType type)
+        {
+            var model = ProjectFileTests.NewModel(type, "B1");
+            LorvaraCellBeamCommandManager.Instance.CommandChangeSpan.Execute(model, 9600.0);
+            LorvaraCellBeamCommandManager.Instance.CommandResetStudSpacing.Execute(model, null);
+            model.CellBeam.AddAdditionalLoad(new LorvaraPointLoad { Value = 12000, Location = 2500, LoadSource = LorvaraLoadSource.Dead });
+            model.CellBeam.AddAdditionalLoad(new LorvaraDistributedLoad { Value1 = 4, Value2 = 4, Location1 = 1000, Location2 = 6000, LoadSource = LorvaraLoadSource.Live });
+            model.CellBeam.SetSupportForcesAndMoments(1000, 2e6, 3e6, 4000, 5e6, 6e6, 7000, 8e6, 9e6, 10000, 11e6, 12e6,
+                0, 0, 0, 0, 0, 0, 19000, 20e6, 21e6, 22000, 23e6, 24e6);
+            return model;
+        }
+
+        /// <summary>
+        /// Exports the model as the program does, then imports the file into a fresh model of the
+        /// same kind, answering every prompt with yes.
+        /// </summary>
+        private static LorvaraSingleBeamModel ExportAndImport(LorvaraSingleBeamModel model, string extension)
+        {
+            string path = ProjectFileTests.TempFile("");
+            new LorvaraCellBeamCbxFileExportHandler().WriteBeamModelData(path, model, "");
+            var fresh = ProjectFileTests.NewModel(model.ModelBeamType, "fresh");
+            new LorvaraCellBeamCbxFileImportHandler().SetBeamModelData(path + extension, fresh, (id, text, title, buttons, icon) => DialogResult.Yes);
+            File.Delete(path + extension);
+            return fresh;
+        }
+
+        /// <summary>
+        /// The file holds single-precision values in m and kN, so values are compared to 0.01 mm.
+        /// </summary>
+        private static void AssertNear(double[] expected, double[] actual)
+        {
+            Assert.Equal(expected.Select(v => System.Math.Round(v, 2)), actual.Select(v => System.Math.Round(v, 2)));
+        }
+
+        private static double[] EndForces(LorvaraBeamElement beam)
+        {
+            return typeof(LorvaraBeamElement).GetProperties().Where(p => p.PropertyType == typeof(LorvaraPointLoad))
+                .Select(p => ((LorvaraPointLoad)p.GetValue(beam)).Value).ToArray();
+        }
+
+        private static void AssertSameBeam(LorvaraSingleBeamModel x, LorvaraSingleBeamModel y)
+        {
+            AssertNear(new[] { x.CellBeam.Span }, new[] { y.CellBeam.Span });
+            var px = x.GetProfile();
+            var py = y.GetProfile();
+            int n = px.ActualWebOpeningTotalNumber;
+            Assert.Equal(new object[] { px.GetTopSecName(), px.GetBotSecName(), n, n == 0 ? 0 : px.Diameter, n == 0 ? 0 : px.Spacing },
+                new object[] { py.GetTopSecName(), py.GetBotSecName(), py.ActualWebOpeningTotalNumber, n == 0 ? 0 : py.Diameter, n == 0 ? 0 : py.Spacing });
+            var sx = (LorvaraConcreteSlabBase)x.SlabDetails;
+            var sy = (LorvaraConcreteSlabBase)y.SlabDetails;
+            Assert.Equal(new object[] { sx.SlabType, sx.OverAllDepth, sx.ConcreteType, sx.MeshArea }, new object[] { sy.SlabType, sy.OverAllDepth, sy.ConcreteType, sy.MeshArea });
+            Assert.Equal(x.GetDeckSlab().Deck.Name, y.GetDeckSlab().Deck.Name);
+            var tx = x.CellBeam.StudArrangement;
+            var ty = y.CellBeam.StudArrangement;
+            Assert.Equal(new object[] { tx.Type, tx.Diameter, tx.Height }, new object[] { ty.Type, ty.Diameter, ty.Height });
+            Assert.Equal(tx.NumberInTroughOrGroup, ty.NumberInTroughOrGroup);
+            Assert.Equal(x.CellBeam.Loads.Select(l => l.LoadSource.Id), y.CellBeam.Loads.Select(l => l.LoadSource.Id));
+            var point = (LorvaraPointLoad)y.CellBeam.Loads[0];
+            var udl = (LorvaraDistributedLoad)y.CellBeam.Loads[1];
+            Assert.Equal(new[] { 12000.0, 2500, 4, 4, 1000, 6000 }, new[] { point.Value, point.Location, udl.Value1, udl.Value2, udl.Location1, udl.Location2 });
+            // The end forces of every load (no construction or exceptional snow ones: the file has none).
+            AssertNear(EndForces(x.CellBeam), EndForces(y.CellBeam));
+            var rx = x.CellBeam.Restraints;
+            var ry = y.CellBeam.Restraints;
+            Assert.Equal(new object[] { rx.TopType, rx.BottomType, rx.DefaultTopSpacing, rx.DefaultBottomSpacing }, new object[] { ry.TopType, ry.BottomType, ry.DefaultTopSpacing, ry.DefaultBottomSpacing });
+        }
+
+        [Fact]
+        public void CellbeamModelComesBackFromCbx()
+        {
+            var model = Loaded(LorvaraCellBeamSingleBeamModelType.Cellbeam);
+            AssertSameBeam(model, ExportAndImport(model, ".cbx"));
+        }
+
+        [Fact]
+        public void FenvaviaModelComesBackFromItsText()
+        {
+            var model = Loaded(LorvaraCellBeamSingleBeamModelType.FENVAVIA);
+            AssertSameBeam(model, ExportAndImport(model, ".fenvavia"));
+        }
+
+        [Fact]
+        public void BeamWithNoCellsComesBack()
+        {
+            var model = Loaded(LorvaraCellBeamSingleBeamModelType.Cellbeam);
+            LorvaraCellBeamCommandManager.Instance.CommandChangeCellsNumber.Execute(model, 0);
+            Assert.Equal(0, model.GetProfile().ActualWebOpeningTotalNumber);
+            AssertSameBeam(model, ExportAndImport(model, ".cbx"));
+        }
+    }
+}
