@@ -19,6 +19,13 @@ namespace Lorvara.Tests
             var model = ProjectFileTests.NewModel(type, "B1");
             LorvaraCellBeamCommandManager.Instance.CommandChangeSpan.Execute(model, 9600.0);
             LorvaraCellBeamCommandManager.Instance.CommandResetStudSpacing.Execute(model, null);
+            // A floor beam takes no wind or minimum-dead combinations: the import would tell the user.
+            for (int i = model.LoadCases.Count - 1; i >= 0; i--)
+            {
+                var comb = (LorvaraLoadCombination)model.LoadCases[i].LoadCombination;
+                if (comb.SafetyPartialWindDownFactor != 0 || comb.SafetyPartialWindUpFactor != 0 || comb.UseMinDeadLoad)
+                    LorvaraCellBeamCommandManager.Instance.CommandRemoveLoadComb.Execute(model, i);
+            }
             model.CellBeam.AddAdditionalLoad(new LorvaraPointLoad { Value = 12000, Location = 2500, LoadSource = LorvaraLoadSource.Dead });
             model.CellBeam.AddAdditionalLoad(new LorvaraDistributedLoad { Value1 = 4, Value2 = 4, Location1 = 1000, Location2 = 6000, LoadSource = LorvaraLoadSource.Live });
             model.CellBeam.SetSupportForcesAndMoments(1000, 2e6, 3e6, 4000, 5e6, 6e6, 7000, 8e6, 9e6, 10000, 11e6, 12e6,
@@ -68,8 +75,9 @@ namespace Lorvara.Tests
             Assert.Equal(x.GetDeckSlab().Deck.Name, y.GetDeckSlab().Deck.Name);
             var tx = x.CellBeam.StudArrangement;
             var ty = y.CellBeam.StudArrangement;
-            Assert.Equal(new object[] { tx.Type, tx.Diameter, tx.Height }, new object[] { ty.Type, ty.Diameter, ty.Height });
-            Assert.Equal(tx.NumberInTroughOrGroup, ty.NumberInTroughOrGroup);
+            Assert.Equal(tx == null, ty == null);
+            if (tx != null)
+                Assert.Equal(new object[] { tx.Type, tx.Diameter, tx.Height, tx.NumberInTroughOrGroup }, new object[] { ty.Type, ty.Diameter, ty.Height, ty.NumberInTroughOrGroup });
             Assert.Equal(x.CellBeam.Loads.Select(l => l.LoadSource.Id), y.CellBeam.Loads.Select(l => l.LoadSource.Id));
             var point = (LorvaraPointLoad)y.CellBeam.Loads[0];
             var udl = (LorvaraDistributedLoad)y.CellBeam.Loads[1];
