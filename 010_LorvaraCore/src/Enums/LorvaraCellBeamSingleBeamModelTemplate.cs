@@ -17,6 +17,5 @@ namespace Lorvara.Core.Enums
         RoofDoubleTaper,
         CantileverStandard, 
         CantileverTapered
-        , SteelI = Empty, StandardRafter = RoofStandardRafter, CurvedRafter = RoofCurvedBeam, FloorNonCompositeFENVAVIA = FloorNonComposite
     }
 }

@@ -22,6 +22,5 @@ namespace Lorvara.Core.Enums
         Undefined = -1
         , Brazil = 6, Czech = 7, DK = 8, FI = 9
         , India = 10, NO = 11, SE = 12, UnitedStates = 13
-        , Unknown = Undefined
     }
 }
