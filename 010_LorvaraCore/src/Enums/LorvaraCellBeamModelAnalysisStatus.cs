@@ -16,5 +16,7 @@ namespace Lorvara.Core.Enums
         Failed,
         NotAnalysed
         , NoAnalysis = NotAnalysed, Analysed = Passed, ANALYSIS_SUCCEED = Passed, WarningsExist = Passed, ANALYSIS_FAILED = Failed
+        , NoAnalysis = NotAnalysed, Analysed = Passed, ANALYSIS_SUCCEED = Passed, WarningsExist = 3
+        , ANALYSIS_FAILED = Failed
     }
 }

@@ -12,5 +12,7 @@ namespace Lorvara.Core.Enums
         Ultimate, Serviceability
         , ULS = Ultimate, SLS = Serviceability, Servicibility = Serviceability, ULS_Flexural = Ultimate
         , SrAbove = Ultimate
+        , ULS = Ultimate, SLS = Serviceability, Servicibility = Serviceability, ULS_Flexural = 10
+        , SrAbove = 11
     }
 }
