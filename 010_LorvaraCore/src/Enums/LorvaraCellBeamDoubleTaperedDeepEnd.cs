@@ -10,7 +10,6 @@ namespace Lorvara.Core.Enums
     {
         Support,
         MidSpan
-        , LEFT = Support, Left = Support, CST_LEFT = Support, RIGHT = MidSpan, Right = MidSpan
         , LEFT = Support, Left = Support, CST_LEFT = Support, RIGHT = MidSpan
         , Right = MidSpan
     }

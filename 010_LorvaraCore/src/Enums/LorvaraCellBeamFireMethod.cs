@@ -13,7 +13,6 @@ namespace Lorvara.Core.Enums
         VerV8, 
         [LorvaraEnumStringValue("EN 13381-9 Fire Procedure")]
         prEN13381
-        , EXPLICIT_PIT_TEMP = prEN13381, Radiation = VerV8, Dimensional = VerV8
         , EXPLICIT_PIT_TEMP = VerV8, Radiation = VerV8, Dimensional = VerV8
     }
 }

@@ -20,7 +20,6 @@ namespace Lorvara.Core.Enums
         HVB125,
         [LorvaraEnumStringValue("X-HVB 140")]
         HVB140,
-        HVB = HVB50, HVM = HVB80, HVL = HVB95, HDG = HVB110, HDM = HVB125, HDLSnoopy = HVB140,
         HVB = HVB50, HVM = HVB80, HVL = HVB95, HDG = HVB110,
         HDM = HVB125, HDLSnoopy = HVB140,
     }

@@ -15,7 +15,6 @@ namespace Lorvara.Core.Enums
         Passed,
         Failed,
         NotAnalysed
-        , NoAnalysis = NotAnalysed, Analysed = Passed, ANALYSIS_SUCCEED = Passed, WarningsExist = Passed, ANALYSIS_FAILED = Failed
         , NoAnalysis = NotAnalysed, Analysed = Passed, ANALYSIS_SUCCEED = Passed, WarningsExist = 3
         , ANALYSIS_FAILED = Failed
     }

@@ -13,7 +13,6 @@ namespace Lorvara.Core.Enums
         NonStandard = 0,
         [LorvaraEnumStringValue("Ribbon Cut")]
         RibbonCut = 1
-        , NONE = NonStandard, Manual = NonStandard, User = NonStandard, RIBBON_CUT = RibbonCut, Rib = RibbonCut, FromSection = RibbonCut, Standard = RibbonCut, SectionOfStandardDepth = RibbonCut, PARALLEL_TOPFLANGE = RibbonCut, Single = RibbonCut
         , NONE = NonStandard, Manual = NonStandard, User = 3, RIBBON_CUT = RibbonCut
         , Rib = RibbonCut, FromSection = RibbonCut, Standard = 2, SectionOfStandardDepth = RibbonCut
         , PARALLEL_TOPFLANGE = RibbonCut, Single = 4

@@ -19,7 +19,6 @@ namespace Lorvara.Core.Enums
         DoubleTaper = 3,
         Curved = 4,
         UnKown = 5
-        , WebOpenings = SinglePrismatic, PRISMATIC = SinglePrismatic, SINGLEPRISMATIC = SinglePrismatic, Prismatic = SinglePrismatic, RECTANGULAR = SinglePrismatic, DOUBLEPRISMATIC = DoublePrismatic, WebOpenings_Tapered = SingleTaper, MONO_TAPERED = SingleTaper, Single_Tapered = SingleTaper, SingleTapered = SingleTaper, SINGLE_TAPERED = SingleTaper, Tapered = SingleTaper, WebOpenings_DoubleTapered = DoubleTaper, DOUBLETAPERED = DoubleTaper, DOUBLY_TAPERED = DoubleTaper, Double_Tapered = DoubleTaper, DoubleTapered = DoubleTaper, DOUBLE_TAPERED = DoubleTaper, DTapered = DoubleTaper, WebOpenings_Curved = Curved, CURVED = Curved, CAMBERED = Curved, BI_CURVED = 6, Inverted_Double_Tapered = 7, TaperedPastCenter = 8, HotRolled = 9, WeldedSymmetric = 10, WeldedAsymmetric = 11, WeldedTee = 12, WeldedAngle = 13, FixedSingleSegmentAngleSection = 14, FixedSingleSegmentBoxSection = 15, FixedSingleSegmentColdformedBoxSection = 16, PlateGirderABCTakeOffs = 17, SingleTaperTubular = 18
         , WebOpenings = SinglePrismatic, PRISMATIC = SinglePrismatic, SINGLEPRISMATIC = SinglePrismatic, Prismatic = SinglePrismatic
         , RECTANGULAR = SinglePrismatic, DOUBLEPRISMATIC = DoublePrismatic, WebOpenings_Tapered = SingleTaper, MONO_TAPERED = SingleTaper
         , Single_Tapered = SingleTaper, SingleTapered = SingleTaper, SINGLE_TAPERED = SingleTaper, Tapered = SingleTaper

@@ -11,8 +11,6 @@ namespace Lorvara.Core.Enums
         Top, 
         Bottom, 
         Full
-        , Both = Full, WholeBeam = Full
-        , WeakAxis = Full
         , Both = Full, WholeBeam = Full, WeakAxis = Full
     }
 }

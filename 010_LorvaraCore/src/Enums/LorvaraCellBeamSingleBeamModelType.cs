@@ -6,8 +6,6 @@ namespace Lorvara.Core.Enums
     public enum LorvaraCellBeamSingleBeamModelType
     {
         Cellbeam, FENVAVIA, PlateBeam, Undefined
-        , UBPFC = Cellbeam, CELLBEAM = Cellbeam, Cell = Cellbeam, Compsite = Cellbeam, USFLOORBEAM = FENVAVIA, UltraSlimFloorBeam = FENVAVIA, Plate = PlateBeam, HaunchedPlateGirder = PlateBeam, Steel = 4
-        , General = Cellbeam, BritishSteel = Cellbeam, Bare = Cellbeam, Default = Cellbeam, Cbx = Cellbeam, BBeam = Cellbeam, Composite = Cellbeam, OptimizedBeam = FENVAVIA, EN = FENVAVIA, Plug = FENVAVIA, TransverseBeam = 5, SECTION_ASSESSMENT = 6
         , UBPFC = Cellbeam, CELLBEAM = Cellbeam, Cell = Cellbeam, Compsite = Cellbeam
         , USFLOORBEAM = FENVAVIA, UltraSlimFloorBeam = FENVAVIA, Plate = PlateBeam, HaunchedPlateGirder = PlateBeam
         , Steel = 10, General = Cellbeam, BritishSteel = Cellbeam, Bare = Cellbeam

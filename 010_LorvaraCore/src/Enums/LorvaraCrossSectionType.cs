@@ -49,7 +49,6 @@ namespace Lorvara.Core.Enums
         CHSColdFormed = 518,
         CHSHotFinished = 519,
         Undefined = -1
-        , WB = UB, WC = UC, WBAutomatic = AdvanceUKB, WBNonAutomatic = NonAdvanceUB, WCAutomatic = AdvanceUKC, WCNonAutomatic = NonAdvanceUC, UKB = NonAdvanceUB, UKC = NonAdvanceUC, UNIVERSAL_BEAM = UB, Asymmetric = ASTM, Invalid = Undefined, Custom = General, I = UB, H = UC, CHS = CHSColdFormed, SHS = SHSColdFormed, RibbonCut = 1024, RibbonCut_SinglebeamSingleSided = 2048
         , WB = UB, WC = UC, WBAutomatic = AdvanceUKB, WBNonAutomatic = NonAdvanceUB
         , WCAutomatic = AdvanceUKC, WCNonAutomatic = NonAdvanceUC, UKB = NonAdvanceUB, UKC = NonAdvanceUC
         , UNIVERSAL_BEAM = UB, Asymmetric = ASTM, Invalid = Undefined, Custom = General

@@ -15,8 +15,6 @@ namespace Lorvara.Core.Enums
         BS5950, 
         [LorvaraEnumStringValue("Eurocodes")]
         EC
-        , BS = BS5950, BritishStandards = BS5950, Eurocode = EC, Eurocodes = EC
-        , DC_PD6687_2010 = EC, EC4Plus = EC, LORVARA_P350 = BS5950
         , EC4Plus = 10, LORVARA_P350 = 11, BS = BS5950, BritishStandards = BS5950
         , Eurocode = EC, Eurocodes = EC, DC_PD6687_2010 = EC
     }

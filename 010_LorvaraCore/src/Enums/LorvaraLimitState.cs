@@ -10,8 +10,6 @@ namespace Lorvara.Core.Enums
     public enum LorvaraLimitState
     {
         Ultimate, Serviceability
-        , ULS = Ultimate, SLS = Serviceability, Servicibility = Serviceability, ULS_Flexural = Ultimate
-        , SrAbove = Ultimate
         , ULS = Ultimate, SLS = Serviceability, Servicibility = Serviceability, ULS_Flexural = 10
         , SrAbove = 11
     }

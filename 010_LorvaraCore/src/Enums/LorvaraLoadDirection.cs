@@ -13,8 +13,6 @@ namespace Lorvara.Core.Enums
         /// set.
         /// </summary>
         GLOBALX, GLOBALY, GLOBALZ, LOCALX, LOCALY, LOCALZ, UnKnown
-        , XYZ = 7
-        , LD_VERT = GLOBALZ, LD_HORZ = GLOBALY, LD_Torsion = LOCALX
         , XYZ = 10, LD_VERT = GLOBALZ, LD_HORZ = GLOBALY, LD_Torsion = LOCALX
     }
 }

@@ -6,9 +6,6 @@ namespace Lorvara.Core.Enums
     public enum LorvaraLoadType
     {
         Force, Moment, Torque, UnDefined = -1
-        , LT_Force = Force, LtMoment = Moment, EnumConcentratedMoment = Moment, LtTorsion = Torque, EnumNone = UnDefined
-        , Point = 3, Uniform = 4
-        , Direct = 5, DirectLoad = Direct, External = Direct, CharacteristicValue = 6, DesignValue = 7
         , LT_Force = Force, LtMoment = Moment, EnumConcentratedMoment = Moment, LtTorsion = Torque
         , EnumNone = UnDefined, Point = Force, Uniform = Force, Direct = 5
         , DirectLoad = Direct, External = Direct, CharacteristicValue = 6, DesignValue = 7

@@ -10,8 +10,6 @@ namespace Lorvara.Core.Enums
 
     {
         Bar, Mesh
-        , Bars = Bar, PCUBars = Bar, PCUMeshandBar = Mesh
-        , Punched = Bar
         , Bars = Bar, PCUBars = Bar, PCUMeshandBar = Mesh, Punched = Bar
         , crControlled = Bar
     }

@@ -20,9 +20,6 @@ namespace Lorvara.Core.Enums
         [LorvaraEnumStringValue("No Slab")]
         NoSlab = 4,
         Unkown = -1
-        , Deck = Decking, ConcreteDecking = Decking, ST_ConcreteDecking = Decking, DeckSlab = Decking, DecingSlab = Decking, LORVARA_DECKING_SLAB = Decking, ConcreteSlabOnDeckingShearConnection = Decking, SolidSlab = Solid, SolidConcreteSlab = Solid, InSitu = Solid, SolidPrecast = PCSolidUnit, PrecastSolid = PCSolidUnit, SolidPU = PCSolidUnit, SolidPUConcreteSlab = PCSolidUnit, Hollowcore = PCHollowCoreUnit, HollowCore = PCHollowCoreUnit, HollowCoreUnit = PCHollowCoreUnit, HollowCorePrecast = PCHollowCoreUnit, HollowCoreConcreteSlab = PCHollowCoreUnit, PrecastHCWithTop = PCHollowCoreUnit, LORVARA_HOLLOWCORE_SLAB = PCHollowCoreUnit, None = NoSlab, Continuous = NoSlab
-        , Beam = PCSolidUnit, Precast = PCSolidUnit
-        , PrecastUnit = PCSolidUnit, LORVARA_BESPOKE_SLAB = Solid, ST_Hyntd = Decking, OneWay = PCHollowCoreUnit, ComBeam = 5, FullTrough = 6, Trough = 7, Tightfix = 8, Standard = 9
         , Deck = Decking, ConcreteDecking = Decking, ST_ConcreteDecking = Decking, DeckSlab = Decking
         , DecingSlab = Decking, LORVARA_DECKING_SLAB = Decking, ConcreteSlabOnDeckingShearConnection = Decking, SolidSlab = Solid
         , SolidConcreteSlab = Solid, InSitu = Solid, SolidPrecast = PCSolidUnit, PrecastSolid = PCSolidUnit

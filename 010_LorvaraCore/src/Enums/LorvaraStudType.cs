@@ -16,9 +16,6 @@ namespace Lorvara.Core.Enums
         HVB = 2, 
         [LorvaraEnumStringValue("Pre-Welded")]
         PreWelded = 3
-        , Hilti = HVB, Welded = Nelson, Standard = PreWelded, CustomWelded = PreWelded, Unknown = Unkwon, Invalid = Unkwon
-        , HRC = 4, Timber = 5
-        , Halfen = 6
         , Hilti = HVB, Welded = Nelson, Standard = Nelson, CustomWelded = PreWelded
         , Unknown = Unkwon, Invalid = Unkwon, HRC = PreWelded, Timber = 4
         , Halfen = 5

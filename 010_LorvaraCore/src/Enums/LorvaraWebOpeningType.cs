@@ -17,9 +17,6 @@ namespace Lorvara.Core.Enums
         [LorvaraEnumStringValue("Elongated x3")]
         Elongated3 = 3,
         Unknown = -1
-        , CIRCULAR = Circular, CircularStandard = Circular, RECTANGULAR = Rectangular, ELONGATED = Elongated2, Elongated = Elongated2, Elong = Elongated2, TwoCellsElongated = Elongated2, ThreeCellsElongated = Elongated3, Elongated3CellElongated = Elongated3, ElongatedRef3 = Elongated3, None = Unknown, Invalid = Unknown, Elongated3CellToothed = 4
-        , RoundedCorner = Rectangular, Elongated_Rounded = Elongated2
-        , ElongatedRef6 = Elongated2, Partly = 5
         , CIRCULAR = Circular, CircularStandard = Circular, RECTANGULAR = Rectangular, ELONGATED = Elongated2
         , Elongated = Elongated2, Elong = Elongated2, TwoCellsElongated = Elongated2, ThreeCellsElongated = Elongated3
         , Elongated3CellElongated = Elongated3, ElongatedRef3 = Elongated3, None = Unknown, Invalid = Unknown
