@@ -68,7 +68,9 @@ namespace Lorvara.BeamConfigurations
                     Add(combs, "EN1990 6.10 imposed leading", LorvaraLimitState.Ultimate, gG, GammaQ, GammaQ * psiS, GammaQ * psiW, 0, false);
                     Add(combs, "EN1990 6.10 wind leading", LorvaraLimitState.Ultimate, gG, GammaQ * psi0, GammaQ * psiS, GammaQ, 0, false);
                 }
-                Add(combs, "EN1990 6.10 uplift", LorvaraLimitState.Ultimate, GetGammaGInf(annex), 0, 0, 0, GammaQ, true);
+                // The minimum dead load is the favourable permanent action; a min-dead-load
+                // combination always takes 1.0 on it (the combination sets that itself).
+                Add(combs, "EN1990 6.10 uplift", LorvaraLimitState.Ultimate, 1, 0, 0, 0, GammaQ, true);
                 AddFire(combs, model);
                 Add(combs, "EN1990 6.14b imposed leading", LorvaraLimitState.Serviceability, 1, 1, psiS, psiW, 0, false);
                 Add(combs, "EN1990 6.14b wind leading", LorvaraLimitState.Serviceability, 1, psi0, psiS, 1, 0, false);
@@ -140,12 +142,6 @@ namespace Lorvara.BeamConfigurations
         public static double GetGammaGSupB(LorvaraECAnnexType annex)
         {
             return annex == LorvaraECAnnexType.Netherlands ? 1.2 : 1.25;
-        }
-
-        /// <summary>gamma G,inf: 0.9 in the NL NA, 1.0 otherwise.</summary>
-        public static double GetGammaGInf(LorvaraECAnnexType annex)
-        {
-            return annex == LorvaraECAnnexType.Netherlands ? 0.9 : 1.0;
         }
 
         /// <summary>
