@@ -46,111 +46,73 @@ namespace Lorvara.BeamModelCommands.ModelCommands.GeneralArrangement
     /// <summary>
     /// Parameter: LorvaraTransverseBeam[] (an empty array removes them all), in order of location.
     /// </summary>
-    public class LorvaraCellBeamCommandChangeTransverseBeams : LorvaraCellBeamModelCommand
+    public class LorvaraCellBeamCommandChangeTransverseBeams : LorvaraCellBeamGAValueCommand
     {
         public static readonly string KEY = LorvaraSingleBeamModel.__TransverseBeams;
 
         public override string Key => KEY;
 
-        public override LorvaraCellBeamCommandResults Execute(LorvaraSingleBeamModel model, object parameter)
+        protected override void SetValue(LorvaraSingleBeamModel model, object value)
         {
             var beams = new LorvaraObjCollectionBase<LorvaraTransverseBeam>();
-            beams.AddRange((IEnumerable<LorvaraTransverseBeam>)parameter);
+            beams.AddRange((IEnumerable<LorvaraTransverseBeam>)value);
             model.TransverseBeams = beams;
             model.ConnectToChildChangeEvents();
 
             // The stud zones end at the transverse beams, so they are reset before the sides are
             // revised.
             LorvaraCellBeamCommandManager.Instance.CommandResetStudZoneOnly.Execute(model, null);
-            ReviseAfterGAChanges(model);
-
-            return GeneralArrangementResults.AfterGAChanges();
         }
     }
 
     /// <summary>
     /// Parameter: bool
     /// </summary>
-    public class LorvaraCellBeamCommandChangeSide1Perpendicular : LorvaraCellBeamModelCommand
+    public class LorvaraCellBeamCommandChangeSide1Perpendicular : LorvaraCellBeamGAValueCommand
     {
         public static readonly string KEY = LorvaraSingleBeamModel.__Side1Perpendicular;
-
         public override string Key => KEY;
-
-        public override LorvaraCellBeamCommandResults Execute(LorvaraSingleBeamModel model, object parameter)
-        {
-            model.Side1Perpendicular = (bool)parameter;
-            ReviseAfterGAChanges(model);
-            return GeneralArrangementResults.AfterGAChanges();
-        }
+        protected override void SetValue(LorvaraSingleBeamModel model, object value) { model.Side1Perpendicular = (bool)value; }
     }
 
     /// <summary>
     /// Parameter: bool
     /// </summary>
-    public class LorvaraCellBeamCommandChangeSide2Perpendicular : LorvaraCellBeamModelCommand
+    public class LorvaraCellBeamCommandChangeSide2Perpendicular : LorvaraCellBeamGAValueCommand
     {
         public static readonly string KEY = LorvaraSingleBeamModel.__Side2Perpendicular;
-
         public override string Key => KEY;
-
-        public override LorvaraCellBeamCommandResults Execute(LorvaraSingleBeamModel model, object parameter)
-        {
-            model.Side2Perpendicular = (bool)parameter;
-            ReviseAfterGAChanges(model);
-            return GeneralArrangementResults.AfterGAChanges();
-        }
+        protected override void SetValue(LorvaraSingleBeamModel model, object value) { model.Side2Perpendicular = (bool)value; }
     }
 
     /// <summary>
     /// Parameter: double, the floor spacing on side 1 (mm); zero means no floor on that side.
     /// </summary>
-    public class LorvaraCellBeamCommandChangeFloorSide1Spacing : LorvaraCellBeamModelCommand
+    public class LorvaraCellBeamCommandChangeFloorSide1Spacing : LorvaraCellBeamGAValueCommand
     {
         public static readonly string KEY = LorvaraSingleBeamModel.__FloorSide1Spacing;
-
         public override string Key => KEY;
-
-        public override LorvaraCellBeamCommandResults Execute(LorvaraSingleBeamModel model, object parameter)
-        {
-            model.FloorSide1Spacing = GeneralArrangementResults.CheckSpacing((double)parameter, KEY);
-            ReviseAfterGAChanges(model);
-            return GeneralArrangementResults.AfterGAChanges();
-        }
+        protected override void SetValue(LorvaraSingleBeamModel model, object value) { model.FloorSide1Spacing = GeneralArrangementResults.CheckSpacing((double)value, KEY); }
     }
 
     /// <summary>
     /// Parameter: double, the floor spacing on side 2 (mm).
     /// </summary>
-    public class LorvaraCellBeamCommandChangeFloorSide2Spacing : LorvaraCellBeamModelCommand
+    public class LorvaraCellBeamCommandChangeFloorSide2Spacing : LorvaraCellBeamGAValueCommand
     {
         public static readonly string KEY = LorvaraSingleBeamModel.__FloorSide2Spacing;
-
         public override string Key => KEY;
-
-        public override LorvaraCellBeamCommandResults Execute(LorvaraSingleBeamModel model, object parameter)
-        {
-            model.FloorSide2Spacing = GeneralArrangementResults.CheckSpacing((double)parameter, KEY);
-            ReviseAfterGAChanges(model);
-            return GeneralArrangementResults.AfterGAChanges();
-        }
+        protected override void SetValue(LorvaraSingleBeamModel model, object value) { model.FloorSide2Spacing = GeneralArrangementResults.CheckSpacing((double)value, KEY); }
     }
 
     /// <summary>
     /// Parameter: bool, true for an edge beam.
     /// </summary>
-    public class LorvaraCellBeamCommandChangeEdgeElement : LorvaraCellBeamModelCommand
+    public class LorvaraCellBeamCommandChangeEdgeElement : LorvaraCellBeamGAValueCommand
     {
         public static readonly string KEY = LorvaraBeamElement.__EdgeElement;
-
         public override string Key => KEY;
-
-        public override LorvaraCellBeamCommandResults Execute(LorvaraSingleBeamModel model, object parameter)
-        {
-            model.CellBeam.EdgeElement = (bool)parameter;
-            ReviseAfterGAChanges(model);
-            return GeneralArrangementResults.AfterGAChanges();
-        }
+        protected override void SetValue(LorvaraSingleBeamModel model, object value) { model.CellBeam.EdgeElement = (bool)value; }
     }
 
     /// <summary>
@@ -176,6 +138,22 @@ namespace Lorvara.BeamModelCommands.ModelCommands.GeneralArrangement
                 LorvaraCellBeamModelDataGroups.AutomateData,
                 LorvaraCellBeamModelDataGroups.LoadCombinationsData,
                 LorvaraCellBeamModelDataGroups.MiscData);
+        }
+    }
+
+    /// <summary>
+    /// Base of the commands that set one general arrangement value from the parameter and then
+    /// revise what depends on the arrangement.
+    /// </summary>
+    public abstract class LorvaraCellBeamGAValueCommand : LorvaraCellBeamModelCommand
+    {
+        protected abstract void SetValue(LorvaraSingleBeamModel model, object value);
+
+        public override LorvaraCellBeamCommandResults Execute(LorvaraSingleBeamModel model, object parameter)
+        {
+            SetValue(model, parameter);
+            ReviseAfterGAChanges(model);
+            return GeneralArrangementResults.AfterGAChanges();
         }
     }
 

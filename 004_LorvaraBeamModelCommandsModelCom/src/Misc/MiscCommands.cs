@@ -28,17 +28,11 @@ namespace Lorvara.BeamModelCommands.ModelCommands.Misc
     /// <summary>
     /// Parameter: LorvaraCellBeamFireMethod
     /// </summary>
-    public class LorvaraCellBeamCommandChangeFireMethod : LorvaraCellBeamModelCommand
+    public class LorvaraCellBeamCommandChangeFireMethod : LorvaraCellBeamMiscValueCommand
     {
         public static readonly string KEY = LorvaraSingleBeamModel.__FireMethod;
-
         public override string Key => KEY;
-
-        public override LorvaraCellBeamCommandResults Execute(LorvaraSingleBeamModel model, object parameter)
-        {
-            model.FireMethod = (LorvaraCellBeamFireMethod)parameter;
-            return new LorvaraCellBeamCommandResults(LorvaraCellBeamModelDataGroups.MiscData);
-        }
+        protected override void SetValue(LorvaraSingleBeamModel model, object value) { model.FireMethod = (LorvaraCellBeamFireMethod)value; }
     }
 
     /// <summary>
@@ -83,33 +77,21 @@ namespace Lorvara.BeamModelCommands.ModelCommands.Misc
     /// <summary>
     /// Parameter: double, the site altitude (m).
     /// </summary>
-    public class LorvaraCellBeamCommandChangeAltitude : LorvaraCellBeamModelCommand
+    public class LorvaraCellBeamCommandChangeAltitude : LorvaraCellBeamMiscValueCommand
     {
         public static readonly string KEY = LorvaraSingleBeamModel.__Altitude;
-
         public override string Key => KEY;
-
-        public override LorvaraCellBeamCommandResults Execute(LorvaraSingleBeamModel model, object parameter)
-        {
-            model.Altitude = (double)parameter;
-            return new LorvaraCellBeamCommandResults(LorvaraCellBeamModelDataGroups.MiscData);
-        }
+        protected override void SetValue(LorvaraSingleBeamModel model, object value) { model.Altitude = (double)value; }
     }
 
     /// <summary>
     /// Parameter: double
     /// </summary>
-    public class LorvaraCellBeamCommandChangeImposedAsPermanentRatio : LorvaraCellBeamModelCommand
+    public class LorvaraCellBeamCommandChangeImposedAsPermanentRatio : LorvaraCellBeamMiscValueCommand
     {
         public static readonly string KEY = LorvaraSingleBeamModel.__ImposedAsPermanentRatio;
-
         public override string Key => KEY;
-
-        public override LorvaraCellBeamCommandResults Execute(LorvaraSingleBeamModel model, object parameter)
-        {
-            model.ImposedAsPermanentRatio = (double)parameter;
-            return new LorvaraCellBeamCommandResults(LorvaraCellBeamModelDataGroups.MiscData);
-        }
+        protected override void SetValue(LorvaraSingleBeamModel model, object value) { model.ImposedAsPermanentRatio = (double)value; }
     }
 
     /// <summary>
@@ -149,17 +131,11 @@ namespace Lorvara.BeamModelCommands.ModelCommands.Misc
     /// <summary>
     /// Parameter: double, the span over imposed deflection ratio.
     /// </summary>
-    public class LorvaraCellBeamCommandChangeImposedDeflectionLimit : LorvaraCellBeamModelCommand
+    public class LorvaraCellBeamCommandChangeImposedDeflectionLimit : LorvaraCellBeamMiscValueCommand
     {
         public static readonly string KEY = LorvaraSingleBeamModel.__ImposedDeflectionLimit;
-
         public override string Key => KEY;
-
-        public override LorvaraCellBeamCommandResults Execute(LorvaraSingleBeamModel model, object parameter)
-        {
-            model.ImposedDeflectionLimit = (double)parameter;
-            return new LorvaraCellBeamCommandResults(LorvaraCellBeamModelDataGroups.MiscData);
-        }
+        protected override void SetValue(LorvaraSingleBeamModel model, object value) { model.ImposedDeflectionLimit = (double)value; }
     }
 
     /// <summary>
@@ -198,63 +174,54 @@ namespace Lorvara.BeamModelCommands.ModelCommands.Misc
     /// <summary>
     /// Parameter: double (Hz)
     /// </summary>
-    public class LorvaraCellBeamCommandChangeNaturalFreqLimit : LorvaraCellBeamModelCommand
+    public class LorvaraCellBeamCommandChangeNaturalFreqLimit : LorvaraCellBeamMiscValueCommand
     {
         public static readonly string KEY = LorvaraSingleBeamModel.__NaturalFreqLimit;
-
         public override string Key => KEY;
-
-        public override LorvaraCellBeamCommandResults Execute(LorvaraSingleBeamModel model, object parameter)
-        {
-            model.NaturalFreqLimit = (double)parameter;
-            return new LorvaraCellBeamCommandResults(LorvaraCellBeamModelDataGroups.MiscData);
-        }
+        protected override void SetValue(LorvaraSingleBeamModel model, object value) { model.NaturalFreqLimit = (double)value; }
     }
 
     /// <summary>
     /// Parameter: bool
     /// </summary>
-    public class LorvaraCellBeamCommandUseOldVierendeelMethod : LorvaraCellBeamModelCommand
+    public class LorvaraCellBeamCommandUseOldVierendeelMethod : LorvaraCellBeamMiscValueCommand
     {
         public static readonly string KEY = LorvaraSingleBeamModel.__UseOldVierendeelMethod;
-
         public override string Key => KEY;
-
-        public override LorvaraCellBeamCommandResults Execute(LorvaraSingleBeamModel model, object parameter)
-        {
-            model.UseOldVierendeelMethod = (bool)parameter;
-            return new LorvaraCellBeamCommandResults(LorvaraCellBeamModelDataGroups.MiscData);
-        }
+        protected override void SetValue(LorvaraSingleBeamModel model, object value) { model.UseOldVierendeelMethod = (bool)value; }
     }
 
     /// <summary>
     /// Parameter: bool
     /// </summary>
-    public class LorvaraCellBeamCommandUseOldLTBMethod : LorvaraCellBeamModelCommand
+    public class LorvaraCellBeamCommandUseOldLTBMethod : LorvaraCellBeamMiscValueCommand
     {
         public static readonly string KEY = LorvaraSingleBeamModel.__UseOldLTBMethod;
-
         public override string Key => KEY;
-
-        public override LorvaraCellBeamCommandResults Execute(LorvaraSingleBeamModel model, object parameter)
-        {
-            model.UseOldLTBMethod = (bool)parameter;
-            return new LorvaraCellBeamCommandResults(LorvaraCellBeamModelDataGroups.MiscData);
-        }
+        protected override void SetValue(LorvaraSingleBeamModel model, object value) { model.UseOldLTBMethod = (bool)value; }
     }
 
     /// <summary>
     /// Parameter: bool
     /// </summary>
-    public class LorvaraCellBeamCommandUseOldDefMethod : LorvaraCellBeamModelCommand
+    public class LorvaraCellBeamCommandUseOldDefMethod : LorvaraCellBeamMiscValueCommand
     {
         public static readonly string KEY = LorvaraSingleBeamModel.__UseOldDefMethod;
-
         public override string Key => KEY;
+        protected override void SetValue(LorvaraSingleBeamModel model, object value) { model.UseOldDefMethod = (bool)value; }
+    }
+
+    /// <summary>
+    /// Base of the commands that set one value of the model's miscellaneous data from the
+    /// parameter.
+    /// </summary>
+    public abstract class LorvaraCellBeamMiscValueCommand : LorvaraCellBeamModelCommand
+    {
+        protected abstract void SetValue(LorvaraSingleBeamModel model, object value);
 
         public override LorvaraCellBeamCommandResults Execute(LorvaraSingleBeamModel model, object parameter)
         {
-            model.UseOldDefMethod = (bool)parameter;
+            SetValue(model, parameter);
             return new LorvaraCellBeamCommandResults(LorvaraCellBeamModelDataGroups.MiscData);
         }
     }
