@@ -9,7 +9,7 @@ namespace Lorvara.Core.Enums
     }
 
     /// <summary>
-    /// Questions the callers ask of section, model and opening types.
+    /// Questions the callers ask of section and opening types.
     /// </summary>
     public static class LorvaraEnumExtensions
     {
@@ -47,14 +47,6 @@ namespace Lorvara.Core.Enums
         public static bool IsNonAdvanceUCOnly(this LorvaraCrossSectionType type)
         {
             return type == LorvaraCrossSectionType.NonAdvanceUC;
-        }
-
-        /// <summary>
-        /// A cellular or a plate beam.
-        /// </summary>
-        public static bool IsCellOrPlate(this LorvaraCellBeamSingleBeamModelType type)
-        {
-            return type == LorvaraCellBeamSingleBeamModelType.Cellbeam || type == LorvaraCellBeamSingleBeamModelType.PlateBeam;
         }
 
         /// <summary>
