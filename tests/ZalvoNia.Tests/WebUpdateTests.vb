@@ -15,7 +15,7 @@ Public Class WebUpdateTests
         Dim server = StartServer(port, "99.0.0.1", "Faster analysis", "New decks")
         Try
             Dim shown = CheckVersion("http://127.0.0.1:" & port & "/soft/versioninfo.asp", Nothing)
-            Assert.Equal(1, shown.Count)
+            Assert.Single(shown)
             Assert.Contains("99.0.0.1", shown(0))
             Assert.Contains("Faster analysis" & vbCrLf & "New decks", shown(0))
         Finally
@@ -28,7 +28,7 @@ Public Class WebUpdateTests
         Dim url = "http://127.0.0.1:" & FreePort() & "/"
         Dim current As String = Nothing
         Dim failed = CheckVersion(url, current)
-        Assert.Equal(1, failed.Count)
+        Assert.Single(failed)
         Assert.StartsWith("Unable to check new version availability.", failed(0))
         Dim server = StartServer(New Uri(url).Port, current)
         Try
@@ -40,13 +40,15 @@ Public Class WebUpdateTests
 
     ''' <summary>
     ''' Opens the Software Updates dialog, saves the URL as the user does, presses Check Version and
-    ''' returns the text of each dialog it shows (closed unanswered); current gets the program's version.
+    ''' returns the text of each dialog it shows (closed unanswered; under Mono a message box is a form
+    ''' holding its text in msgbox_text); current gets the program's version.
     ''' </summary>
     Private Shared Function CheckVersion(url As String, ByRef current As String) As List(Of String)
-        Dim shown As New List(Of String)
+        Dim shown As New List(Of String), closed As New List(Of Form)
         Using dlg As New Form_WebUpdateOptions, closer As New Timer With {.Interval = 50}
             AddHandler closer.Tick, Sub()
-                                        For Each f In Application.OpenForms.OfType(Of Form).Where(Function(o) o IsNot dlg AndAlso Not o.InvokeRequired).ToArray()
+                                        For Each f In Application.OpenForms.OfType(Of Form).Where(Function(o) o.Modal AndAlso Not closed.Contains(o)).ToArray()
+                                            closed.Add(f)
                                             Dim text = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
                                             shown.Add(If(text Is Nothing, String.Join(vbLf, f.Controls.Cast(Of Control).Select(Function(c) c.Text)), CStr(text.GetValue(f))))
                                             f.Close()
@@ -89,7 +91,8 @@ Public Class WebUpdateTests
         While Not File.Exists(Path.Combine(dir, "stubs", "update_server.py"))
             dir = Path.GetDirectoryName(dir.TrimEnd("/"c, "\"c))
         End While
-        Dim p = Process.Start(New ProcessStartInfo("python3", String.Join(" ", {Path.Combine(dir, "stubs", "update_server.py"), port, version}.Concat(notes.Select(Function(n) """" & n & """")))) With {.UseShellExecute = False})
+        Dim args = {Path.Combine(dir, "stubs", "update_server.py"), port.ToString(), version}.Concat(notes)
+        Dim p = Process.Start(New ProcessStartInfo("python3", String.Join(" ", args.Select(Function(a) """" & a & """"))) With {.UseShellExecute = False})
         For i = 1 To 100
             Try
                 Using c As New TcpClient("127.0.0.1", port)
