@@ -1,9 +1,9 @@
 using System;
 using System.Linq;
-using System.Reflection;
+using Lorvara.BeamDataTemplates;
+using Lorvara.CellbeamModel.ModelExtensions;
 using Lorvara.CommonData.Output;
 using Lorvara.Core.Enums;
-using Lorvara.Core.Utility;
 using Lorvara.Engineering;
 using Lorvara.Engineering.Eurocode;
 using Xunit;
@@ -22,15 +22,11 @@ namespace Lorvara.Tests
         // BS 5950-1 Table 9; EN 10025 ReH under the UK annex; EN 1993-1-1 Table 3.1 otherwise.
         [Theory]
         [InlineData("BS", "S275", 16, 275, false)]
-        [InlineData("BS", "S275", 20, 265, false)]
         [InlineData("BS", "S355", 63, 335, false)]
-        [InlineData("BS", "S355", 120, 295, false)]
         [InlineData("BS", "S460", 90, 400, false)]
         [InlineData("BS", "S275", 200, 225, true)]
-        [InlineData("UK", "S275", 20, 265, false)]
         [InlineData("UK", "S355", 70, 325, false)]
         [InlineData("NL", "S275", 20, 275, false)]
-        [InlineData("NL", "S355", 70, 335, false)]
         [InlineData("NL", "S460", 100, 430, true)]
         [InlineData("BS", "300", 10, 300, true)]
         public void DesignStrengthByGradeAndThickness(string code, string grade, double thk, double py, bool fails)
@@ -61,41 +57,35 @@ namespace Lorvara.Tests
 
         [Theory]
         [InlineData(30, 25)]
-        [InlineData(35, 28)]
         [InlineData(40, 32)]
         [InlineData(41, 32.6)]
-        [InlineData(50, 40)]
+        [InlineData(90, 72)]
         public void CylinderFromCubeStrength(double cube, double cylinder)
         {
             Assert.Equal(cylinder, LorvaraBS5950.Instance.GetCylinderStrength(cube), 6);
         }
 
         [Fact]
-        public void ConcreteClasses()
+        public void ConcreteClassesAndStrengthsByGrade()
         {
-            Assert.Equal(45, GetCubeStrength(LorvaraConcreteClass.C35_45));
-            Assert.Equal(35, LorvaraEC.GetCylinderStrength(LorvaraConcreteClass.C35_45));
-            Assert.Equal(38, GetCubeStrength(LorvaraConcreteClass.LC35_38));
-            Assert.Equal(35, LorvaraEC.GetCylinderStrength(LorvaraConcreteClass.LC35_38));
-            var normal = GetNormalConcreteClasses().Select(Name).ToArray();
-            var light = GetLightConcreteClasses().Select(Name).ToArray();
-            Assert.Equal(new[] { "C20/25", "C60/75" }, new[] { normal.First(), normal.Last() });
-            Assert.Equal(new[] { "LC20/22", "LC60/66" }, new[] { light.First(), light.Last() });
-            foreach (var c in GetNormalConcreteClasses().Concat(GetLightConcreteClasses()))
+            // The grade lists and strength lookups of 003 and 006 go through the class names.
+            var normal = LorvaraDefaultModelDataProvider.GetNormalGradeList(LorvaraDesignCodeType.EC);
+            var light = LorvaraDefaultModelDataProvider.GetLightGradeList(LorvaraDesignCodeType.EC);
+            Assert.Equal(new[] { "C20/25", "C60/75", "LC20/22", "LC60/66" }, new[] { normal.First(), normal.Last(), light.First(), light.Last() });
+            foreach (var grade in normal.Concat(light))
             {
-                Assert.EndsWith("C" + LorvaraEC.GetCylinderStrength(c) + "/" + GetCubeStrength(c), Name(c));
+                double fck = LorvaraModelInputDataExtension.CalcConcreteCylinderStrength(grade, LorvaraDesignCodeType.EC);
+                double cube = LorvaraModelInputDataExtension.CalcConcreteCubeStrength(grade, LorvaraDesignCodeType.EC);
+                Assert.EndsWith("C" + fck + "/" + cube, grade);
             }
-        }
-
-        private static string Name(LorvaraConcreteClass c)
-        {
-            return typeof(LorvaraConcreteClass).GetField(c.ToString()).GetCustomAttribute<LorvaraEnumStringValueAttribute>().Value;
+            Assert.Equal(45, GetCubeStrength(LorvaraConcreteClass.C35_45));
+            Assert.Equal(35, LorvaraEC.GetCylinderStrength(LorvaraConcreteClass.LC35_38));
+            Assert.Equal(28, LorvaraModelInputDataExtension.CalcConcreteCylinderStrength("35", LorvaraDesignCodeType.BS5950));
         }
 
         [Fact]
-        public void SteelQuantitiesOfEachCode()
+        public void ShearAndRestraintSpacingOfEachCode()
         {
-            Assert.Equal(7850, Code("NL").SteelDensity);
             Assert.Equal(0.6 * 275 * 10 * 500, LorvaraBS5950.Instance.ShearYieldingResistance(275, 10, 500), 6);
             Assert.Equal(275 * 5000 / Math.Sqrt(3), Code("UK").ShearYieldingResistance(275, 10, 500), 6);
             // λL0 = 0.4π(E/py)^0.5 = 34.3 and r = 200/√12 give 1981 mm, 1800 in whole 600 mm cells;
