@@ -12,10 +12,6 @@ using Xunit;
 using G = Lorvara.BeamModelCommands.ModelCommands.LorvaraCellBeamModelDataGroups;
 using T = Lorvara.Core.Enums.LorvaraCellBeamSingleBeamModelTemplate;
 
-// The product data and template caches are static and not thread-safe, as in the program, which
-// is single-threaded: test classes run one after another.
-[assembly: CollectionBehavior(DisableTestParallelization = true)]
-
 namespace Lorvara.Tests
 {
     public class CommandTests
