@@ -15,10 +15,6 @@ using Lorvara.Core.Exceptions;
 using Lorvara.Serialization;
 using Xunit;
 
-// The libraries keep process-wide state (surrogate registry, file header, product data caches)
-// and the program uses them from one thread, so the tests run one at a time.
-[assembly: CollectionBehavior(DisableTestParallelization = true)]
-
 namespace Lorvara.Tests
 {
     public class ProjectFileTests
