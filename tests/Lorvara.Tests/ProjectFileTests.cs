@@ -108,6 +108,7 @@ namespace Lorvara.Tests
         {
             var project = TwoBeamProject();
             project.Models.RemoveAt(1);
+            project.Models[0].CellBeam.CellBeamAutomateOptions.Depth = 650;
             string file = TempFile(".xml");
             LorvaraCellbeamXmlProjectHandler.Save(project, file);
 
@@ -120,6 +121,7 @@ namespace Lorvara.Tests
             Assert.Equal(expected.GetProfile().GetTopSecName(), actual.GetProfile().GetTopSecName());
             Assert.Equal(expected.GetProfile().Diameter, actual.GetProfile().Diameter);
             Assert.Equal(12000, ((LorvaraPointLoad)actual.CellBeam.Loads.Single()).Value);
+            Assert.Equal(650, actual.CellBeam.CellBeamAutomateOptions.Depth);
             File.Delete(file);
         }
     }

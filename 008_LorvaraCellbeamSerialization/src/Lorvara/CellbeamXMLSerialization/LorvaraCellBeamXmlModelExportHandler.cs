@@ -318,8 +318,8 @@ namespace Lorvara.CellbeamXMLSerialization
 			var beamElementBase = this.m_Model.CellBeam;
 			xmlModel.AutoOption.AutomatedStatus = beamElementBase.CellBeamAutomateOptions.AutomatedStatus;
 			// The automated status is always exported. The depth, diameter and pitch choices are
-			// exported only for section assessment models.
-			if (this.m_Model.ModelBeamType == LorvaraCellBeamSingleBeamModelType.SECTION_ASSESSMENT)
+			// exported only for composite (cellular) models, the ones the import reads them for.
+			if (this.m_Model.ModelBeamType == LorvaraCellBeamSingleBeamModelType.Composite)
 			{
 				xmlModel.AutoOption.AutomatedDepthOption = beamElementBase.CellBeamAutomateOptions.AutomatedDepthOption;
 				xmlModel.AutoOption.AutomatedDiameterOption = beamElementBase.CellBeamAutomateOptions.AutomatedDiameterOption;
@@ -405,13 +405,13 @@ namespace Lorvara.CellbeamXMLSerialization
 			// The flag is set only after all geometry and openings have been read from the
 			// profile.
 			geometryProfile.CallUpdate = true;
-			// Rectangular, single tapered and cambered profiles need nothing beyond the common
-			// data. Any profile type not listed here throws.
+			// Rectangular, single tapered and double prismatic profiles need nothing beyond the
+			// common data. Any profile type not listed here throws.
 			if (xmlModel.ProfileGeometryType == LorvaraCellBeamProfileGeometryType.RECTANGULAR)
 			{
 			}
 			else if (xmlModel.ProfileGeometryType == LorvaraCellBeamProfileGeometryType.SINGLE_TAPERED ||
-				xmlModel.ProfileGeometryType == LorvaraCellBeamProfileGeometryType.CAMBERED)
+				xmlModel.ProfileGeometryType == LorvaraCellBeamProfileGeometryType.DoublePrismatic)
 			{
 			}
 			else if (xmlModel.ProfileGeometryType == LorvaraCellBeamProfileGeometryType.DOUBLE_TAPERED)
