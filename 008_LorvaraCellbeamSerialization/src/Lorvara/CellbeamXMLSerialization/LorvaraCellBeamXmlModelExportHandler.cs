@@ -133,13 +133,13 @@ namespace Lorvara.CellbeamXMLSerialization
 
 				if (this.m_Model.SlabDetails.SlabType == LorvaraSlabType.NoSlab)
 				{
-					// Bespoke slabs export no slab object, so the concrete property block below is
-					// skipped for them.
+					// A model with no slab exports no slab object, so the concrete property block
+					// below is skipped for it.
 					xmlModel.Slab = null;
 				}
 
-				// The concrete properties are copied only when a slab object exists and the slab
-				// is not bespoke. This assumes the slab details derive from
+				// The concrete properties are copied only when a slab object exists and there is
+				// a slab. This assumes the slab details derive from
 				// LorvaraConcreteSlabBase.
 				if (xmlModel.Slab != null && this.m_Model.SlabDetails.SlabType != LorvaraSlabType.NoSlab)
 				{
@@ -250,12 +250,12 @@ namespace Lorvara.CellbeamXMLSerialization
 
 		private void WriteStudArrangmentData(LorvaraCellBeamXmlModel xmlModel)
 		{
-			// A non-composite beam or a bespoke slab exports no stud arrangement, so the Studs
+			// A non-composite beam or a model with no slab exports no stud arrangement, so the Studs
 			// object keeps its default values.
 			if (this.m_Model.ConstructionType == LorvaraCellBeamConstructionType.NON_COMPOSITE ||
 				this.m_Model.SlabDetails.SlabType == LorvaraSlabType.NoSlab)
 			{
-				//no studs if non-composite or bespoke slab
+				//no studs if non-composite or no slab
 				return;
 			}
 
