@@ -50,8 +50,8 @@ namespace Lorvara.CellbeamSerialization.Surrogate
             o.FileType = (LorvaraCellBeamAttachmentFileType)r.ReadEnum(typeof(LorvaraCellBeamAttachmentFileType), "FileType");
             o.FileFormat = (LorvaraCellBeamAttachmentFileFormat)r.ReadEnum(typeof(LorvaraCellBeamAttachmentFileFormat), "FileFormat");
             // A text attachment is stored as a string through GetBytes and GetString. Other
-            // formats are stored as a raw byte array, byte for byte. FileFormat must be read first to choose the
-            // branch.
+            // formats are stored as a raw byte array, byte for byte. FileFormat must be read first
+            // to choose the branch.
             if (o.FileFormat == LorvaraCellBeamAttachmentFileFormat.Text)
                 o.Data = GetBytes(r.ReadString("Data"));
             else
