@@ -1,10 +1,8 @@
 using Lorvara.BeamDataTemplates;
-using Lorvara.CellbeamModel.ElementExtensions;
 using Lorvara.CellbeamModel.ModelData;
 using Lorvara.CellbeamModel.ModelData.Bay;
 using Lorvara.CellbeamModel.ModelData.Composite;
 using Lorvara.CellbeamModel.ModelData.Profiles.Types;
-using Lorvara.CellbeamModel.ModelData.Studs;
 using Lorvara.Core.Enums;
 using System;
 
@@ -254,7 +252,7 @@ namespace Lorvara.BeamConfigurations
                 foreach (LorvaraCellBeamSingleBeamModelTemplate template in Enum.GetValues(typeof(LorvaraCellBeamSingleBeamModelTemplate)))
                 {
                     // The user defined model can ignore this check.
-                    if (template == LorvaraCellBeamSingleBeamModelTemplate.UserDefined)
+                    if (template == LorvaraCellBeamSingleBeamModelTemplate.Empty)
                         continue;
 
                     var found = false;
@@ -266,7 +264,7 @@ namespace Lorvara.BeamConfigurations
                         if (tm.ModelBeamType == LorvaraCellBeamSingleBeamModelType.BritishSteel && tm.Template == template)
                             found = true;
 
-                        if (tm.ModelBeamType == LorvaraCellBeamSingleBeamModelType.FENVAVIA && tm.Template == LorvaraCellBeamSingleBeamModelTemplate.UniformlyLoadedBeam)
+                        if (tm.ModelBeamType == LorvaraCellBeamSingleBeamModelType.FENVAVIA && tm.Template == LorvaraCellBeamSingleBeamModelTemplate.FloorNonComposite)
                             found = true;
                     }
 

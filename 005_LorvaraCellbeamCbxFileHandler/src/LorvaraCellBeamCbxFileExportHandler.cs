@@ -1,6 +1,5 @@
 using System;
 using System.Collections.Generic;
-using Lorvara.BeamDataTemplates.LorvaraBeamDataTemplates;
 using Lorvara.CellbeamModel.ModelData.Bay;
 using Lorvara.CellbeamModel.ModelData.Composite;
 using Lorvara.CellbeamModel.ModelData.Load;
@@ -1246,7 +1245,7 @@ namespace Lorvara.CellbeamCbxFileHandler
         /// </summary>
         private static int GetCountry(LorvaraCountry con)
         {
-            if (con == LorvaraCountry.UnitedKingdom)
+            if (con == LorvaraCountry.UK)
             {
                 return 0;
             }

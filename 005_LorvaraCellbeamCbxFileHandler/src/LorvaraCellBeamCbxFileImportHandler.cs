@@ -19,7 +19,7 @@ namespace Lorvara.CellbeamCbxFileHandler
    using Lorvara.Core.Model;
    using Lorvara.Core.Utility;
    using Lorvara.Core.Base;
-   using Lorvara.Core.LorvaraCommDelegates;
+   using static Lorvara.Core.LorvaraCommDelegates;
    using Lorvara.ProductDataResources;
    using Lorvara.CellbeamModel.ModelExtensions;
 
@@ -285,8 +285,11 @@ namespace Lorvara.CellbeamCbxFileHandler
                slab.Deck.Continuous = cbxFileData.SteelDeck_Continuous;
                // The deck is counted as reinforcement exactly when the file marks it continuous.
                slab.Deck.IncludeAsReinf = cbxFileData.SteelDeck_Continuous;
-               if (cellbeam == false)
+               if (cellbeam == false && slab.Deck.IncludeAsReinf)
+               {
+                  slab.Deck.IncludeAsReinf = false;
                   MessageBox.Show("The saved data assume the deck as reinforcement. This is not allowed in FENVAVIA. Value changed.", m_FileName);
+               }
             }
             else
             {
@@ -387,7 +390,7 @@ namespace Lorvara.CellbeamCbxFileHandler
             ((LorvaraConcreteSlabBase)m_Model.SlabDetails).MeshArea = cbxFileData.ConcreteSlab_MeshArea;
             ((LorvaraConcreteSlabBase)m_Model.SlabDetails).Meshpy = cbxFileData.ConcreteSlab_Meshpy;
             ((LorvaraConcreteSlabBase)m_Model.SlabDetails).ConcreteType = cbxFileData.ConcreteSlab_ConcreteType == LorvaraCbxConcreteType.LWC ? LorvaraConcreteType.Lightweight : LorvaraConcreteType.Normal;
-            ((LorvaraConcreteSlabBase)m_Model.SlabDetails).EnPlugType = cbxFileData.fenvavia_plug_type == LorvaraCbxPlugType.Raised ? true : false;
+            ((LorvaraConcreteSlabBase)m_Model.SlabDetails).EnPlugType = cbxFileData.fenvavia_plug_type == LorvaraFenvavia_en_plug_type.EnlargedPlugs ? true : false;
          }
 
          // A null opening list counts as no openings. Openings are appended to any collection the
@@ -407,8 +410,8 @@ namespace Lorvara.CellbeamCbxFileHandler
                opening.Width = cbxFileData.SlabOpenings[i].Width;
                opening.Length = cbxFileData.SlabOpenings[i].Length;
                opening.Y = cbxFileData.SlabOpenings[i].Y;
-               // Side 1 means left, and any other stored value means right.
-               opening.Side = cbxFileData.SlabOpenings[i].Side == 1 ? LorvaraSlabOpeningSide.Left : LorvaraSlabOpeningSide.Right;
+               // Side 1 as the export writes it, and any other stored value means side 2.
+               opening.Side = cbxFileData.SlabOpenings[i].Side == 1 ? LorvaraSlabOpeningSide.Side1 : LorvaraSlabOpeningSide.Side2;
                m_Model.SlabDetails.SlabOpenings.Add(opening);
             }
          }
@@ -782,16 +785,17 @@ namespace Lorvara.CellbeamCbxFileHandler
          }
 
          // The arguments come in triples of axial force, left end moment and right end moment. The
-         // order is dead, live, superimposed dead, construction, snow, then a triple of zeros for
-         // which the file has no data, then wind up and wind down. Forces go from kN to N and
-         // moments from kNm to Nmm.
+         // order is dead, live, superimposed dead, snow, then a triple of zeros (exceptional snow)
+         // for which the file has no data, then construction, wind up and wind down. Forces go from
+         // kN to N and moments from kNm to Nmm.
          beam.SetSupportForcesAndMoments(LorvaraUnitConverter.kNToN(cbxFileData.BeamLoad_Axial_Dead), LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_LeftEndMoment_Dead),
             LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_RightEndMoment_Dead), LorvaraUnitConverter.kNToN(cbxFileData.BeamLoad_Axial_Live), LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_LeftEndMoment_Live),
             LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_RightEndMoment_Live), LorvaraUnitConverter.kNToN(cbxFileData.BeamLoad_Axial_SuperDead),
             LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_LeftEndMoment_SuperDead), LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_RightEndMoment_SuperDead),
-            LorvaraUnitConverter.kNToN(cbxFileData.BeamLoad_Axial_Construction), LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_LeftEndMoment_Construction),
-            LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_RightEndMoment_Construction), LorvaraUnitConverter.kNToN(cbxFileData.BeamLoad_Axial_Snow),
+            LorvaraUnitConverter.kNToN(cbxFileData.BeamLoad_Axial_Snow),
             LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_LeftEndMoment_Snow), LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_RightEndMoment_Snow), 0, 0, 0,
+            LorvaraUnitConverter.kNToN(cbxFileData.BeamLoad_Axial_Construction), LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_LeftEndMoment_Construction),
+            LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_RightEndMoment_Construction),
             LorvaraUnitConverter.kNToN(cbxFileData.BeamLoad_Axial_WindUp), LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_LeftEndMoment_WindUp),
             LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_RightEndMoment_WindUp), LorvaraUnitConverter.kNToN(cbxFileData.BeamLoad_Axial_WindDown),
             LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_LeftEndMoment_WindDown), LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_RightEndMoment_WindDown));
@@ -828,11 +832,14 @@ namespace Lorvara.CellbeamCbxFileHandler
          profile.Span = beam.Span;
          profile.TopSecGradeType = (SteelGrade)GetGrade(cbxFileData.BeamTopTeeSection_Grade_Name);
          profile.BotSecGradeType = (SteelGrade)GetGrade(cbxFileData.BeamBotTeeSection_Grade_Name);
-         // Diameter, spacing and first opening position come from the first cell. A file with no
-         // cells fails here.
-         profile.Diameter = (Double)cbxFileData.Cells[0].Diameter;
-         profile.Spacing = (Double)cbxFileData.Cells[0].Spacing;
-         profile.FirstWebOpeningDistanceToLeftSupport = (Double)cbxFileData.Cells[0].DistanceFromLeftSupport;
+         // Diameter, spacing and first opening position come from the first cell; a beam with no
+         // cells keeps those of the new profile.
+         if (cbxFileData.Cells.Count > 0)
+         {
+            profile.Diameter = (Double)cbxFileData.Cells[0].Diameter;
+            profile.Spacing = (Double)cbxFileData.Cells[0].Spacing;
+            profile.FirstWebOpeningDistanceToLeftSupport = (Double)cbxFileData.Cells[0].DistanceFromLeftSupport;
+         }
          // The profile derives its own opening layout. Line 876 checks that its count still
          // matches the file.
          profile.WebOpeningTotalNumber = cbxFileData.Cells.Count;
@@ -988,7 +995,8 @@ namespace Lorvara.CellbeamCbxFileHandler
          //2. Collect each opening beam web properties
          SteelGrade Grading = GetGrade(cbxFileData.InfilStiff.grade);
          // The first cell's infill thickness is used for the whole profile.
-         profile.InfilStiffThk = (Double)cbxFileData.Cells[0].InfilStiff.t;
+         if (cbxFileData.Cells.Count > 0)
+            profile.InfilStiffThk = (Double)cbxFileData.Cells[0].InfilStiff.t;
          profile.InfilStiffGrade = (SteelGrade)Grading;
 
          // The minimum depends on the web thicknesses, so it must follow SetSecDim.
@@ -1241,17 +1249,18 @@ namespace Lorvara.CellbeamCbxFileHandler
 
       static LorvaraCountry GetCountry(Int32 con)
       {
-         // Stored country codes 0 to 4 are NL, NO, SE, FI and DK. Any other code aborts.
+         // Stored country codes 0 to 4 are those the export writes: UK, United States, Brazil,
+         // India and Czech. Any other code aborts.
          if (con == 0)
-            return LorvaraCountry.NL;
+            return LorvaraCountry.UK;
          else if (con == 1)
-            return LorvaraCountry.NO;
+            return LorvaraCountry.UnitedStates;
          else if (con == 2)
-            return LorvaraCountry.SE;
+            return LorvaraCountry.Brazil;
          else if (con == 3)
-            return LorvaraCountry.FI;
+            return LorvaraCountry.India;
          else if (con == 4)
-            return LorvaraCountry.DK;
+            return LorvaraCountry.Czech;
          else
             throw new NotSupportedException();
       }

@@ -2,8 +2,6 @@ using Lorvara.Core.Base;
 using System.Linq.Expressions;
 using Lorvara.Core.Utility;
 using Lorvara.Core;
-using Lorvara.Engineering.CellBeam.ModelData.Steelwork;
-using Lorvara.CellbeamModel.Resources;
 using Lorvara.Core.Enums;
 
 namespace Lorvara.CellbeamModel.ModelData.Composite
@@ -217,7 +215,7 @@ namespace Lorvara.CellbeamModel.ModelData.Composite
         /// <summary>
         /// Starts as Unknown until a country is assigned.
         /// </summary>
-        private LorvaraCountry m_Country = LorvaraCountry.Unknown;
+        private LorvaraCountry m_Country = LorvaraCountry.Undefined;
         public LorvaraCountry Country
         {
             get

@@ -1,9 +1,7 @@
 using Lorvara.Core;
-using Lorvara.Core.Attributes;
 using Lorvara.Core.Base;
 using Lorvara.Core.Enums;
 using Lorvara.Core.Model;
-using Lorvara.Core.Utility.Serializer;
 
 namespace Lorvara.CellbeamModel.ModelData.Profiles
 {

@@ -10,6 +10,7 @@ namespace Lorvara.Core.Enums
     {
         Support,
         MidSpan
-        , Left = Support, CST_LEFT = Support
+        , LEFT = Support, Left = Support, CST_LEFT = Support, RIGHT = MidSpan
+        , Right = MidSpan
     }
 }

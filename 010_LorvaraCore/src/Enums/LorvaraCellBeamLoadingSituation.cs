@@ -31,5 +31,12 @@ namespace Lorvara.Core.Enums
         BalancedMaxLoading, 
         Cellbeam_MinShearDegree,
         Undefined,
+        Serviceability = 101, Factored = 100, CBLS_None = Undefined, ConstSLSwAdDLatCompositeUnpropAfterHardeningOfConcrete = 200,
+        ConstSLSwAdDLatCompositeUnpropFirstStagePcConLifting = 201, ConstULSwAdDEccLatCompositeUnpropAfterHardeningOfConcrete = 202, ConstULSwAdDLatCompositeUnpropAfterHardeningOfConcrete = 203, ConstULSwAdDLatCompositeUnpropFirstStagePcConLiftingHC1Way = 204,
+        ConstULSwAdDLatCompositeUnpropFirstStagePcConLiftingHC2Way = 205, ConstULSwAdDLatCompositeUnpropTransBeamNormalToHCBeam = 206, ConstULSwAdDLatCompositeUnpropTransBeamNormalToSpan = 207, ConstULSwAdDLatCompositeUnpropTransBeamParallelToHCBeam = 208,
+        ConstULSwAdDLatCompositeUnpropTransBeamParallelToSpan = 209, DeadLoad = 210, DesignLoadOnBeamNoOccupancyLoad = 211, DesignLoadOnBeamOccupancyLoad = 212,
+        DesignLoadOnBeamSnowLoad = 213, DesignLoadOnBeamWindLoad = 214, DesignLoadScaffoldingOnBeamNoOccupancyLoad = 215, DesignLoadUnloadedDeckLiveLoad = 216,
+        FullLoad = 217, LoadIncrease = 218, Overview_VMinLoad = 219, PartialLoad = 220,
+        ReducedOverview_VMinLoad = 221, ScaffoldingLoad = 222,
     }
 }

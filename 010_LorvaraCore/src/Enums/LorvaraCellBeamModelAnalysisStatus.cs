@@ -15,5 +15,7 @@ namespace Lorvara.Core.Enums
         Passed,
         Failed,
         NotAnalysed
+        , NoAnalysis = NotAnalysed, Analysed = Passed, ANALYSIS_SUCCEED = Passed, WarningsExist = 3
+        , ANALYSIS_FAILED = Failed
     }
 }

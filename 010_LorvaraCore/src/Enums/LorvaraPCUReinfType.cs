@@ -10,6 +10,7 @@ namespace Lorvara.Core.Enums
 
     {
         Bar, Mesh
-        , Punched = Bar
+        , Bars = Bar, PCUBars = Bar, PCUMeshandBar = Mesh, Punched = Bar
+        , crControlled = Bar
     }
 }

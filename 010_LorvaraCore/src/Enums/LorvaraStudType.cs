@@ -16,6 +16,8 @@ namespace Lorvara.Core.Enums
         HVB = 2, 
         [LorvaraEnumStringValue("Pre-Welded")]
         PreWelded = 3
-        , Standard = Nelson, Welded = Nelson, HRC = PreWelded, Timber = 4
+        , Hilti = HVB, Welded = Nelson, Standard = Nelson, CustomWelded = PreWelded
+        , Unknown = Unkwon, Invalid = Unkwon, HRC = PreWelded, Timber = 4
+        , Halfen = 5
     }
 }

@@ -2,11 +2,9 @@ using Lorvara.CellbeamModel.ModelData.Bay;
 using Lorvara.CellbeamModel.ModelData.Composite;
 using Lorvara.CellbeamModel.ModelData.Load;
 using Lorvara.CellbeamModel.ModelData.Profiles;
-using Lorvara.CellbeamModel.ModelData.Profiles.Stiffeners;
 using Lorvara.CellbeamModel.ModelData.Profiles.Types;
 using Lorvara.CellbeamModel.ModelExtensions;
 using Lorvara.Core.Enums;
-using Lorvara.ProductData.Types;
 using System;
 
 
@@ -133,17 +131,17 @@ namespace Lorvara.CellbeamXMLSerialization
 					}
 				}
 
-				if (this.m_Model.SlabDetails.SlabType == LorvaraSlabType.LORVARA_BESPOKE_SLAB)
+				if (this.m_Model.SlabDetails.SlabType == LorvaraSlabType.NoSlab)
 				{
-					// Bespoke slabs export no slab object, so the concrete property block below is
-					// skipped for them.
+					// A model with no slab exports no slab object, so the concrete property block
+					// below is skipped for it.
 					xmlModel.Slab = null;
 				}
 
-				// The concrete properties are copied only when a slab object exists and the slab
-				// is not bespoke. This assumes the slab details derive from
+				// The concrete properties are copied only when a slab object exists and there is
+				// a slab. This assumes the slab details derive from
 				// LorvaraConcreteSlabBase.
-				if (xmlModel.Slab != null && this.m_Model.SlabDetails.SlabType != LorvaraSlabType.LORVARA_BESPOKE_SLAB)
+				if (xmlModel.Slab != null && this.m_Model.SlabDetails.SlabType != LorvaraSlabType.NoSlab)
 				{
 					var slab = (LorvaraConcreteSlabBase)this.m_Model.SlabDetails;
 					xmlModel.Slab.ConcreteGrade = slab.ConcreteGrade;
@@ -252,12 +250,12 @@ namespace Lorvara.CellbeamXMLSerialization
 
 		private void WriteStudArrangmentData(LorvaraCellBeamXmlModel xmlModel)
 		{
-			// A non-composite beam or a bespoke slab exports no stud arrangement, so the Studs
+			// A non-composite beam or a model with no slab exports no stud arrangement, so the Studs
 			// object keeps its default values.
 			if (this.m_Model.ConstructionType == LorvaraCellBeamConstructionType.NON_COMPOSITE ||
-				this.m_Model.SlabDetails.SlabType == LorvaraSlabType.LORVARA_BESPOKE_SLAB)
+				this.m_Model.SlabDetails.SlabType == LorvaraSlabType.NoSlab)
 			{
-				//no studs if non-composite or bespoke slab
+				//no studs if non-composite or no slab
 				return;
 			}
 
@@ -320,8 +318,8 @@ namespace Lorvara.CellbeamXMLSerialization
 			var beamElementBase = this.m_Model.CellBeam;
 			xmlModel.AutoOption.AutomatedStatus = beamElementBase.CellBeamAutomateOptions.AutomatedStatus;
 			// The automated status is always exported. The depth, diameter and pitch choices are
-			// exported only for section assessment models.
-			if (this.m_Model.ModelBeamType == LorvaraCellBeamSingleBeamModelType.SECTION_ASSESSMENT)
+			// exported only for composite (cellular) models, the ones the import reads them for.
+			if (this.m_Model.ModelBeamType == LorvaraCellBeamSingleBeamModelType.Composite)
 			{
 				xmlModel.AutoOption.AutomatedDepthOption = beamElementBase.CellBeamAutomateOptions.AutomatedDepthOption;
 				xmlModel.AutoOption.AutomatedDiameterOption = beamElementBase.CellBeamAutomateOptions.AutomatedDiameterOption;
@@ -407,13 +405,13 @@ namespace Lorvara.CellbeamXMLSerialization
 			// The flag is set only after all geometry and openings have been read from the
 			// profile.
 			geometryProfile.CallUpdate = true;
-			// Rectangular, single tapered and cambered profiles need nothing beyond the common
-			// data. Any profile type not listed here throws.
+			// Rectangular, single tapered and double prismatic profiles need nothing beyond the
+			// common data. Any profile type not listed here throws.
 			if (xmlModel.ProfileGeometryType == LorvaraCellBeamProfileGeometryType.RECTANGULAR)
 			{
 			}
 			else if (xmlModel.ProfileGeometryType == LorvaraCellBeamProfileGeometryType.SINGLE_TAPERED ||
-				xmlModel.ProfileGeometryType == LorvaraCellBeamProfileGeometryType.CAMBERED)
+				xmlModel.ProfileGeometryType == LorvaraCellBeamProfileGeometryType.DoublePrismatic)
 			{
 			}
 			else if (xmlModel.ProfileGeometryType == LorvaraCellBeamProfileGeometryType.DOUBLE_TAPERED)

@@ -1,8 +1,7 @@
 using System.Globalization;
 using System.Linq;
-using Lorvara.Core.Enums;
 
-namespace Lorvara.Core.Utility
+namespace Lorvara.Core.Enums
 {
     /// <summary>
     /// Reinforcement meshes, each held as "name|area" with the area in mm²/m: the square A meshes
@@ -16,11 +15,11 @@ namespace Lorvara.Core.Utility
         private static readonly string[] s_NLAMeshes = { "P188A|188", "P335A|335" };
 
         /// <summary>
-        /// The area of a mesh given as "name|area", or of a plain number.
+        /// The area of a mesh given as "name|area", or of a plain number; 0 for a slab with no mesh.
         /// </summary>
         public static double AsDouble(this string mesh)
         {
-            return double.Parse(mesh.Substring(mesh.LastIndexOf('|') + 1), CultureInfo.InvariantCulture);
+            return string.IsNullOrEmpty(mesh) ? 0 : double.Parse(mesh.Substring(mesh.LastIndexOf('|') + 1), CultureInfo.InvariantCulture);
         }
 
         /// <summary>
