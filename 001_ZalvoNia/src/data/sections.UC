@@ -1,5 +1,9 @@
 name=152x152x23;h=152.4;b=152.2;tweb=5.8;tflange=6.8;root=7.6;advanced=no
 name=203x203x46;h=203.2;b=203.6;tweb=7.2;tflange=11.0;root=10.2;advanced=no
 name=254x254x73;h=254.1;b=254.6;tweb=8.6;tflange=14.2;root=12.7;advanced=no
+name=254x254x107;h=266.7;b=258.8;tweb=12.8;tflange=20.5;root=12.7;advanced=no
 name=305x305x97;h=307.9;b=305.3;tweb=9.9;tflange=15.4;root=15.2;advanced=no
+name=305x305x118;h=314.5;b=307.4;tweb=12.0;tflange=18.7;root=15.2;advanced=no
 name=356x368x129;h=355.6;b=368.6;tweb=10.4;tflange=17.5;root=15.2;advanced=no
+name=356x368x202;h=374.6;b=374.7;tweb=16.5;tflange=27.0;root=15.2;advanced=no
+name=356x406x634;h=474.6;b=424.0;tweb=47.6;tflange=77.0;root=15.2;advanced=no

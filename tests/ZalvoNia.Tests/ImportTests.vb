@@ -1,0 +1,96 @@
+Imports System.IO
+Imports System.Reflection
+Imports Lorvara.BeamConfigurations
+Imports Lorvara.CellbeamModel.ModelData
+Imports Lorvara.CellbeamSerialization
+Imports Lorvara.Core.Enums
+Imports Lorvara.Serialization
+Imports ZalvoNia
+
+''' <summary>
+''' Import data from a Cellbeam project: the program's LoadFrom_Cbxx_USFX shows frmMain on a .cbxx
+''' made through the libraries, the user picks a beam, and ImportCBX reads its CBX text into the bay.
+''' </summary>
+Public Class ImportTests
+
+    <Fact>
+    Public Sub ChosenBeamOfACbxxProjectIsImportedIntoTheSelectedBay()
+        LorvaraCellBeamSurrogateRegistry.Register()
+        Dim factory As New LorvaraCellBeamSingleBeamModelFactory(New LorvaraCellBeamDefaultTemplateManager())
+        Dim project As New LorvaraCellBeamProject
+        For Each name In {"B1", "B2"}
+            Dim model = factory.CreateNew(LorvaraCellBeamSingleBeamModelTemplate.FloorComposite, LorvaraCellBeamSingleBeamModelType.Cellbeam, LorvaraDesignCodeType.BS5950, LorvaraECAnnexType.UK, True)
+            model.Name = name
+            project.AddNewModel(Nothing, model)
+        Next
+        project.Models(1).CellBeam.Span = 9000
+        Dim projectFile = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".cbxx")
+        Call New LorvaraCellBeamProjectFileManager().SaveProject(project, LorvaraSerializationManager.LorvaraSerializationType.Xml, projectFile)
+
+        ' The input form is shown as the program shows it; periodicity "4" ("never") keeps its Load
+        ' from checking for updates.
+        Dim updates As New WebUpdate
+        Dim periodicity As String = updates.VersionCheckPeriodicity
+        updates.VersionCheckPeriodicity = "4"
+        updates.SaveSettings()
+        Dim input As New FloorVibrationInterface
+        Try
+            input.Show()
+            Dim listed As New List(Of String), shown As New List(Of String)
+            Dim cbxFile = CStr(Run(input, "LoadFrom_Cbxx_USFX", {projectFile, False, Nothing}, listed, shown)(2))
+            Dim imported = CBool(Run(input, "ImportCBX", {cbxFile, False, False}, listed, shown)(2))
+
+            Assert.Equal({"B1", "B2"}, listed)
+            Assert.Empty(shown)
+            Assert.True(imported)
+            Dim bay = input.FVS.FVSRow(0)
+            Assert.Equal({9.0, 722.1}, {bay.Span, bay.Depth})
+            Assert.Equal({"UB 457x191x67", "UB 610x229x113"}, {bay.SectionTop.SectionName, bay.SectionBot.SectionName})
+
+            ' A file that is no project is reported, and nothing is left to import.
+            File.WriteAllText(projectFile, "not a project")
+            listed.Clear()
+            Assert.Equal("", Run(input, "LoadFrom_Cbxx_USFX", {projectFile, False, Nothing}, listed, shown)(2))
+            Assert.Empty(listed)
+            Assert.StartsWith("The file " & projectFile & " cannot be opened.", shown.Single())
+            File.Delete(projectFile)
+            File.Delete(cbxFile)
+        Finally
+            Run(input, "Close", {}, New List(Of String), New List(Of String))
+            updates.VersionCheckPeriodicity = periodicity
+            updates.SaveSettings()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Runs a job of the input form. A timer answers its modal dialogs as the user does: in frmMain
+    ''' it lists the beams and picks the second; a message box it records and closes; after five
+    ''' seconds it closes whatever is left open.
+    ''' </summary>
+    Private Shared Function Run(input As FloorVibrationInterface, job As String, args As Object(), listed As List(Of String), shown As List(Of String)) As Object()
+        Dim answered As New List(Of Form), ticks As Integer
+        Using user As New Timer With {.Interval = 50}
+            AddHandler user.Tick, Sub()
+                                      ticks += 1
+                                      For Each f In Application.OpenForms.OfType(Of Form).Where(Function(o) o.Modal AndAlso o.Visible AndAlso (ticks > 100 OrElse Not answered.Contains(o))).ToArray()
+                                          Dim beams = f.Controls.Find("lstBeams", True).OfType(Of ListBox).SingleOrDefault()
+                                          If beams Is Nothing Then
+                                              shown.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+                                              f.Close()
+                                          ElseIf beams.Items.Count > 0 AndAlso ticks <= 100 Then
+                                              listed.AddRange(beams.Items.Cast(Of String))
+                                              beams.SelectedIndex = 1
+                                              CType(f.Controls.Find("btnOK", True).Single(), Button).PerformClick()
+                                          ElseIf ticks > 100 Then
+                                              f.Close() ' a dialog left open would hang the run
+                                          End If
+                                          answered.Add(f)
+                                      Next
+                                  End Sub
+            user.Start()
+            GetType(FloorVibrationInterface).GetMethod(job, BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(input, args)
+        End Using
+        Return args
+    End Function
+
+End Class
