@@ -15,10 +15,6 @@ using Lorvara.Core.Exceptions;
 using Lorvara.Serialization;
 using Xunit;
 
-// The libraries keep process-wide state (surrogate registry, file header, product data caches)
-// and the program uses them from one thread, so the tests run one at a time.
-[assembly: CollectionBehavior(DisableTestParallelization = true)]
-
 namespace Lorvara.Tests
 {
     public class ProjectFileTests
@@ -112,6 +108,7 @@ namespace Lorvara.Tests
         {
             var project = TwoBeamProject();
             project.Models.RemoveAt(1);
+            project.Models[0].CellBeam.CellBeamAutomateOptions.Depth = 650;
             string file = TempFile(".xml");
             LorvaraCellbeamXmlProjectHandler.Save(project, file);
 
@@ -124,6 +121,7 @@ namespace Lorvara.Tests
             Assert.Equal(expected.GetProfile().GetTopSecName(), actual.GetProfile().GetTopSecName());
             Assert.Equal(expected.GetProfile().Diameter, actual.GetProfile().Diameter);
             Assert.Equal(12000, ((LorvaraPointLoad)actual.CellBeam.Loads.Single()).Value);
+            Assert.Equal(650, actual.CellBeam.CellBeamAutomateOptions.Depth);
             File.Delete(file);
         }
     }
