@@ -32,9 +32,6 @@ internal static class Program
                 var model = factory.CreateNew(cellbeam ? LorvaraCellBeamSingleBeamModelTemplate.FloorComposite : LorvaraCellBeamSingleBeamModelTemplate.FloorNonComposite,
                     cellbeam ? LorvaraCellBeamSingleBeamModelType.Cellbeam : LorvaraCellBeamSingleBeamModelType.FENVAVIA, LorvaraDesignCodeType.BS5950, LorvaraECAnnexType.UK, true);
                 model.Name = "Beam " + i;
-                // The FENVAVIA template automates the depth in steps, which the FENVAVIA text can't hold.
-                if (!cellbeam)
-                    LorvaraCellBeamCommandManager.Instance.CommandChangeCellAutomatedDepthOption.Execute(model, LorvaraCellBeamAutomateOptions.MaximumOnly);
                 project.AddNewModel(null, model);
             }
             LorvaraCellBeamCommandManager.Instance.CommandChangeSpan.Execute(project.Models[1], 9000.0);
