@@ -80,6 +80,9 @@ namespace Lorvara.Tests
             Assert.Equal(new[] { "10.3.1", "170" }, new[] { version, build });
             Assert.Contains("Project Name:Two beams", header);
             Assert.Contains("Total Units:2", header);
+            // Enum values are stored and shown under their declared names, whatever aliases they have.
+            Assert.Contains("Design Code:BS5950", header);
+            Assert.Contains("<ModelBeamType>FENVAVIA</ModelBeamType>", File.ReadAllText(file));
 
             File.WriteAllText(file, File.ReadAllText(file).Replace("<Version>6.0</Version>", "<Version>2.0</Version>"));
             Assert.Throws<LorvaraCellBeamVersionException>(() => manager.OpenProject(file, Xml));

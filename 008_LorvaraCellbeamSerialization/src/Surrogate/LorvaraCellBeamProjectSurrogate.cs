@@ -2,6 +2,7 @@ using Lorvara.CellbeamModel.ModelData;
 using Lorvara.CellbeamModel.ModelData.Bay;
 using Lorvara.Core;
 using Lorvara.Core.Base;
+using Lorvara.Core.Utility;
 using Lorvara.Serialization.IO;
 using System;
 
@@ -167,7 +168,7 @@ namespace Lorvara.CellbeamSerialization.Surrogate
             return "\nProject Name:" + obj.Name +
                     "\nClient:" + obj.ClientName +
                     "\nCompany:" + obj.CompanyName +
-                    "\nDesign Code:" + obj.DesignCode +
+                    "\nDesign Code:" + obj.DesignCode.GetDeclaredName() +
                     "\nTotal Units:" + (PassedModels + FailedModels + NotAnalysedModels) +
                     "\nPassed Units:" + PassedModels +
                     "\nFailed Units:" + FailedModels +

@@ -5,6 +5,7 @@ using System.Linq;
 using System.Runtime.CompilerServices;
 using System.Runtime.Serialization;
 using System.Xml;
+using Lorvara.Core.Utility;
 using Lorvara.Serialization.Surrogates;
 
 namespace Lorvara.Serialization.IO
@@ -30,7 +31,7 @@ namespace Lorvara.Serialization.IO
     public void Write(bool value, string name) { WriteField(name, XmlConvert.ToString(value)); }
     public void Write(int value, string name) { WriteField(name, XmlConvert.ToString(value)); }
     public void Write(DateTime value, string name) { WriteField(name, XmlConvert.ToString(value, XmlDateTimeSerializationMode.RoundtripKind)); }
-    public void Write(Enum value, string name) { WriteField(name, value.ToString()); }
+    public void Write(Enum value, string name) { WriteField(name, value.GetDeclaredName()); }
     public void Write(double[] value, string name) { WriteField(name, value == null ? null : string.Join(" ", value.Select(Format))); }
     public void Write(byte[] value, string name) { WriteField(name, value == null ? null : Convert.ToBase64String(value)); }
     public void Write(string value) { WriteField("_", value); }
@@ -64,7 +65,7 @@ namespace Lorvara.Serialization.IO
       else if (LorvaraFormatterServices.Default.IsKnownType(graph.GetType()))
       {
         m_Writer.WriteAttributeString("kt", graph.GetType().FullName);
-        m_Writer.WriteString(graph.ToString());
+        m_Writer.WriteString(graph is Enum e ? e.GetDeclaredName() : graph.ToString());
       }
       else
       {

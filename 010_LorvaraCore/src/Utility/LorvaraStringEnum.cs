@@ -28,6 +28,18 @@ namespace Lorvara.Core.Utility
         }
 
         /// <summary>
+        /// The first declared name of the member; of several names for one value, ToString gives
+        /// any. A value no member has gives ToString.
+        /// </summary>
+        public static string GetDeclaredName(this Enum value)
+        {
+            foreach (FieldInfo field in value.GetType().GetFields(BindingFlags.Public | BindingFlags.Static))
+                if (Equals(field.GetValue(null), value))
+                    return field.Name;
+            return value.ToString();
+        }
+
+        /// <summary>
         /// The member whose text (or, failing that, name) is the given string, ignoring case.
         /// Throws ArgumentException when none is.
         /// </summary>

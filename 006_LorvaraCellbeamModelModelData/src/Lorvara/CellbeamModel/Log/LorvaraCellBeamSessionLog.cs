@@ -79,8 +79,8 @@ namespace Lorvara.CellbeamModel.Log
 		/// Appends an old/new entry to the current container when its runtime type is exactly T.
 		/// Otherwise it starts a new T at the end of LogItems. The match is on the exact type, so a
 		/// subclass of T starts a new container. Interleaved categories A, B, A produce three
-		/// containers, not two. A null value is stored as an empty string; any other value is
-		/// stored through ToString().
+		/// containers, not two. A null value is stored as an empty string, an enum value under its
+		/// declared name and any other value through ToString().
 		/// </summary>
 		private void ModifiedItem<T, C>(object oldValue, object newValue, string displayText)
 			where T : LorvaraCellBeamContainerElement, new()
@@ -91,8 +91,8 @@ namespace Lorvara.CellbeamModel.Log
 				new T();
 			C item = new C();
 			item.Name = displayText;
-			item.OldValue = oldValue != null ? oldValue.ToString() : "";
-			item.NewValue = newValue != null ? newValue.ToString() : "";
+			item.OldValue = oldValue is Enum o ? o.GetDeclaredName() : oldValue != null ? oldValue.ToString() : "";
+			item.NewValue = newValue is Enum n ? n.GetDeclaredName() : newValue != null ? newValue.ToString() : "";
 
 			t.Logs.Add(item);
 			if (t != m_LastNode)
