@@ -2,6 +2,7 @@ using System;
 using Lorvara.Core;
 using Lorvara.Core.Enums;
 using Lorvara.Core.Model;
+using Lorvara.Core.Utility;
 
 namespace Lorvara.CellbeamModel.ModelData.Profiles
 {
@@ -133,7 +134,7 @@ namespace Lorvara.CellbeamModel.ModelData.Profiles
                     return new LorvaraCellBeamHorizStiffPlate(0, 0);
                 }
                 double thk, width;
-                if (!GetFromString(plate.ToString().Substring(1), out thk, out width))
+                if (!GetFromString(plate.GetDeclaredName().Substring(1), out thk, out width))
                 {
                     throw new NotSupportedException("String format is wrong for LorvaraCellBeamHorizStiffPlate");
                 }
