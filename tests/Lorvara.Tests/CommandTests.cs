@@ -61,6 +61,7 @@ namespace Lorvara.Tests
                 var factored = LorvaraCellBeamNormalOrFireLoadBuilder.Instance.ConstructLoads("uls", LorvaraCellBeamLoadingSituation.Overview_VMinLoad, model, comb, true);
                 var live = plain.GetLoads().Select((l, i) => i).Where(i => plain.GetLoads()[i].LoadSource.IsEqualOrSubTypeOf(LorvaraLoadSource.Live)).ToArray();
                 Assert.NotEmpty(live);
+                Assert.Contains(plain.GetLoads(), l => l.LoadSource.IsEqualOrSubTypeOf(LorvaraLoadSource.DeckWeight) && Value(l) != 0);
                 foreach (var i in live)
                     Assert.Equal(Value(plain.GetLoads()[i]) * comb.SafetyPartialLiveFactor, Value(factored.GetLoads()[i]), 9);
             }
