@@ -258,11 +258,14 @@ Partial Public Class FloorVibrationInterface
     End Sub
 
     ''' <summary>
-    ''' Span, deflection and depth are stored only when valid; the deflection box is open for typing
-    ''' only while the deflection is not calculated.
+    ''' Span, deflection and depth are stored together, so none is stored while one of them holds a
+    ''' checked, invalid entry; the deflection box is open for typing only while the deflection is
+    ''' not calculated.
     ''' </summary>
     Private Sub BeamDetails_Changed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RalderixTextbox3.Validated, RalderixTextbox4.Validated, RalderixTextbox5.Validated, RalderixCheckBox2.CheckedChanged
-        If TypeOf sender Is ralderixTextbox AndAlso Not sender.Valid Then Exit Sub
+        For Each box As ralderixTextbox In {RalderixTextbox3, RalderixTextbox4, RalderixTextbox5}
+            If box.ControlValidated AndAlso Not box.Valid Then Exit Sub
+        Next
         If Not mBeamInterfaceSetting Then RalderixTextbox4.Enabled = Not RalderixCheckBox2.Checked
         UpdateRowColumnProperties()
         RalderixAdvancedPictureBox1.Refresh()

@@ -242,7 +242,10 @@ Public Class InputFormTests
         Dim input As FloorVibrationInterface = Start("Button1")
         ' Moving on shows the box's re-enter dialog; Cancel puts back the last valid value.
         Answer(Press("Cancel"))
-        Enter(input, "RalderixTextbox3", "30")
+        ' Leaving it for the depth box, whose own check stores the bay's boxes, stores no span.
+        Find(Of TextBox)(input, "RalderixTextbox3").Focus()
+        Find(Of TextBox)(input, "RalderixTextbox3").Text = "30"
+        Find(Of TextBox)(input, "RalderixTextbox5").Focus()
         Assert.Equal("14.9", Find(Of TextBox)(input, "RalderixTextbox3").Text)
         Assert.Equal(14.9, input.FVS.FVSRow(0).Span)
         Assert.Single(dialogs)
