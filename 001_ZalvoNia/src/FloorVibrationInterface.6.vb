@@ -1771,47 +1771,46 @@ Partial Public Class FloorVibrationInterface
             'Company = Value
             FileLine = FileStr.ReadLine()
             stringArray = Split(FileLine, "=")
-            ' Stored as written after the first '=', without Trim, unlike the numeric fields. A
-            ' space after '=' in the file stays in the value, and any text after a second '=' is
-            ' not kept.
-            Project.Company = stringArray(1)
+            ' Stored as typed: all that follows the "= " that Save writes after the keyword,
+            ' without Trim, unlike the numeric fields.
+            Project.Company = Mid(FileLine, InStr(FileLine, "=") + 2)
             '------------------------------------------------------------------------------------------------------------------------
             ' Line 4 : Client
             'Client = Value
             FileLine = FileStr.ReadLine()
             stringArray = Split(FileLine, "=")
-            ' Same as Company: untrimmed, and only the text between the first and second '='.
-            Project.Client = stringArray(1)
+            ' Same as Company.
+            Project.Client = Mid(FileLine, InStr(FileLine, "=") + 2)
             '------------------------------------------------------------------------------------------------------------------------
             ' Line 5 : Project
             'Project = Value
             FileLine = FileStr.ReadLine()
             stringArray = Split(FileLine, "=")
-            Project.Project = stringArray(1)
+            Project.Project = Mid(FileLine, InStr(FileLine, "=") + 2)
             '------------------------------------------------------------------------------------------------------------------------
             ' Line 6 : FloorRef
             'FloorRef=First Floor
             FileLine = FileStr.ReadLine()
             stringArray = Split(FileLine, "=")
-            Project.FloorRef = stringArray(1)
+            Project.FloorRef = Mid(FileLine, InStr(FileLine, "=") + 2)
             '------------------------------------------------------------------------------------------------------------------------
             ' Line 7 : JobNumber
             'JobNumber = Value
             FileLine = FileStr.ReadLine()
             stringArray = Split(FileLine, "=")
-            Project.JobNumber = stringArray(1)
+            Project.JobNumber = Mid(FileLine, InStr(FileLine, "=") + 2)
             '------------------------------------------------------------------------------------------------------------------------
             ' Line 8 : Engineer
             'Engineer = Value
             FileLine = FileStr.ReadLine()
             stringArray = Split(FileLine, "=")
-            Project.Engineer = stringArray(1)
+            Project.Engineer = Mid(FileLine, InStr(FileLine, "=") + 2)
             '------------------------------------------------------------------------------------------------------------------------
             ' Line 9 : Revision
             'Revision = Value
             FileLine = FileStr.ReadLine()
             stringArray = Split(FileLine, "=")
-            Project.Revision = stringArray(1)
+            Project.Revision = Mid(FileLine, InStr(FileLine, "=") + 2)
             '------------------------------------------------------------------------------------------------------------------------
             ' Line 10 : Number Of Bays X
             'Number Of Bays X = Value

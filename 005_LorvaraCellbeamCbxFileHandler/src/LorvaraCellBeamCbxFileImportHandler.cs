@@ -785,17 +785,16 @@ namespace Lorvara.CellbeamCbxFileHandler
          }
 
          // The arguments come in triples of axial force, left end moment and right end moment. The
-         // order is dead, live, superimposed dead, snow, then a triple of zeros (exceptional snow)
-         // for which the file has no data, then construction, wind up and wind down. Forces go from
-         // kN to N and moments from kNm to Nmm.
+         // order is dead, live, superimposed dead, construction, snow, then a triple of zeros for
+         // which the file has no data, then wind up and wind down. Forces go from kN to N and
+         // moments from kNm to Nmm.
          beam.SetSupportForcesAndMoments(LorvaraUnitConverter.kNToN(cbxFileData.BeamLoad_Axial_Dead), LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_LeftEndMoment_Dead),
             LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_RightEndMoment_Dead), LorvaraUnitConverter.kNToN(cbxFileData.BeamLoad_Axial_Live), LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_LeftEndMoment_Live),
             LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_RightEndMoment_Live), LorvaraUnitConverter.kNToN(cbxFileData.BeamLoad_Axial_SuperDead),
             LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_LeftEndMoment_SuperDead), LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_RightEndMoment_SuperDead),
-            LorvaraUnitConverter.kNToN(cbxFileData.BeamLoad_Axial_Snow),
-            LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_LeftEndMoment_Snow), LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_RightEndMoment_Snow), 0, 0, 0,
             LorvaraUnitConverter.kNToN(cbxFileData.BeamLoad_Axial_Construction), LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_LeftEndMoment_Construction),
-            LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_RightEndMoment_Construction),
+            LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_RightEndMoment_Construction), LorvaraUnitConverter.kNToN(cbxFileData.BeamLoad_Axial_Snow),
+            LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_LeftEndMoment_Snow), LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_RightEndMoment_Snow), 0, 0, 0,
             LorvaraUnitConverter.kNToN(cbxFileData.BeamLoad_Axial_WindUp), LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_LeftEndMoment_WindUp),
             LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_RightEndMoment_WindUp), LorvaraUnitConverter.kNToN(cbxFileData.BeamLoad_Axial_WindDown),
             LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_LeftEndMoment_WindDown), LorvaraUnitConverter.kNMToNMM(cbxFileData.BeamLoad_RightEndMoment_WindDown));

@@ -28,8 +28,8 @@ namespace Lorvara.Tests
             }
             model.CellBeam.AddAdditionalLoad(new LorvaraPointLoad { Value = 12000, Location = 2500, LoadSource = LorvaraLoadSource.Dead });
             model.CellBeam.AddAdditionalLoad(new LorvaraDistributedLoad { Value1 = 4, Value2 = 4, Location1 = 1000, Location2 = 6000, LoadSource = LorvaraLoadSource.Live });
-            model.CellBeam.SetSupportForcesAndMoments(1000, 2e6, 3e6, 4000, 5e6, 6e6, 7000, 8e6, 9e6, 10000, 11e6, 12e6,
-                0, 0, 0, 0, 0, 0, 19000, 20e6, 21e6, 22000, 23e6, 24e6);
+            model.CellBeam.SetSupportForcesAndMoments(1000, 2e6, 3e6, 4000, 5e6, 6e6, 7000, 8e6, 9e6, 0, 0, 0,
+                13000, 14e6, 15e6, 0, 0, 0, 19000, 20e6, 21e6, 22000, 23e6, 24e6);
             return model;
         }
 
@@ -84,6 +84,7 @@ namespace Lorvara.Tests
             Assert.Equal(new[] { 12000.0, 2500, 4, 4, 1000, 6000 }, new[] { point.Value, point.Location, udl.Value1, udl.Value2, udl.Location1, udl.Location2 });
             // The end forces of every load (no construction or exceptional snow ones: the file has none).
             AssertNear(EndForces(x.CellBeam), EndForces(y.CellBeam));
+            Assert.Equal(13000, y.CellBeam.HorizForce_NoramlSnow.Value);
             var rx = x.CellBeam.Restraints;
             var ry = y.CellBeam.Restraints;
             Assert.Equal(new object[] { rx.TopType, rx.BottomType, rx.DefaultTopSpacing, rx.DefaultBottomSpacing }, new object[] { ry.TopType, ry.BottomType, ry.DefaultTopSpacing, ry.DefaultBottomSpacing });

@@ -102,7 +102,7 @@ namespace Lorvara.Tests
 
             Assert.True(LorvaraCellbeamModelComparer.Instance.Compare(model, copy, out string summary), summary);
             Assert.Equal(7200, copy.CellBeam.Span);
-            Assert.Equal(17, copy.CellBeam.LeftEndMoment_construction.Value);
+            Assert.Equal(11, copy.CellBeam.LeftEndMoment_construction.Value);
             Assert.NotSame(model.CellBeam, copy.CellBeam);
         }
 
@@ -112,6 +112,7 @@ namespace Lorvara.Tests
             var project = TwoBeamProject();
             project.Models.RemoveAt(1);
             project.Models[0].CellBeam.CellBeamAutomateOptions.Depth = 650;
+            project.Models[0].CellBeam.SetSupportForcesAndMoments(1, 2, 3, 4, 5, 6, 7, 8, 9, 10, 11, 12, 13, 14, 15, 16, 17, 18, 19, 20, 21, 22, 23, 24);
             string file = TempFile(".xml");
             LorvaraCellbeamXmlProjectHandler.Save(project, file);
 
@@ -125,6 +126,9 @@ namespace Lorvara.Tests
             Assert.Equal(expected.GetProfile().Diameter, actual.GetProfile().Diameter);
             Assert.Equal(12000, ((LorvaraPointLoad)actual.CellBeam.Loads.Single()).Value);
             Assert.Equal(650, actual.CellBeam.CellBeamAutomateOptions.Depth);
+            // Construction comes before the snow triples where the end forces are set.
+            Assert.Equal(new[] { 10.0, 13, 16, 24 }, new[] { actual.CellBeam.HorizForce_construction.Value, actual.CellBeam.HorizForce_NoramlSnow.Value,
+                actual.CellBeam.HorizForce_ExSnow.Value, actual.CellBeam.RightEndMoment_winddown.Value });
             File.Delete(file);
         }
     }

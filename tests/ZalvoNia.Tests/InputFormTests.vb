@@ -137,7 +137,7 @@ Public Class InputFormTests
     <Fact>
     Public Sub SaveAsThenOpenGivesTheSameProjectAndSaveWritesToTheOpenedFile()
         Dim input As FloorVibrationInterface = Start("Button1")
-        input.Project.Engineer = "J. Smith"
+        input.Project.Engineer = "J. Smith=Lead"
         Enter(input, "RalderixTextbox1", "2")
         Enter(input, "RalderixTextbox2", "2")
         Enter(input, "RalderixTextbox3", "7.5")
@@ -149,7 +149,7 @@ Public Class InputFormTests
         Click(input, "NewToolStripButton")
         Open(input, path)
 
-        Assert.Equal("J. Smith", Trim(input.Project.Engineer))
+        Assert.Equal("J. Smith=Lead", input.Project.Engineer)
         Assert.Equal({2L, 2L}, {input.FVS.FVSNumberofBaysX, input.FVS.FVSNumberofBaysY})
         Assert.Equal(7.5, input.FVS.FVSRow(0).Span)
         Assert.Equal(0.5, input.FVS.FVSLoadings.ImposedLoadsPartitions)

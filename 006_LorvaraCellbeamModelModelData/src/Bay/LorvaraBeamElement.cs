@@ -52,7 +52,7 @@ namespace Lorvara.CellbeamModel.ModelData.Bay
         private LorvaraStudArrangement m_StudArrangement;
 
         /// <summary>
-        /// End actions in the order of Get/SetSupportForcesAndMoments: for dead, live, superdead,
+        /// End actions in the order of GetSupportForcesAndMoments: for dead, live, superdead,
         /// normal snow, exceptional snow, construction, wind up and wind down, the horizontal force,
         /// the left end moment and the right end moment.
         /// </summary>
@@ -299,15 +299,16 @@ namespace Lorvara.CellbeamModel.ModelData.Bay
         }
 
         /// <summary>
-        /// Sets all 24 end actions and raises one change event, and none when nothing differs.
+        /// Sets all 24 end actions and raises one change event, and none when nothing differs. Its
+        /// callers pass construction before the snow triples, unlike the getter.
         /// </summary>
         public void SetSupportForcesAndMoments(
             double deadAxial, double deadMomentLeft, double deadMomentRight,
             double liveAxial, double liveMomentLeft, double liveMomentRight,
             double superDeadAxial, double superDeadMomentLeft, double superDeadMomentRight,
+            double constructionAxial, double constructionMomentLeft, double constructionMomentRight,
             double snowAxial, double snowMomentLeft, double snowMomentRight,
             double exSnowAxial, double exSnowMomentLeft, double exSnowMomentRight,
-            double constructionAxial, double constructionMomentLeft, double constructionMomentRight,
             double windUpAxial, double windUpMomentLeft, double windUpMomentRight,
             double windDownAxial, double windDownMomentLeft, double windDownMomentRight)
         {
