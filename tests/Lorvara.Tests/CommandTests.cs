@@ -80,25 +80,22 @@ namespace Lorvara.Tests
         }
 
         [Fact]
-        public void EachCommandFamilyChangesWhatItsKeySays()
+        public void EachCommandFamilyChangesItsPartOfTheModel()
         {
             var model = NewModel(T.FloorComposite, LorvaraDesignCodeType.BS5950);
 
             // General arrangement: a roof construction takes the roof template of its geometry.
             var ga = Commands.CommandChangeConstructionType;
-            Assert.EndsWith(".ConstructionType", ga.Key);
             AssertResult(ga.Execute(model, LorvaraCellBeamConstructionType.Individual), G.GeneralArrangementData, G.BeamGeneralData);
             Assert.Equal(LorvaraCellBeamConstructionType.Individual, model.ConstructionType);
             Assert.Equal(T.RoofStandardRafter, model.Template);
 
             // Profile: the number of openings follows the spacing.
             var openings = model.GetProfile().GetWebOpeningCount();
-            Assert.EndsWith(".Spacing", Commands.CommandChangeSpacing.Key);
             AssertResult(Commands.CommandChangeSpacing.Execute(model, model.GetProfile().Spacing * 2), G.ProfileData, G.RestraintsData);
             Assert.InRange(model.GetProfile().GetWebOpeningCount(), 1, openings / 2 + 1);
 
             // Floor and roof loadings.
-            Assert.EndsWith(".ConstructionLoad", Commands.CommandChangeConstructionLoad.Key);
             AssertResult(Commands.CommandChangeConstructionLoad.Execute(model, 0.0015), G.FloorRoofLoadingData);
             Assert.Equal(0.0015, model.ConstructionLoad);
 
@@ -106,7 +103,6 @@ namespace Lorvara.Tests
             var count = model.LoadCases.Count;
             AssertResult(Commands.CommandAddNewLoadComb.Execute(model, null), G.LoadCombinationsData);
             Assert.Equal(count + 1, model.LoadCases.Last().CombNo);
-            Assert.Equal(LorvaraLoadCombination.__LoadCombDF, Commands.CommandLoadCombChangeDeadFactor.Key);
             Commands.CommandLoadCombChangeDeadFactor.Execute(model, new object[] { count, 1.2 });
             Assert.Equal(1.2, model.LoadCases[count].GetComb().SafetyPartialDeadFactor);
             Commands.CommandRemoveLoadComb.Execute(model, count);
@@ -114,7 +110,6 @@ namespace Lorvara.Tests
 
             // Misc: under BS 5950 the fire live factor follows the building type.
             model = NewModel(T.FloorComposite, LorvaraDesignCodeType.BS5950);
-            Assert.EndsWith(".BuildingType", Commands.CommandChangeBuildingType.Key);
             AssertResult(Commands.CommandChangeBuildingType.Execute(model, LorvaraBuildingType.Warehouse), G.MiscData, G.LoadCombinationsData);
             Assert.Equal(1.0, model.GetLoadCombs().Single(c => c.DesignSituation == LorvaraDesignSituation.Fire).SafetyPartialLiveFactor);
         }

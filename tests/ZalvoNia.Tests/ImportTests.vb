@@ -27,12 +27,8 @@ Public Class ImportTests
         Dim projectFile = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".cbxx")
         Call New LorvaraCellBeamProjectFileManager().SaveProject(project, LorvaraSerializationManager.LorvaraSerializationType.Xml, projectFile)
 
-        ' The input form is shown as the program shows it; periodicity "4" ("never") keeps its Load
-        ' from checking for updates.
-        Dim updates As New WebUpdate
-        Dim periodicity As String = updates.VersionCheckPeriodicity
-        updates.VersionCheckPeriodicity = "4"
-        updates.SaveSettings()
+        ' The input form is shown as the program shows it.
+        Dim periodicity As String = NeverCheckForUpdates()
         Dim input As New FloorVibrationInterface
         Try
             input.Show()
@@ -57,37 +53,28 @@ Public Class ImportTests
             File.Delete(cbxFile)
         Finally
             Run(input, "Close", {}, New List(Of String), New List(Of String))
-            updates.VersionCheckPeriodicity = periodicity
-            updates.SaveSettings()
+            PutBackUpdateCheck(periodicity)
         End Try
     End Sub
 
     ''' <summary>
-    ''' Runs a job of the input form. A timer answers its modal dialogs as the user does: in frmMain
-    ''' it lists the beams and picks the second; a message box it records and closes; after five
-    ''' seconds it closes whatever is left open.
+    ''' Runs a job of the input form, answering its modal dialogs as the user does: in frmMain it
+    ''' lists the beams and picks the second; a message box it records and closes.
     ''' </summary>
     Private Shared Function Run(input As FloorVibrationInterface, job As String, args As Object(), listed As List(Of String), shown As List(Of String)) As Object()
-        Dim answered As New List(Of Form), ticks As Integer
-        Using user As New Timer With {.Interval = 50}
-            AddHandler user.Tick, Sub()
-                                      ticks += 1
-                                      For Each f In Application.OpenForms.OfType(Of Form).Where(Function(o) o.Modal AndAlso o.Visible AndAlso (ticks > 100 OrElse Not answered.Contains(o))).ToArray()
-                                          Dim beams = f.Controls.Find("lstBeams", True).OfType(Of ListBox).SingleOrDefault()
-                                          If beams Is Nothing Then
-                                              shown.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
-                                              f.Close()
-                                          ElseIf beams.Items.Count > 0 AndAlso ticks <= 100 Then
-                                              listed.AddRange(beams.Items.Cast(Of String))
-                                              beams.SelectedIndex = 1
-                                              CType(f.Controls.Find("btnOK", True).Single(), Button).PerformClick()
-                                          ElseIf ticks > 100 Then
-                                              f.Close() ' a dialog left open would hang the run
-                                          End If
-                                          answered.Add(f)
-                                      Next
-                                  End Sub
-            user.Start()
+        Using user = AnswerDialogs(Sub(f)
+                                       Dim beams = f.Controls.Find("lstBeams", True).OfType(Of ListBox).SingleOrDefault()
+                                       If beams Is Nothing Then
+                                           shown.Add(MessageText(f))
+                                           f.Close()
+                                       ElseIf beams.Items.Count > 0 Then
+                                           listed.AddRange(beams.Items.Cast(Of String))
+                                           beams.SelectedIndex = 1
+                                           Find(Of Button)(f, "btnOK").PerformClick()
+                                       Else
+                                           f.Close() ' a dialog left open would hang the run
+                                       End If
+                                   End Sub)
             GetType(FloorVibrationInterface).GetMethod(job, BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(input, args)
         End Using
         Return args

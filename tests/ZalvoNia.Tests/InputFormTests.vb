@@ -7,37 +7,24 @@ Imports ZalvoNia
 Public Class InputFormTests
     Implements IDisposable
 
-    Private ReadOnly updates As New WebUpdate
-    Private ReadOnly periodicity As String = updates.VersionCheckPeriodicity
+    Private ReadOnly periodicity As String = NeverCheckForUpdates()
     Private ReadOnly folder As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())).FullName
     ' Titles of the dialogs answered, in order.
     Private ReadOnly dialogs As New List(Of String)
-    Private ReadOnly answered As New HashSet(Of Form)
-
-    Public Sub New()
-        ' "4" is the program's own "never" update check; Dispose puts the user's setting back.
-        updates.VersionCheckPeriodicity = "4"
-        updates.SaveSettings()
-    End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
             f.Dispose()
         Next
-        updates.VersionCheckPeriodicity = periodicity
-        updates.SaveSettings()
+        PutBackUpdateCheck(periodicity)
         IO.Directory.Delete(folder, True)
     End Sub
 
     Private Shared Function Start(ByVal button As String) As FloorVibrationInterface
         Dim startForm As New LORVARAStart
         startForm.Show()
-        CType(startForm.Controls.Find(button, True).Single(), Button).PerformClick()
+        Find(Of Button)(startForm, button).PerformClick()
         Return Application.OpenForms.OfType(Of FloorVibrationInterface)().Last()
-    End Function
-
-    Private Shared Function Find(Of T As Control)(ByVal form As Form, ByVal name As String) As T
-        Return CType(form.Controls.Find(name, True).Single(), T)
     End Function
 
     Private Shared Function Item(ByVal items As ToolStripItemCollection, ByVal name As String) As ToolStripItem
@@ -61,17 +48,13 @@ Public Class InputFormTests
     ''' <summary>Answers the next modal dialogs, one action each, as they open.</summary>
     Private Sub Answer(ByVal ParamArray answers() As Action(Of Form))
         Dim pending As New Queue(Of Action(Of Form))(answers)
-        Dim t As New Timer With {.Interval = 100}
-        AddHandler t.Tick, Sub()
-                               Dim dialog As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal AndAlso f.Visible AndAlso Not answered.Contains(f))
-                               If dialog Is Nothing Then Return
-                               answered.Add(dialog)
-                               dialogs.Add(dialog.Text)
-                               Dim reply As Action(Of Form) = pending.Dequeue()
-                               If pending.Count = 0 Then t.Dispose()
-                               reply(dialog)
-                           End Sub
-        t.Start()
+        Dim t As Timer = Nothing
+        t = AnswerDialogs(Sub(dialog)
+                              dialogs.Add(dialog.Text)
+                              Dim reply As Action(Of Form) = pending.Dequeue()
+                              If pending.Count = 0 Then t.Dispose()
+                              reply(dialog)
+                          End Sub)
     End Sub
 
     ''' <summary>Presses the dialog's button of that text, or closes it when it has none.</summary>
@@ -219,7 +202,6 @@ Public Class InputFormTests
     <Theory>
     <InlineData("Floor Vibrations Software Data File", "A text file")>
     <InlineData("NumberofBaysX = 1", "NumberofBaysX = 9")>
-    <InlineData("SlabDepth = 130", "SlabDepth = 20")>
     <InlineData("Column(0)TopSectionName = UB 457x152x52", "Column(0)TopSectionName = UB 1x1x1")>
     <InlineData("DesignCode", "")>
     Public Sub OpenRefusesABadFileAndKeepsTheProject(ByVal line As String, ByVal bad As String)

@@ -2,18 +2,9 @@ Imports ZalvoNia
 
 Public Class StartTests
 
-    Private Shared Function Find(Of T As Control)(ByVal form As Form, ByVal name As String) As T
-        Return CType(form.Controls.Find(name, True).Single(), T)
-    End Function
-
     <Fact>
     Public Sub StandAloneShowsInputFormWithDefaultBays()
-        ' Periodicity "4" is the program's own "never" setting, so Load makes no web update check;
-        ' the user's setting is put back at the end.
-        Dim updates As New WebUpdate
-        Dim periodicity As String = updates.VersionCheckPeriodicity
-        updates.VersionCheckPeriodicity = "4"
-        updates.SaveSettings()
+        Dim periodicity As String = NeverCheckForUpdates()
         ' Windows Forms hands an exception thrown in an event handler to ThreadException.
         Dim errors As New List(Of Exception)
         AddHandler Application.ThreadException, Sub(s, e) errors.Add(e.Exception)
@@ -33,8 +24,7 @@ Public Class StartTests
             Assert.Equal("UB 533x210x82", input.FVS.FVSRow(0).SectionBot.SectionName)
         Finally
             start.Close()
-            updates.VersionCheckPeriodicity = periodicity
-            updates.SaveSettings()
+            PutBackUpdateCheck(periodicity)
         End Try
     End Sub
 

@@ -1,7 +1,6 @@
 Imports System.IO
 Imports System.Net
 Imports System.Net.Sockets
-Imports System.Reflection
 
 ''' <summary>
 ''' Help › Software Updates: the dialog's own URL setting and version check against the update
@@ -44,22 +43,18 @@ Public Class WebUpdateTests
     ''' holding its text in msgbox_text); current gets the program's version.
     ''' </summary>
     Private Shared Function CheckVersion(url As String, ByRef current As String) As List(Of String)
-        Dim shown As New List(Of String), closed As New List(Of Form)
-        Using dlg As New Form_WebUpdateOptions, closer As New Timer With {.Interval = 50}
-            AddHandler closer.Tick, Sub()
-                                        For Each f In Application.OpenForms.OfType(Of Form).Where(Function(o) o.Modal AndAlso Not closed.Contains(o)).ToArray()
-                                            closed.Add(f)
-                                            Dim text = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                                            shown.Add(If(text Is Nothing, String.Join(vbLf, f.Controls.Cast(Of Control).Select(Function(c) c.Text)), CStr(text.GetValue(f))))
-                                            f.Close()
-                                        Next
-                                    End Sub
+        Dim shown As New List(Of String)
+        Using dlg As New Form_WebUpdateOptions
             dlg.Show()
-            current = Find(dlg, "LabelCurrentVersion").Text.Split(" "c).Last()
-            Dim stored = Find(dlg, "TextBoxLatestVersionInfoURL").Text
+            current = Find(Of Label)(dlg, "LabelCurrentVersion").Text.Split(" "c).Last()
+            Dim stored = Find(Of TextBox)(dlg, "TextBoxLatestVersionInfoURL").Text
             SaveUrl(dlg, url)
-            closer.Start()
-            CType(Find(dlg, "ButtonCheckVersion"), Button).PerformClick()
+            Using closer = AnswerDialogs(Sub(f)
+                                             shown.Add(MessageText(f))
+                                             f.Close()
+                                         End Sub)
+                Find(Of Button)(dlg, "ButtonCheckVersion").PerformClick()
+            End Using
             SaveUrl(dlg, stored)
         End Using
         Return shown
@@ -67,16 +62,12 @@ Public Class WebUpdateTests
 
     ''' <summary>Types the URL into the dialog's box, leaves the box and presses Save Configuration.</summary>
     Private Shared Sub SaveUrl(dlg As Form, url As String)
-        Dim box = Find(dlg, "TextBoxLatestVersionInfoURL")
+        Dim box = Find(Of TextBox)(dlg, "TextBoxLatestVersionInfoURL")
         box.Focus()
         box.Text = url
-        Find(dlg, "ButtonCheckVersion").Focus()
-        CType(Find(dlg, "ButtonSaveConfiguration"), Button).PerformClick()
+        Find(Of Button)(dlg, "ButtonCheckVersion").Focus()
+        Find(Of Button)(dlg, "ButtonSaveConfiguration").PerformClick()
     End Sub
-
-    Private Shared Function Find(dlg As Form, name As String) As Control
-        Return dlg.Controls.Find(name, True).Single()
-    End Function
 
     Private Shared Function FreePort() As Integer
         Dim l As New TcpListener(IPAddress.Loopback, 0)
