@@ -45,7 +45,7 @@ namespace Lorvara.Core.Enums
         [LorvaraEnumStringValue("Longitudinal Shear in Slab")]
         LongitudinalSlabShear,
         Unknown = -1
-        , ConShear = ConcreteShear, Vertical_Shear = VerticalShear, Horizontal_Shear = HorizontalShear, Web_Post_Buckling = WebPostBuckling
+        , Vertical_Shear = VerticalShear, Horizontal_Shear = HorizontalShear, Web_Post_Buckling = WebPostBuckling
         , Vierendeel_Bending = VierendeelBending, Concrete_Shear = ConcreteShear, Lateral_Torsional_Buckling = LateralTorsionalBuckling, Imposed_Deflection = ImposedDeflection
         , Longitudial_Shear = LongitudinalSlabShear, MVInteraction = MomentShearInteraction, Top_Flange_Stress = SteelTopStress, Bottom_Flange_Stress = SteelBotStress
         , Concrete_Stress_Deck = ConcreteStress

@@ -12,6 +12,6 @@ namespace Lorvara.Core.Enums
         NotAvailable, 
         NotApplicable, 
         Unknown
-        , Success = Available, Passed = Available, Undefined = Unknown
+        , Passed = Available
     }
 }

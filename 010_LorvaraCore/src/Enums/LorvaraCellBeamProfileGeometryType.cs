@@ -24,7 +24,7 @@ namespace Lorvara.Core.Enums
         , Single_Tapered = SingleTaper, SingleTapered = SingleTaper, SINGLE_TAPERED = SingleTaper, Tapered = SingleTaper
         , WebOpenings_DoubleTapered = DoubleTaper, DOUBLETAPERED = DoubleTaper, DOUBLY_TAPERED = DoubleTaper, Double_Tapered = DoubleTaper
         , DoubleTapered = DoubleTaper, DOUBLE_TAPERED = DoubleTaper, DTapered = DoubleTaper, WebOpenings_Curved = Curved
-        , CURVED = Curved, CAMBERED = Curved, BI_CURVED = 6, Inverted_Double_Tapered = 7
+        , CURVED = Curved, BI_CURVED = 6, Inverted_Double_Tapered = 7
         , TaperedPastCenter = 8, HotRolled = 9, WeldedSymmetric = 10, WeldedAsymmetric = 11
         , WeldedTee = 12, WeldedAngle = 13, FixedSingleSegmentAngleSection = 14, FixedSingleSegmentBoxSection = 15
         , FixedSingleSegmentColdformedBoxSection = 16, PlateGirderABCTakeOffs = 17, SingleTaperTubular = 18

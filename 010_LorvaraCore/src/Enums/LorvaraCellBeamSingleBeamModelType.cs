@@ -7,10 +7,9 @@ namespace Lorvara.Core.Enums
     {
         Cellbeam, FENVAVIA, PlateBeam, Undefined
         , UBPFC = Cellbeam, CELLBEAM = Cellbeam, Cell = Cellbeam, Compsite = Cellbeam
-        , USFLOORBEAM = FENVAVIA, UltraSlimFloorBeam = FENVAVIA, Plate = PlateBeam, HaunchedPlateGirder = PlateBeam
+        , USFLOORBEAM = FENVAVIA, UltraSlimFloorBeam = FENVAVIA, Plate = PlateBeam
         , Steel = 10, General = Cellbeam, BritishSteel = Cellbeam, Bare = Cellbeam
         , Default = Cellbeam, Cbx = Cellbeam, BBeam = Cellbeam, Composite = Cellbeam
         , OptimizedBeam = FENVAVIA, EN = FENVAVIA, Plug = FENVAVIA, TransverseBeam = FENVAVIA
-        , SECTION_ASSESSMENT = 6
     }
 }

@@ -20,7 +20,7 @@ namespace Lorvara.Core.Enums
         Belgium,
         Netherlands,
         Undefined = -1
-        , Brazil = 6, Czech = 7, DK = 8, FI = 9
-        , India = 10, NO = 11, SE = 12, UnitedStates = 13
+        , Brazil = 6, Czech = 7
+        , India = 10, UnitedStates = 13
     }
 }

@@ -9,6 +9,6 @@ namespace Lorvara.Core.Enums
     public enum LorvaraSlabOpeningSide
     {
         UnDefined = -1, Side1 = 1, Side2 = 2
-        , Right = Side1, Left = Side2, Invalid = UnDefined
+        , Invalid = UnDefined
     }
 }

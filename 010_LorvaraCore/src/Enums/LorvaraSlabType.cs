@@ -26,7 +26,7 @@ namespace Lorvara.Core.Enums
         , SolidPU = PCSolidUnit, SolidPUConcreteSlab = PCSolidUnit, Hollowcore = PCHollowCoreUnit, HollowCore = PCHollowCoreUnit
         , HollowCoreUnit = PCHollowCoreUnit, HollowCorePrecast = PCHollowCoreUnit, HollowCoreConcreteSlab = PCHollowCoreUnit, PrecastHCWithTop = PCHollowCoreUnit
         , LORVARA_HOLLOWCORE_SLAB = PCHollowCoreUnit, None = Unkown, Continuous = NoSlab, Beam = PCSolidUnit
-        , Precast = PCSolidUnit, PrecastUnit = PCSolidUnit, LORVARA_BESPOKE_SLAB = Solid, ST_Hyntd = 10
+        , Precast = PCSolidUnit, PrecastUnit = PCSolidUnit, ST_Hyntd = 10
         , OneWay = PCHollowCoreUnit, ComBeam = 5, FullTrough = 6, Trough = 7
         , Tightfix = 8, Standard = 9
     }
