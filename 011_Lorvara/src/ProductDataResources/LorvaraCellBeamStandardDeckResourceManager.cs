@@ -240,7 +240,7 @@ namespace Lorvara.ProductDataResources
                     string val1 = datas[1];
                     string val2 = datas[2];
                     string val3 = datas[3];
-                    if (val1 == deckName && Enum.Parse(typeof(LorvaraCountry), val0).Equals(deckcountry))
+                    if (val1 == deckName && val0 == deckcountry.ToString())
                     {
                         // Column 2 holds the cellbeam-file id and column 3 the FENVAVIA-file id. A
                         // value that is not an integer is reported as a failed file read.
@@ -294,14 +294,14 @@ namespace Lorvara.ProductDataResources
                             break;
                         }
                     }
-                    if (cellbeamFile && val2 == importedId.ToString() && Enum.Parse(typeof(LorvaraCountry), val0).Equals(importedcountry))
+                    if (cellbeamFile && val2 == importedId.ToString() && val0 == importedcountry.ToString())
                     {
                         // The thickness is not taken into account, so the first loaded thickness
                         // of the deck is returned.
                         deck = GetStandardDeckByName(importedcountry, cbxName);
                         break;
                     }
-                    else if (!cellbeamFile && val3 == importedId.ToString() && Enum.Parse(typeof(LorvaraCountry), val0).Equals(importedcountry))
+                    else if (!cellbeamFile && val3 == importedId.ToString() && val0 == importedcountry.ToString())
                     {
                         deck = GetStandardDeckByName(importedcountry, cbxName);
                         break;
