@@ -1770,7 +1770,6 @@ Partial Public Class FloorVibrationInterface
             ' Line 3 : Company
             'Company = Value
             FileLine = FileStr.ReadLine()
-            stringArray = Split(FileLine, "=")
             ' Stored as typed: all that follows the "= " that Save writes after the keyword,
             ' without Trim, unlike the numeric fields.
             Project.Company = Mid(FileLine, InStr(FileLine, "=") + 2)
@@ -1778,38 +1777,32 @@ Partial Public Class FloorVibrationInterface
             ' Line 4 : Client
             'Client = Value
             FileLine = FileStr.ReadLine()
-            stringArray = Split(FileLine, "=")
             ' Same as Company.
             Project.Client = Mid(FileLine, InStr(FileLine, "=") + 2)
             '------------------------------------------------------------------------------------------------------------------------
             ' Line 5 : Project
             'Project = Value
             FileLine = FileStr.ReadLine()
-            stringArray = Split(FileLine, "=")
             Project.Project = Mid(FileLine, InStr(FileLine, "=") + 2)
             '------------------------------------------------------------------------------------------------------------------------
             ' Line 6 : FloorRef
             'FloorRef=First Floor
             FileLine = FileStr.ReadLine()
-            stringArray = Split(FileLine, "=")
             Project.FloorRef = Mid(FileLine, InStr(FileLine, "=") + 2)
             '------------------------------------------------------------------------------------------------------------------------
             ' Line 7 : JobNumber
             'JobNumber = Value
             FileLine = FileStr.ReadLine()
-            stringArray = Split(FileLine, "=")
             Project.JobNumber = Mid(FileLine, InStr(FileLine, "=") + 2)
             '------------------------------------------------------------------------------------------------------------------------
             ' Line 8 : Engineer
             'Engineer = Value
             FileLine = FileStr.ReadLine()
-            stringArray = Split(FileLine, "=")
             Project.Engineer = Mid(FileLine, InStr(FileLine, "=") + 2)
             '------------------------------------------------------------------------------------------------------------------------
             ' Line 9 : Revision
             'Revision = Value
             FileLine = FileStr.ReadLine()
-            stringArray = Split(FileLine, "=")
             Project.Revision = Mid(FileLine, InStr(FileLine, "=") + 2)
             '------------------------------------------------------------------------------------------------------------------------
             ' Line 10 : Number Of Bays X
