@@ -337,7 +337,8 @@ namespace Lorvara.BeamConfigurations.LoadCaseBuilders
 			double actualSide2Spacing = mdl.FloorSide2Spacing;
 			// Opening areas are clipped to the beam's loading strip before summing. With spacing
 			// 3000 and an opening at Y = 1200 of width 800, the loaded width is min(1500, 2000) -
-			// 1200 = 300. An opening wholly beyond half spacing gives zero or a negative width.
+			// 1200 = 300. An opening wholly beyond half spacing gives zero or a negative width,
+			// which counts as zero.
 			if (mdl.SlabDetails != null && mdl.SlabDetails.SlabOpenings != null)
 			{
 				bool isEdge = e.EdgeElement;
@@ -356,7 +357,7 @@ namespace Lorvara.BeamConfigurations.LoadCaseBuilders
 						actualSide1Spacing : actualSide2Spacing;
 					// restrict opening loaded width to the beam loading area
 					double opWidth = Math.Min(spacing / 2, opY + op.Width) - opY;
-					totalOpeningLoadedArea += opLength * opWidth;
+					totalOpeningLoadedArea += opLength * Math.Max(0, opWidth);
 				}
 
 				// Openings are only deducted when their clipped total exceeds 1% of spacing times
@@ -398,7 +399,7 @@ namespace Lorvara.BeamConfigurations.LoadCaseBuilders
 								loadedWidthRatio = (Math.Min(spacing / 2, y + op.Width) - y) / loadArea;
 
 							// start adding loads if valid.
-							if (loadedWidthRatio != 0)
+							if (loadedWidthRatio > 0)
 							{
 								// These calls add the same floor load families with negated values
 								// over the opening's X range. They cancel the part of the
