@@ -38,9 +38,9 @@ namespace Lorvara.BeamConfigurations
                 slab = new LorvaraHollowCorePUConcreteSlab();
             }
 
-            // Template data of a different slab type is not merged with defaults; Reset silently
-            // leaves the new slab unfilled.
-            if (templateData != null)
+            // Template data of a different slab type is not used; the defaults are applied
+            // instead.
+            if (templateData != null && templateData.SlabType == slabType)
             {
                 Reset(slab, templateData);
             }
