@@ -150,11 +150,11 @@ namespace Lorvara.BeamConfigurations
                 famData.BeamModelType, famData.DesignCode, famData.ECAnnexType, null);
             model.SlabDetails = LorvaraCellBeamSlabDataFactory.CreateNew(famData.SlabData.SlabType, famData.Template,
                 famData.BeamModelType, famData.DesignCode, famData.ECAnnexType, null);
-            // The stud arrangement is always built for a Solid slab, whatever slab type the
-            // default data names for SlabDetails.
+            // The stud arrangement is built for the same slab type the default data names for
+            // SlabDetails.
             model.CellBeam.StudArrangement = LorvaraCellBeamStudDataFactory.CreateNew(famData.Template,
                 famData.BeamModelType, famData.DesignCode, famData.ECAnnexType, model.CellBeam.Span,
-                model.GetTranseverBeamLocations(), Lorvara.Core.Enums.LorvaraSlabType.Solid, model.Side1Perpendicular, model.Side2Perpendicular,
+                model.GetTranseverBeamLocations(), famData.SlabData.SlabType, model.Side1Perpendicular, model.Side2Perpendicular,
                 model.FloorSide1Spacing, model.GetTroughSpacing(), null);
             // Load cases are built last because the factory takes the fully filled model.
             model.LoadCases.AddRange(LorvaraCellBeamLoadCasesDataFactory.CreateNew(model));
