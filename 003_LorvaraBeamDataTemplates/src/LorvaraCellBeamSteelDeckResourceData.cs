@@ -22,8 +22,7 @@ namespace Lorvara.BeamDataTemplates
 
         /// <summary>
         /// Private so that cloning goes through Copy. Only the properties assigned here reach the
-        /// clone. Every other property takes its type's default: DeckId gets 0, not the -1 the
-        /// public constructor sets.
+        /// clone. Every property is assigned here, so the clone matches the source.
         /// </summary>
         LorvaraCellBeamSteelDeckResourceData(LorvaraCellBeamSteelDeckResourceData from)
         {
@@ -40,6 +39,16 @@ namespace Lorvara.BeamDataTemplates
             YieldingStrength = from.YieldingStrength;
             Continuous = from.Continuous;
             IncludeAsReinf = from.IncludeAsReinf;
+            DeckId = from.DeckId;
+            CountryId = from.CountryId;
+            TroughStiffenerCentersDistance = from.TroughStiffenerCentersDistance;
+            AvailableForCellbeam = from.AvailableForCellbeam;
+            AvailableForFENVAVIA = from.AvailableForFENVAVIA;
+            AvailableForBS = from.AvailableForBS;
+            AvailableForEC = from.AvailableForEC;
+            Standard = from.Standard;
+            Propped = from.Propped;
+            Deep = from.Deep;
         }
 
         public string Name { get; set; }
