@@ -51,7 +51,8 @@ namespace Lorvara.BeamModelCommands.ModelCommands.DirectLoadings
                 beam.AddAdditionalLoad(load);
             }
 
-            return new LorvaraCellBeamCommandResults(LorvaraCellBeamModelDataGroups.DirectLoadingData);
+            ReviseAutoInfills(model);
+            return new LorvaraCellBeamCommandResults(LorvaraCellBeamModelDataGroups.DirectLoadingData, LorvaraCellBeamModelDataGroups.ProfileData);
         }
     }
 
