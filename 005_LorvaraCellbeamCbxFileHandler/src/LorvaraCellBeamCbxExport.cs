@@ -1,5 +1,6 @@
 using System;
 using System.IO;
+using System.Globalization;
 
 namespace Lorvara.CellbeamCbxFileHandler
 {
@@ -27,11 +28,11 @@ namespace Lorvara.CellbeamCbxFileHandler
                 else if (list[i].GetType() == typeof(bool))
                     result += ",#" + list[i].ToString().ToUpper() + "#";
                 else if (list[i].GetType() == typeof(float) && (float)list[i] != 0.0f)
-                    result += "," + ((float)list[i]).ToString(".##########################");
+                    result += "," + ((float)list[i]).ToString(".##########################", CultureInfo.InvariantCulture);
                 else if (list[i].GetType() == typeof(double) && (double)list[i] != 0.0)
-                    result += "," + ((double)list[i]).ToString(".##########################");
+                    result += "," + ((double)list[i]).ToString(".##########################", CultureInfo.InvariantCulture);
                 else
-                    result += "," + list[i];
+                    result += "," + Convert.ToString(list[i], CultureInfo.InvariantCulture);
             }
             // Each field is written with a leading comma, so the first comma is removed here. An
             // empty list leaves result empty, and result[0] then throws IndexOutOfRangeException;
