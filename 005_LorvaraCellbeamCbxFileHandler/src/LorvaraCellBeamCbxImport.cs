@@ -1,6 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.IO;
+using System.Globalization;
 using Lorvara.BeamDataTemplates;
 
 namespace Lorvara.CellbeamCbxFileHandler
@@ -134,18 +135,18 @@ namespace Lorvara.CellbeamCbxFileHandler
                             // blocks.
                             cbxFileData.Automation_Requested = var_data[0] == "#TRUE#" ? true : false;
                             var_data = GetData(re.ReadLine(), 1);
-                            cbxFileData.fenvavia_Automation_clearrance = Convert.ToSingle(var_data[0]);
+                            cbxFileData.fenvavia_Automation_clearrance = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
                             var_data = GetData(re.ReadLine(), 2);
                             cbxFileData.fenvavia_Automation_interfaceConstr = (LorvaraFenvaviaInterfaceConstruction)Convert.ToInt16(var_data[0]);
                             cbxFileData.fenvavia_Automation_studded = var_data[1] == "#TRUE#" ? true : false;
                             var_data = GetData(re.ReadLine(), 2);
-                            cbxFileData.fenvavia_Automation_targetDepth = Convert.ToSingle(var_data[0]);
+                            cbxFileData.fenvavia_Automation_targetDepth = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
                             cbxFileData.fenvavia_Automation_targetDepthStyle = (LorvaraFenvaviaDepthStyle)Convert.ToInt16(var_data[1]);
                             var_data = GetData(re.ReadLine(), 3);
-                            cbxFileData.Fire_iProtection = Convert.ToDouble(var_data[0]);
-                            cbxFileData.Fire_iFR = Convert.ToDouble(var_data[1]);
+                            cbxFileData.Fire_iProtection = Convert.ToDouble(var_data[0], CultureInfo.InvariantCulture);
+                            cbxFileData.Fire_iFR = Convert.ToDouble(var_data[1], CultureInfo.InvariantCulture);
                             // Any deck-void value other than exactly 1.0 maps to enum value 0.
-                            cbxFileData.Fire_DeckVoids = (LorvaraCbxDeckVoid)(Convert.ToDouble(var_data[2]) == 1.0 ? 1 : 0);
+                            cbxFileData.Fire_DeckVoids = (LorvaraCbxDeckVoid)(Convert.ToDouble(var_data[2], CultureInfo.InvariantCulture) == 1.0 ? 1 : 0);
                             ReadBuildingType(re, cbxFileData);
 
 
@@ -207,7 +208,7 @@ namespace Lorvara.CellbeamCbxFileHandler
                             if (header.Substring(0, 2) == "!$")
                             {
 
-                                double version = Convert.ToDouble(header.Substring(2, 3));
+                                double version = Convert.ToDouble(header.Substring(2, 3), CultureInfo.InvariantCulture);
 
                                 if( (version < 5.2) || (version > 7.0))
                                     throw new ApplicationException("Unsupported version number of .cbx file has been specified.\nSupported versions are 5.2 or later");
@@ -251,7 +252,7 @@ namespace Lorvara.CellbeamCbxFileHandler
                                 if (load != null)
                                 {
                                     string[] var_data = GetData(re.ReadLine(), 1);
-                                    load.Value2 = Convert.ToSingle(var_data[0]);
+                                    load.Value2 = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
                                 }
 
                             }
@@ -259,26 +260,26 @@ namespace Lorvara.CellbeamCbxFileHandler
                         if (re.Peek() >= 0)
                         {
                             string[] var_data = GetData(re.ReadLine(), 1);
-                            cbxFileData.BeamLength = Convert.ToSingle(var_data[0]);
+                            cbxFileData.BeamLength = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
                         }
 
 
                         if (re.Peek() >= 0)
                         {
                             string[] var_data = GetData(re.ReadLine(), 2);
-                            cbxFileData.ThetaT = Convert.ToSingle(var_data[0]);
-                            cbxFileData.ThetaB = Convert.ToSingle(var_data[1]);
+                            cbxFileData.ThetaT = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
+                            cbxFileData.ThetaB = Convert.ToSingle(var_data[1], CultureInfo.InvariantCulture);
                         }
 
                         if (re.Peek() >= 0)
                         {
                             string[] var_data = GetData(re.ReadLine(), 1);
-                            cbxFileData.BeamLoad_Axial_Snow = Convert.ToSingle(var_data[0]);
+                            cbxFileData.BeamLoad_Axial_Snow = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
 
                             var_data = GetData(re.ReadLine(), 1);
-                            cbxFileData.BeamLoad_LeftEndMoment_Snow = Convert.ToSingle(var_data[0]);
+                            cbxFileData.BeamLoad_LeftEndMoment_Snow = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
                             var_data = GetData(re.ReadLine(), 1);
-                            cbxFileData.BeamLoad_RightEndMoment_Snow = Convert.ToSingle(var_data[0]);
+                            cbxFileData.BeamLoad_RightEndMoment_Snow = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
                         }
 
                         if (re.Peek() >= 0)
@@ -290,23 +291,23 @@ namespace Lorvara.CellbeamCbxFileHandler
                         if (re.Peek() >= 0)
                         {
                             string[] var_data = GetData(re.ReadLine(), 1);
-                            cbxFileData.BeamRestraint.TopDefaultSpacing = Convert.ToSingle(var_data[0]);
+                            cbxFileData.BeamRestraint.TopDefaultSpacing = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
                         }
 
                         if (re.Peek() >= 0)
                         {
                             string[] var_data = GetData(re.ReadLine(), 3);
-                            cbxFileData.SteelDeck_TroughStiffNo = Convert.ToSingle(var_data[0]);
-                            cbxFileData.SteelDeck_DistBetweenTroughStiffCenter = Convert.ToSingle(var_data[1]);
-                            cbxFileData.SteelDeck_TroughStiffWidth = Convert.ToSingle(var_data[2]);
+                            cbxFileData.SteelDeck_TroughStiffNo = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
+                            cbxFileData.SteelDeck_DistBetweenTroughStiffCenter = Convert.ToSingle(var_data[1], CultureInfo.InvariantCulture);
+                            cbxFileData.SteelDeck_TroughStiffWidth = Convert.ToSingle(var_data[2], CultureInfo.InvariantCulture);
                         }
 
                         if (re.Peek() >= 0)
                         {
                             string[] var_data = GetData(re.ReadLine(), 1);
-                            cbxFileData.BeamRestraint.BottomDefaultSpacing = Convert.ToSingle(var_data[0]);
+                            cbxFileData.BeamRestraint.BottomDefaultSpacing = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
                             var_data = GetData(re.ReadLine(), 1);
-                            cbxFileData.BeamRestraint.AxialDefaultSpacing = Convert.ToSingle(var_data[0]);
+                            cbxFileData.BeamRestraint.AxialDefaultSpacing = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
                         }
 
                         if (re.Peek() >= 0)
@@ -314,14 +315,14 @@ namespace Lorvara.CellbeamCbxFileHandler
                             string[] var_data = GetData(re.ReadLine(), 1);
                             cbxFileData.Automation_Requested = var_data[0] == "#TRUE#" ? true : false;
                             var_data = GetData(re.ReadLine(), 2);
-                            cbxFileData.cbx_Automation_dmin = Convert.ToSingle(var_data[0]);
-                            cbxFileData.cbx_Automation_dmax = Convert.ToSingle(var_data[1]);
+                            cbxFileData.cbx_Automation_dmin = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
+                            cbxFileData.cbx_Automation_dmax = Convert.ToSingle(var_data[1], CultureInfo.InvariantCulture);
                             var_data = GetData(re.ReadLine(), 2);
-                            cbxFileData.cbx_Automation_hmin = Convert.ToSingle(var_data[0]);
-                            cbxFileData.cbx_Automation_hmax = Convert.ToSingle(var_data[1]);
+                            cbxFileData.cbx_Automation_hmin = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
+                            cbxFileData.cbx_Automation_hmax = Convert.ToSingle(var_data[1], CultureInfo.InvariantCulture);
                             var_data = GetData(re.ReadLine(), 2);
-                            cbxFileData.cbx_Automation_sOmin = Convert.ToSingle(var_data[0]);
-                            cbxFileData.cbx_Automation_sOmax = Convert.ToSingle(var_data[1]);
+                            cbxFileData.cbx_Automation_sOmin = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
+                            cbxFileData.cbx_Automation_sOmax = Convert.ToSingle(var_data[1], CultureInfo.InvariantCulture);
                             var_data = GetData(re.ReadLine(), 2);
                             cbxFileData.Analysed = var_data[0] == "#TRUE#" ? true : false;
                             cbxFileData.FAIL = var_data[1] == "#TRUE#" ? true : false;
@@ -330,15 +331,15 @@ namespace Lorvara.CellbeamCbxFileHandler
                         if (re.Peek() >= 0)
                         {
                             string[] var_data = GetData(re.ReadLine(), 3);
-                            cbxFileData.Fire_iProtection = Convert.ToDouble(var_data[0]);
-                            cbxFileData.Fire_iFR = Convert.ToDouble(var_data[1]);
-                            cbxFileData.Fire_DeckVoids = (LorvaraCbxDeckVoid)(Convert.ToDouble(var_data[2]) == 1.0 ? 1 : 0);
+                            cbxFileData.Fire_iProtection = Convert.ToDouble(var_data[0], CultureInfo.InvariantCulture);
+                            cbxFileData.Fire_iFR = Convert.ToDouble(var_data[1], CultureInfo.InvariantCulture);
+                            cbxFileData.Fire_DeckVoids = (LorvaraCbxDeckVoid)(Convert.ToDouble(var_data[2], CultureInfo.InvariantCulture) == 1.0 ? 1 : 0);
                         }
 
                         if (re.Peek() >= 0)
                         {
                             string[] var_data = GetData(re.ReadLine(), 1);
-                            cbxFileData.StudArrangement_fu = Convert.ToSingle(var_data[0]);
+                            cbxFileData.StudArrangement_fu = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
                         }
                         if (re.Peek() >= 0)
                         {
@@ -419,12 +420,12 @@ namespace Lorvara.CellbeamCbxFileHandler
                 cbxFileData.BeamGeometry = (LorvaraCbxBeamGeometry)Convert.ToInt16(var_data[2]);
 
             var_data = GetData(re.ReadLine(), 3);
-            cbxFileData.BeamSpan = Convert.ToSingle(var_data[0]);
-            cbxFileData.FloorSide1 = Convert.ToSingle(var_data[1]);
-            cbxFileData.FloorSide2 = Convert.ToSingle(var_data[2]);
+            cbxFileData.BeamSpan = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
+            cbxFileData.FloorSide1 = Convert.ToSingle(var_data[1], CultureInfo.InvariantCulture);
+            cbxFileData.FloorSide2 = Convert.ToSingle(var_data[2], CultureInfo.InvariantCulture);
             var_data = GetData(re.ReadLine(), 2);
-            cbxFileData.CurvedOuterRadius = Convert.ToSingle(var_data[0]);
-            cbxFileData.Offset = Convert.ToSingle(var_data[1]);
+            cbxFileData.CurvedOuterRadius = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
+            cbxFileData.Offset = Convert.ToSingle(var_data[1], CultureInfo.InvariantCulture);
         }
         static void ReadDeckData(StreamReader re, LorvaraCellBeamCbxFileData cbxFileData, bool cellbeam, out string message)
         {
@@ -436,24 +437,24 @@ namespace Lorvara.CellbeamCbxFileHandler
             cbxFileData.SteelDeck_Name = var_data[3];
 
             var_data = GetData(re.ReadLine(), 5);
-            cbxFileData.SteelDeck_Depth1 = Convert.ToSingle(var_data[0]);
-            cbxFileData.SteelDeck_Depth2 = Convert.ToSingle(var_data[1]);
-            cbxFileData.SteelDeck_SheetThickness = Convert.ToSingle(var_data[2]);
-            cbxFileData.SteelDeck_Weight = Convert.ToSingle(var_data[3]);
-            cbxFileData.SteelDeck_py = Convert.ToSingle(var_data[4]);
+            cbxFileData.SteelDeck_Depth1 = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
+            cbxFileData.SteelDeck_Depth2 = Convert.ToSingle(var_data[1], CultureInfo.InvariantCulture);
+            cbxFileData.SteelDeck_SheetThickness = Convert.ToSingle(var_data[2], CultureInfo.InvariantCulture);
+            cbxFileData.SteelDeck_Weight = Convert.ToSingle(var_data[3], CultureInfo.InvariantCulture);
+            cbxFileData.SteelDeck_py = Convert.ToSingle(var_data[4], CultureInfo.InvariantCulture);
             // Cellbeam trough lines have three fields. FENVAVIA lines add a continuity flag and are
             // followed by a trough stiffener line, which cellbeam files keep in a trailing block.
             var_data = cellbeam ? GetData(re.ReadLine(), 3) : GetData(re.ReadLine(), 4);
-            cbxFileData.SteelDeck_TroughSpacing = Convert.ToSingle(var_data[0]);
-            cbxFileData.SteelDeck_CrestWidth = Convert.ToSingle(var_data[1]);
-            cbxFileData.SteelDeck_TroughWidth = Convert.ToSingle(var_data[2]);
+            cbxFileData.SteelDeck_TroughSpacing = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
+            cbxFileData.SteelDeck_CrestWidth = Convert.ToSingle(var_data[1], CultureInfo.InvariantCulture);
+            cbxFileData.SteelDeck_TroughWidth = Convert.ToSingle(var_data[2], CultureInfo.InvariantCulture);
             if (!cellbeam)
             {
                 cbxFileData.SteelDeck_Continuous = var_data[3] == "#TRUE#" ? true : false;
                 var_data = GetData(re.ReadLine(), 3);
-                cbxFileData.SteelDeck_TroughStiffNo = Convert.ToSingle(var_data[0]);
-                cbxFileData.SteelDeck_DistBetweenTroughStiffCenter = Convert.ToSingle(var_data[1]);
-                cbxFileData.SteelDeck_TroughStiffWidth = Convert.ToSingle(var_data[2]);
+                cbxFileData.SteelDeck_TroughStiffNo = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
+                cbxFileData.SteelDeck_DistBetweenTroughStiffCenter = Convert.ToSingle(var_data[1], CultureInfo.InvariantCulture);
+                cbxFileData.SteelDeck_TroughStiffWidth = Convert.ToSingle(var_data[2], CultureInfo.InvariantCulture);
             }
         }
 
@@ -463,20 +464,20 @@ namespace Lorvara.CellbeamCbxFileHandler
             string[] var_data = GetData(re.ReadLine(), 4);
             // The value is parsed as a float and then cast, so any fractional part is truncated to
             // the enum value.
-            cbxFileData.PCUnit_PCUintType = (LorvaraCbxPCUintType)Convert.ToSingle(var_data[0]);
-            cbxFileData.PCUnit_Width = Convert.ToSingle(var_data[1]);
-            cbxFileData.PCUnit_Gap = Convert.ToSingle(var_data[2]);
+            cbxFileData.PCUnit_PCUintType = (LorvaraCbxPCUintType)Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
+            cbxFileData.PCUnit_Width = Convert.ToSingle(var_data[1], CultureInfo.InvariantCulture);
+            cbxFileData.PCUnit_Gap = Convert.ToSingle(var_data[2], CultureInfo.InvariantCulture);
             cbxFileData.PCUnit_Name = var_data[3];
 
             var_data = GetData(re.ReadLine(), 2);
-            cbxFileData.PCUnit_Depth = Convert.ToSingle(var_data[0]);
-            cbxFileData.PCUnit_Weight = Convert.ToSingle(var_data[1]);
+            cbxFileData.PCUnit_Depth = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
+            cbxFileData.PCUnit_Weight = Convert.ToSingle(var_data[1], CultureInfo.InvariantCulture);
 
 
             var_data = GetData(re.ReadLine(), 3);
-            cbxFileData.PCUnit_Thickness = Convert.ToSingle(var_data[0]);
-            cbxFileData.PCUnit_BarArea = Convert.ToSingle(var_data[1]);
-            cbxFileData.PCUnit_pyBar = Convert.ToSingle(var_data[2]);
+            cbxFileData.PCUnit_Thickness = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
+            cbxFileData.PCUnit_BarArea = Convert.ToSingle(var_data[1], CultureInfo.InvariantCulture);
+            cbxFileData.PCUnit_pyBar = Convert.ToSingle(var_data[2], CultureInfo.InvariantCulture);
         }
 
         static void ReadSlabData(StreamReader re, LorvaraCellBeamCbxFileData cbxFileData, bool cellbeam, out string message)
@@ -487,21 +488,21 @@ namespace Lorvara.CellbeamCbxFileHandler
             cbxFileData.FloorType = (LorvaraCbxFloorType)Convert.ToInt16(renderingStyle);
             
             var_data = GetData(re.ReadLine(), 4);
-            cbxFileData.ConcreteSlab_ConcreteType = (LorvaraCbxConcreteType)Convert.ToSingle(var_data[0]);
-            cbxFileData.ConcreteSlab_CubeStrength = Convert.ToSingle(var_data[1]);
-            cbxFileData.ConcreteSlab_CylinderStrength = Convert.ToSingle(var_data[2]);
-            cbxFileData.ConcreteSlab_Depth = Convert.ToSingle(var_data[3]);
+            cbxFileData.ConcreteSlab_ConcreteType = (LorvaraCbxConcreteType)Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
+            cbxFileData.ConcreteSlab_CubeStrength = Convert.ToSingle(var_data[1], CultureInfo.InvariantCulture);
+            cbxFileData.ConcreteSlab_CylinderStrength = Convert.ToSingle(var_data[2], CultureInfo.InvariantCulture);
+            cbxFileData.ConcreteSlab_Depth = Convert.ToSingle(var_data[3], CultureInfo.InvariantCulture);
 
             var_data = GetData(re.ReadLine(), 4);
-            cbxFileData.ConcreteSlab_ConcreteWetDensity = Convert.ToSingle(var_data[0]);
-            cbxFileData.ConcreteSlab_ConcreteDryDensity = Convert.ToSingle(var_data[1]);
-            cbxFileData.ConcreteSlab_AlphaS = Convert.ToSingle(var_data[2]);
-            cbxFileData.ConcreteSlab_AlphaL = Convert.ToSingle(var_data[3]);
+            cbxFileData.ConcreteSlab_ConcreteWetDensity = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
+            cbxFileData.ConcreteSlab_ConcreteDryDensity = Convert.ToSingle(var_data[1], CultureInfo.InvariantCulture);
+            cbxFileData.ConcreteSlab_AlphaS = Convert.ToSingle(var_data[2], CultureInfo.InvariantCulture);
+            cbxFileData.ConcreteSlab_AlphaL = Convert.ToSingle(var_data[3], CultureInfo.InvariantCulture);
 
             var_data = GetData(re.ReadLine(), 3);
             cbxFileData.ConcreteSlab_MeshType = var_data[0];
-            cbxFileData.ConcreteSlab_Meshpy = Convert.ToSingle(var_data[1]);
-            cbxFileData.ConcreteSlab_MeshArea = Convert.ToSingle(var_data[2]);
+            cbxFileData.ConcreteSlab_Meshpy = Convert.ToSingle(var_data[1], CultureInfo.InvariantCulture);
+            cbxFileData.ConcreteSlab_MeshArea = Convert.ToSingle(var_data[2], CultureInfo.InvariantCulture);
 
             // Slab openings exist only in cellbeam files: a count line, then three lines per
             // opening.
@@ -521,13 +522,13 @@ namespace Lorvara.CellbeamCbxFileHandler
 
 
                     var_data = GetData(re.ReadLine(), 2);
-                    slabOpening.Length = Convert.ToSingle(var_data[0]);
-                    slabOpening.Width = Convert.ToSingle(var_data[1]);
+                    slabOpening.Length = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
+                    slabOpening.Width = Convert.ToSingle(var_data[1], CultureInfo.InvariantCulture);
 
 
                     var_data = GetData(re.ReadLine(), 2);
-                    slabOpening.X = Convert.ToSingle(var_data[0]);
-                    slabOpening.Y = Convert.ToSingle(var_data[1]);
+                    slabOpening.X = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
+                    slabOpening.Y = Convert.ToSingle(var_data[1], CultureInfo.InvariantCulture);
                     cbxFileData.SlabOpenings.Add(slabOpening);
                 }
             }
@@ -549,8 +550,8 @@ namespace Lorvara.CellbeamCbxFileHandler
             {
                 LorvaraCbxTransverseBeam transverseBeam = new LorvaraCbxTransverseBeam();
                 var_data = GetData(re.ReadLine(), 3);
-                transverseBeam.Mass = Convert.ToSingle(var_data[0]);
-                transverseBeam.X = Convert.ToSingle(var_data[1]);
+                transverseBeam.Mass = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
+                transverseBeam.X = Convert.ToSingle(var_data[1], CultureInfo.InvariantCulture);
                 // "1" maps to enum value 0 and "2" to value 1; any other text, including an empty
                 // field, maps to 2.
                 transverseBeam.Side = (LorvaraCbxSides)(var_data[2] == "1" ? 0 : var_data[2] == "2" ? 1 : 2);
@@ -563,30 +564,30 @@ namespace Lorvara.CellbeamCbxFileHandler
 
             message = "Reading loading data";
             string[] var_data = GetData(re.ReadLine(), 4);
-            cbxFileData.BeamLoad_FloorLoads_Imposedoccupancy = Convert.ToSingle(var_data[0]);
-            cbxFileData.BeamLoad_FloorLoads_ImposedPartitions = Convert.ToSingle(var_data[1]);
+            cbxFileData.BeamLoad_FloorLoads_Imposedoccupancy = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
+            cbxFileData.BeamLoad_FloorLoads_ImposedPartitions = Convert.ToSingle(var_data[1], CultureInfo.InvariantCulture);
             cbxFileData.BeamLoad_FloorLoads_ImposedLoadReduction = var_data[2] == "#TRUE#" ? true : false;
-            cbxFileData.BeamLoad_FloorLoads_ImposedConstruction = Convert.ToSingle(var_data[3]);
+            cbxFileData.BeamLoad_FloorLoads_ImposedConstruction = Convert.ToSingle(var_data[3], CultureInfo.InvariantCulture);
 
             var_data = GetData(re.ReadLine(), 2);
-            cbxFileData.BeamLoad_FloorLoads_WindUp = Convert.ToSingle(var_data[0]);
-            cbxFileData.BeamLoad_FloorLoads_WindDown = Convert.ToSingle(var_data[1]);
+            cbxFileData.BeamLoad_FloorLoads_WindUp = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
+            cbxFileData.BeamLoad_FloorLoads_WindDown = Convert.ToSingle(var_data[1], CultureInfo.InvariantCulture);
 
             var_data = GetData(re.ReadLine(), 3);
-            cbxFileData.BeamLoad_FloorLoads_Snow = Convert.ToSingle(var_data[0]);
-            cbxFileData.BeamLoad_FloorLoads_CeilingServiecesFinishes = Convert.ToSingle(var_data[1]);
-            cbxFileData.BeamLoad_FloorLoads_NonStrcturalScreed = Convert.ToSingle(var_data[2]);
+            cbxFileData.BeamLoad_FloorLoads_Snow = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
+            cbxFileData.BeamLoad_FloorLoads_CeilingServiecesFinishes = Convert.ToSingle(var_data[1], CultureInfo.InvariantCulture);
+            cbxFileData.BeamLoad_FloorLoads_NonStrcturalScreed = Convert.ToSingle(var_data[2], CultureInfo.InvariantCulture);
 
             var_data = GetData(re.ReadLine(), 2);
-            cbxFileData.BeamLoad_FloorLoads_MinDead = Convert.ToSingle(var_data[0]);
-            cbxFileData.BeamLoad_FloorLoads_ImposedAsPermanentRatio = Convert.ToSingle(var_data[1]);
+            cbxFileData.BeamLoad_FloorLoads_MinDead = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
+            cbxFileData.BeamLoad_FloorLoads_ImposedAsPermanentRatio = Convert.ToSingle(var_data[1], CultureInfo.InvariantCulture);
 
             message = "Reading loading limits data";
             // Four fields are read to keep the layout, but only the first three are used.
             var_data = GetData(re.ReadLine(), 4);
-            cbxFileData.BeamLoad_FloorLoads_NaturalFreqLimit = Convert.ToSingle(var_data[0]);
-            cbxFileData.BeamLoad_FloorLoads_TotalDeflectionLimit = Convert.ToSingle(var_data[1]);
-            cbxFileData.BeamLoad_FloorLoads_ImposedDeflectionLimit = Convert.ToSingle(var_data[2]);
+            cbxFileData.BeamLoad_FloorLoads_NaturalFreqLimit = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
+            cbxFileData.BeamLoad_FloorLoads_TotalDeflectionLimit = Convert.ToSingle(var_data[1], CultureInfo.InvariantCulture);
+            cbxFileData.BeamLoad_FloorLoads_ImposedDeflectionLimit = Convert.ToSingle(var_data[2], CultureInfo.InvariantCulture);
 
             message = "Reading partial safety factors data";
             cbxFileData.LoadCombinations = new List<LorvaraCbxLoadCombination>();
@@ -597,12 +598,12 @@ namespace Lorvara.CellbeamCbxFileHandler
             {
                 LorvaraCbxLoadCombination dloadCombinations = new LorvaraCbxLoadCombination();
                 var_data = GetData(re.ReadLine(), 6);
-                dloadCombinations.SafetyPartialDeadFactor = Convert.ToSingle(var_data[0]);
-                dloadCombinations.SafetyPartialLiveFactor = Convert.ToSingle(var_data[1]);
-                dloadCombinations.SafetyPartialSuperDead = Convert.ToSingle(var_data[2]);
-                dloadCombinations.SafetyPartialSnowFactor = Convert.ToSingle(var_data[3]);
-                dloadCombinations.SafetyPartialWindDownFactor = Convert.ToSingle(var_data[4]);
-                dloadCombinations.SafetyPartialWindUpFactor = Convert.ToSingle(var_data[5]);
+                dloadCombinations.SafetyPartialDeadFactor = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
+                dloadCombinations.SafetyPartialLiveFactor = Convert.ToSingle(var_data[1], CultureInfo.InvariantCulture);
+                dloadCombinations.SafetyPartialSuperDead = Convert.ToSingle(var_data[2], CultureInfo.InvariantCulture);
+                dloadCombinations.SafetyPartialSnowFactor = Convert.ToSingle(var_data[3], CultureInfo.InvariantCulture);
+                dloadCombinations.SafetyPartialWindDownFactor = Convert.ToSingle(var_data[4], CultureInfo.InvariantCulture);
+                dloadCombinations.SafetyPartialWindUpFactor = Convert.ToSingle(var_data[5], CultureInfo.InvariantCulture);
 
                 if (i < 4)
                     dloadCombinations.PartialSafetyFactorType = LorvaraCbxPartialSafetyFactorType.LIMITSTATE;
@@ -632,8 +633,8 @@ namespace Lorvara.CellbeamCbxFileHandler
                 LorvaraCbxPointLoad pointLoad = new LorvaraCbxPointLoad();
                 pointLoad.Num = Convert.ToInt16(var_data[0]);
                 pointLoad.LoadingType = (LorvaraCbxLoadingType)Convert.ToInt16(var_data[1]);
-                pointLoad.Value = Convert.ToSingle(var_data[2]);
-                pointLoad.Location = Convert.ToSingle(var_data[3]);
+                pointLoad.Value = Convert.ToSingle(var_data[2], CultureInfo.InvariantCulture);
+                pointLoad.Location = Convert.ToSingle(var_data[3], CultureInfo.InvariantCulture);
                 // Loads are appended to the existing list, which is not cleared here. Point loads
                 // come before distributed loads, matching the counts line.
                 cbxFileData.BeamLoad_Loads.Add(pointLoad);
@@ -648,10 +649,10 @@ namespace Lorvara.CellbeamCbxFileHandler
                 LorvaraCbxDistributedLoad distributedload = new LorvaraCbxDistributedLoad();
                 distributedload.Num = Convert.ToInt16(var_data[0]);
                 distributedload.LoadingType = (LorvaraCbxLoadingType)Convert.ToInt16(var_data[1]);
-                distributedload.Value1 = Convert.ToSingle(var_data[2]);
-                distributedload.Location1 = Convert.ToSingle(var_data[3]);
-                distributedload.Location2 = Convert.ToSingle(var_data[4]);
-                distributedload.Value2 = cellbeam ? distributedload.Value1 : Convert.ToSingle(var_data[5]);
+                distributedload.Value1 = Convert.ToSingle(var_data[2], CultureInfo.InvariantCulture);
+                distributedload.Location1 = Convert.ToSingle(var_data[3], CultureInfo.InvariantCulture);
+                distributedload.Location2 = Convert.ToSingle(var_data[4], CultureInfo.InvariantCulture);
+                distributedload.Value2 = cellbeam ? distributedload.Value1 : Convert.ToSingle(var_data[5], CultureInfo.InvariantCulture);
                 cbxFileData.BeamLoad_Loads.Add(distributedload);
             }
             
@@ -660,32 +661,32 @@ namespace Lorvara.CellbeamCbxFileHandler
             // Snow end forces are a sixth field only in FENVAVIA files. Cellbeam files supply them in
             // a trailing block.
             var_data = cellbeam ? GetData(re.ReadLine(), 5) : GetData(re.ReadLine(), 6);
-            cbxFileData.BeamLoad_Axial_Dead = Convert.ToSingle(var_data[0]);
-            cbxFileData.BeamLoad_Axial_Live = Convert.ToSingle(var_data[1]);
-            cbxFileData.BeamLoad_Axial_SuperDead = Convert.ToSingle(var_data[2]);
-            cbxFileData.BeamLoad_Axial_WindDown = Convert.ToSingle(var_data[3]);
-            cbxFileData.BeamLoad_Axial_WindUp = Convert.ToSingle(var_data[4]);
+            cbxFileData.BeamLoad_Axial_Dead = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
+            cbxFileData.BeamLoad_Axial_Live = Convert.ToSingle(var_data[1], CultureInfo.InvariantCulture);
+            cbxFileData.BeamLoad_Axial_SuperDead = Convert.ToSingle(var_data[2], CultureInfo.InvariantCulture);
+            cbxFileData.BeamLoad_Axial_WindDown = Convert.ToSingle(var_data[3], CultureInfo.InvariantCulture);
+            cbxFileData.BeamLoad_Axial_WindUp = Convert.ToSingle(var_data[4], CultureInfo.InvariantCulture);
             if (!cellbeam)
-                cbxFileData.BeamLoad_Axial_Snow = Convert.ToSingle(var_data[5]);
+                cbxFileData.BeamLoad_Axial_Snow = Convert.ToSingle(var_data[5], CultureInfo.InvariantCulture);
 
             var_data = cellbeam ? GetData(re.ReadLine(), 5) : GetData(re.ReadLine(), 6);
-            cbxFileData.BeamLoad_LeftEndMoment_Dead = Convert.ToSingle(var_data[0]);
-            cbxFileData.BeamLoad_LeftEndMoment_Live = Convert.ToSingle(var_data[1]);
-            cbxFileData.BeamLoad_LeftEndMoment_SuperDead = Convert.ToSingle(var_data[2]);
-            cbxFileData.BeamLoad_LeftEndMoment_WindDown = Convert.ToSingle(var_data[3]);
-            cbxFileData.BeamLoad_LeftEndMoment_WindUp = Convert.ToSingle(var_data[4]);
+            cbxFileData.BeamLoad_LeftEndMoment_Dead = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
+            cbxFileData.BeamLoad_LeftEndMoment_Live = Convert.ToSingle(var_data[1], CultureInfo.InvariantCulture);
+            cbxFileData.BeamLoad_LeftEndMoment_SuperDead = Convert.ToSingle(var_data[2], CultureInfo.InvariantCulture);
+            cbxFileData.BeamLoad_LeftEndMoment_WindDown = Convert.ToSingle(var_data[3], CultureInfo.InvariantCulture);
+            cbxFileData.BeamLoad_LeftEndMoment_WindUp = Convert.ToSingle(var_data[4], CultureInfo.InvariantCulture);
             if (!cellbeam)
-                cbxFileData.BeamLoad_LeftEndMoment_Snow = Convert.ToSingle(var_data[5]);
+                cbxFileData.BeamLoad_LeftEndMoment_Snow = Convert.ToSingle(var_data[5], CultureInfo.InvariantCulture);
 
             var_data = cellbeam ? GetData(re.ReadLine(), 5) : GetData(re.ReadLine(), 6);
-            cbxFileData.BeamLoad_RightEndMoment_Dead = Convert.ToSingle(var_data[0]);
-            cbxFileData.BeamLoad_RightEndMoment_Live = Convert.ToSingle(var_data[1]);
-            cbxFileData.BeamLoad_RightEndMoment_SuperDead = Convert.ToSingle(var_data[2]);
-            cbxFileData.BeamLoad_RightEndMoment_WindDown = Convert.ToSingle(var_data[3]);
-            cbxFileData.BeamLoad_RightEndMoment_WindUp = Convert.ToSingle(var_data[4]);
+            cbxFileData.BeamLoad_RightEndMoment_Dead = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
+            cbxFileData.BeamLoad_RightEndMoment_Live = Convert.ToSingle(var_data[1], CultureInfo.InvariantCulture);
+            cbxFileData.BeamLoad_RightEndMoment_SuperDead = Convert.ToSingle(var_data[2], CultureInfo.InvariantCulture);
+            cbxFileData.BeamLoad_RightEndMoment_WindDown = Convert.ToSingle(var_data[3], CultureInfo.InvariantCulture);
+            cbxFileData.BeamLoad_RightEndMoment_WindUp = Convert.ToSingle(var_data[4], CultureInfo.InvariantCulture);
             
             if (!cellbeam)
-                cbxFileData.BeamLoad_RightEndMoment_Snow = Convert.ToSingle(var_data[5]);
+                cbxFileData.BeamLoad_RightEndMoment_Snow = Convert.ToSingle(var_data[5], CultureInfo.InvariantCulture);
         }
         static void ReadCellData(StreamReader re, LorvaraCellBeamCbxFileData cbxFileData, bool cellbeam, out string message)
         {
@@ -701,10 +702,10 @@ namespace Lorvara.CellbeamCbxFileHandler
             for (int i = 0; i < p; i++)
             {
                 LorvaraCbxCellOpening cell = new LorvaraCbxCellOpening();
-                cell.Diameter = Convert.ToSingle(var_data[0]);
-                cell.Spacing = Convert.ToSingle(var_data[1]);
-                cell.DistanceFromLeftCell = Convert.ToSingle(var_data[2]);
-                cell.DistanceFromRightCell = Convert.ToSingle(var_data[3]);
+                cell.Diameter = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
+                cell.Spacing = Convert.ToSingle(var_data[1], CultureInfo.InvariantCulture);
+                cell.DistanceFromLeftCell = Convert.ToSingle(var_data[2], CultureInfo.InvariantCulture);
+                cell.DistanceFromRightCell = Convert.ToSingle(var_data[3], CultureInfo.InvariantCulture);
                 cbxFileData.Cells.Add(cell);
             }
 
@@ -712,21 +713,21 @@ namespace Lorvara.CellbeamCbxFileHandler
             cbxFileData.WeldedTeeStiff.RolledBeamType = (LorvaraCbxRolledBeamType)Convert.ToInt16(var_data[0]);
             cbxFileData.WeldedTeeStiff.indexSec = Convert.ToInt16(var_data[1]);
             cbxFileData.WeldedTeeStiff.Grade = var_data[2];
-            cbxFileData.WeldedTeeStiff.py = Convert.ToSingle(var_data[3]);
+            cbxFileData.WeldedTeeStiff.py = Convert.ToSingle(var_data[3], CultureInfo.InvariantCulture);
 
             var_data = GetData(re.ReadLine(), 5);
-            cbxFileData.WeldedTeeStiff.h = Convert.ToSingle(var_data[0]);
-            cbxFileData.WeldedTeeStiff.bf = Convert.ToSingle(var_data[1]);
-            cbxFileData.WeldedTeeStiff.tf = Convert.ToSingle(var_data[2]);
-            cbxFileData.WeldedTeeStiff.tw = Convert.ToSingle(var_data[3]);
-            cbxFileData.WeldedTeeStiff.rr = Convert.ToSingle(var_data[4]);
+            cbxFileData.WeldedTeeStiff.h = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
+            cbxFileData.WeldedTeeStiff.bf = Convert.ToSingle(var_data[1], CultureInfo.InvariantCulture);
+            cbxFileData.WeldedTeeStiff.tf = Convert.ToSingle(var_data[2], CultureInfo.InvariantCulture);
+            cbxFileData.WeldedTeeStiff.tw = Convert.ToSingle(var_data[3], CultureInfo.InvariantCulture);
+            cbxFileData.WeldedTeeStiff.rr = Convert.ToSingle(var_data[4], CultureInfo.InvariantCulture);
 
 
             var_data = GetData(re.ReadLine(), 4);
-            cbxFileData.RingStiff.Width = Convert.ToSingle(var_data[0]);
-            cbxFileData.RingStiff.Thickness = Convert.ToSingle(var_data[1]);
+            cbxFileData.RingStiff.Width = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
+            cbxFileData.RingStiff.Thickness = Convert.ToSingle(var_data[1], CultureInfo.InvariantCulture);
             cbxFileData.RingStiff.Grade = var_data[2];
-            cbxFileData.RingStiff.py = Convert.ToSingle(var_data[3]);
+            cbxFileData.RingStiff.py = Convert.ToSingle(var_data[3], CultureInfo.InvariantCulture);
 
 
 
@@ -738,7 +739,7 @@ namespace Lorvara.CellbeamCbxFileHandler
                 var_data = cellbeam ? GetData(re.ReadLine(), 3) : GetData(re.ReadLine(), 2);
                 LorvaraCbxCellOpening cell = cbxFileData.Cells[i];
                 cell.OpeningType = (LorvaraCbxOpeningType)Convert.ToInt16(cellbeam ? var_data[1] : var_data[0]);
-                cell.DistanceFromLeftSupport = Convert.ToSingle(cellbeam ? var_data[2] : var_data[1]);
+                cell.DistanceFromLeftSupport = Convert.ToSingle(cellbeam ? var_data[2] : var_data[1], CultureInfo.InvariantCulture);
                 if (cellbeam)
                 {
                     var_data = GetData(re.ReadLine(), 2);
@@ -768,21 +769,21 @@ namespace Lorvara.CellbeamCbxFileHandler
                     var_data = GetData(re.ReadLine(), 5);
                     cell.HorizPlateStiff.stifT = var_data[0] == "#TRUE#" ? true : false;
                     cell.HorizPlateStiff.NoST = Convert.ToInt16(var_data[1]);
-                    cell.HorizPlateStiff.swt = Convert.ToSingle(var_data[2]);
-                    cell.HorizPlateStiff.stt = Convert.ToSingle(var_data[3]);
-                    cell.HorizPlateStiff.sot = Convert.ToSingle(var_data[4]);
+                    cell.HorizPlateStiff.swt = Convert.ToSingle(var_data[2], CultureInfo.InvariantCulture);
+                    cell.HorizPlateStiff.stt = Convert.ToSingle(var_data[3], CultureInfo.InvariantCulture);
+                    cell.HorizPlateStiff.sot = Convert.ToSingle(var_data[4], CultureInfo.InvariantCulture);
 
                     var_data = GetData(re.ReadLine(), 5);
                     cell.HorizPlateStiff.stifB = var_data[0] == "#TRUE#" ? true : false;
                     cell.HorizPlateStiff.NoSB = Convert.ToInt16(var_data[1]);
-                    cell.HorizPlateStiff.swb = Convert.ToSingle(var_data[2]);
-                    cell.HorizPlateStiff.stb = Convert.ToSingle(var_data[3]);
-                    cell.HorizPlateStiff.sob = Convert.ToSingle(var_data[4]);
+                    cell.HorizPlateStiff.swb = Convert.ToSingle(var_data[2], CultureInfo.InvariantCulture);
+                    cell.HorizPlateStiff.stb = Convert.ToSingle(var_data[3], CultureInfo.InvariantCulture);
+                    cell.HorizPlateStiff.sob = Convert.ToSingle(var_data[4], CultureInfo.InvariantCulture);
                 }
 
                 var_data = GetData(re.ReadLine(), 2);
                 cell.InfilStiff.infil_Type = (LorvaraCbxInfillType)Convert.ToInt16(var_data[0]);
-                cell.InfilStiff.t = Convert.ToSingle(var_data[1]);
+                cell.InfilStiff.t = Convert.ToSingle(var_data[1], CultureInfo.InvariantCulture);
             }
         }
 
@@ -792,15 +793,15 @@ namespace Lorvara.CellbeamCbxFileHandler
             string[] var_data = cellbeam ? GetData(re.ReadLine(), 6) : GetData(re.ReadLine(), 7);
             cbxFileData.StudArrangement_stud_Type = (LorvaraCbxStudType)Convert.ToInt16(var_data[0]);
             cbxFileData.StudArrangement_name = var_data[1];
-            cbxFileData.StudArrangement_dia = Convert.ToSingle(var_data[2]);
-            cbxFileData.StudArrangement_h = Convert.ToSingle(var_data[3]);
-            cbxFileData.StudArrangement_cost = Convert.ToSingle(var_data[4]);
+            cbxFileData.StudArrangement_dia = Convert.ToSingle(var_data[2], CultureInfo.InvariantCulture);
+            cbxFileData.StudArrangement_h = Convert.ToSingle(var_data[3], CultureInfo.InvariantCulture);
+            cbxFileData.StudArrangement_cost = Convert.ToSingle(var_data[4], CultureInfo.InvariantCulture);
             cbxFileData.numZones = Convert.ToInt16(var_data[5]);
 
             // Stud fu is a seventh field only in FENVAVIA files. Cellbeam files read it from a
             // trailing block.
             if (!cellbeam)
-                cbxFileData.StudArrangement_fu = Convert.ToSingle(var_data[6]);
+                cbxFileData.StudArrangement_fu = Convert.ToSingle(var_data[6], CultureInfo.InvariantCulture);
 
 
 
@@ -814,10 +815,10 @@ namespace Lorvara.CellbeamCbxFileHandler
             for (int i = 0; i < cbxFileData.numZones; i++)
             {
                 var_data = GetData(re.ReadLine(), 4);
-                cbxFileData.StudArrangement_s[i] = Convert.ToSingle(var_data[0]);
-                cbxFileData.StudArrangement_zlen[i] = Convert.ToSingle(var_data[1]);
-                cbxFileData.StudArrangement_x2[i] = Convert.ToSingle(var_data[2]);
-                cbxFileData.StudArrangement_NoPT[i] = Convert.ToSingle(var_data[3]);
+                cbxFileData.StudArrangement_s[i] = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
+                cbxFileData.StudArrangement_zlen[i] = Convert.ToSingle(var_data[1], CultureInfo.InvariantCulture);
+                cbxFileData.StudArrangement_x2[i] = Convert.ToSingle(var_data[2], CultureInfo.InvariantCulture);
+                cbxFileData.StudArrangement_NoPT[i] = Convert.ToSingle(var_data[3], CultureInfo.InvariantCulture);
             }
         }
         static void ReadBeamDetails(StreamReader re, LorvaraCellBeamCbxFileData cbxFileData, bool cellbeam, out string message)
@@ -830,8 +831,8 @@ namespace Lorvara.CellbeamCbxFileHandler
             cbxFileData.BeamType = (LorvaraCbxBeamType)(cellbeam ? Convert.ToInt16(var_data[1]) : 1);
             cbxFileData.BeamTopTeeSection_Grade_Name = var_data[2];
             cbxFileData.BeamBotTeeSection_Grade_Name = var_data[3];
-            cbxFileData.BeamTopTeeSection_py = Convert.ToSingle(var_data[4]);
-            cbxFileData.BeamBotTeeSection_py = Convert.ToSingle(var_data[5]);
+            cbxFileData.BeamTopTeeSection_py = Convert.ToSingle(var_data[4], CultureInfo.InvariantCulture);
+            cbxFileData.BeamBotTeeSection_py = Convert.ToSingle(var_data[5], CultureInfo.InvariantCulture);
 
             var_data = GetData(re.ReadLine(), 2);
             cbxFileData.InfilStiff = new LorvaraCbxInfilStiff();
@@ -852,18 +853,18 @@ namespace Lorvara.CellbeamCbxFileHandler
             cbxFileData.BeamBotTeeSection_CrossSection_index = Convert.ToInt16(var_data[2]);
 
             var_data = GetData(re.ReadLine(), 4);
-            cbxFileData.OverallDepthLeftEnd = Convert.ToSingle(var_data[0]);
-            cbxFileData.OverallDepthRightEnd = Convert.ToSingle(var_data[1]);
-            cbxFileData.TopTeeParentSectionDepth = Convert.ToSingle(var_data[2]);
-            cbxFileData.BotTeeParentSectionDepth = Convert.ToSingle(var_data[3]);
+            cbxFileData.OverallDepthLeftEnd = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
+            cbxFileData.OverallDepthRightEnd = Convert.ToSingle(var_data[1], CultureInfo.InvariantCulture);
+            cbxFileData.TopTeeParentSectionDepth = Convert.ToSingle(var_data[2], CultureInfo.InvariantCulture);
+            cbxFileData.BotTeeParentSectionDepth = Convert.ToSingle(var_data[3], CultureInfo.InvariantCulture);
 
             var_data = cellbeam ? GetData(re.ReadLine(), 7) : GetData(re.ReadLine(), 6);
-            cbxFileData.OverallTopTeeLeftEndDepth = Convert.ToSingle(var_data[0]);
-            cbxFileData.OverallTopTeeRightEndDepth = Convert.ToSingle(var_data[1]);
-            cbxFileData.BeamTopTeeSection_CrossSection_bf = Convert.ToSingle(var_data[2]);
-            cbxFileData.BeamTopTeeSection_CrossSection_tf = Convert.ToSingle(var_data[3]);
-            cbxFileData.BeamTopTeeSection_CrossSection_tw = Convert.ToSingle(var_data[4]);
-            cbxFileData.BeamTopTeeSection_CrossSection_rr = Convert.ToSingle(var_data[5]);
+            cbxFileData.OverallTopTeeLeftEndDepth = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
+            cbxFileData.OverallTopTeeRightEndDepth = Convert.ToSingle(var_data[1], CultureInfo.InvariantCulture);
+            cbxFileData.BeamTopTeeSection_CrossSection_bf = Convert.ToSingle(var_data[2], CultureInfo.InvariantCulture);
+            cbxFileData.BeamTopTeeSection_CrossSection_tf = Convert.ToSingle(var_data[3], CultureInfo.InvariantCulture);
+            cbxFileData.BeamTopTeeSection_CrossSection_tw = Convert.ToSingle(var_data[4], CultureInfo.InvariantCulture);
+            cbxFileData.BeamTopTeeSection_CrossSection_rr = Convert.ToSingle(var_data[5], CultureInfo.InvariantCulture);
             // In cellbeam files, this seventh field replaces the grade name read on the first
             // line.
             if (cellbeam)
@@ -871,12 +872,12 @@ namespace Lorvara.CellbeamCbxFileHandler
             
 
             var_data = cellbeam ? GetData(re.ReadLine(), 7) : GetData(re.ReadLine(), 6);
-            cbxFileData.OverallBotTeeLeftEndDepth = Convert.ToSingle(var_data[0]);
-            cbxFileData.OverallBotTeeRightEndDepth = Convert.ToSingle(var_data[1]);
-            cbxFileData.BeamBotTeeSection_CrossSection_bf = Convert.ToSingle(var_data[2]);
-            cbxFileData.BeamBotTeeSection_CrossSection_tf = Convert.ToSingle(var_data[3]);
-            cbxFileData.BeamBotTeeSection_CrossSection_tw = Convert.ToSingle(var_data[4]);
-            cbxFileData.BeamBotTeeSection_CrossSection_rr = Convert.ToSingle(var_data[5]);
+            cbxFileData.OverallBotTeeLeftEndDepth = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
+            cbxFileData.OverallBotTeeRightEndDepth = Convert.ToSingle(var_data[1], CultureInfo.InvariantCulture);
+            cbxFileData.BeamBotTeeSection_CrossSection_bf = Convert.ToSingle(var_data[2], CultureInfo.InvariantCulture);
+            cbxFileData.BeamBotTeeSection_CrossSection_tf = Convert.ToSingle(var_data[3], CultureInfo.InvariantCulture);
+            cbxFileData.BeamBotTeeSection_CrossSection_tw = Convert.ToSingle(var_data[4], CultureInfo.InvariantCulture);
+            cbxFileData.BeamBotTeeSection_CrossSection_rr = Convert.ToSingle(var_data[5], CultureInfo.InvariantCulture);
             if (cellbeam)
                 cbxFileData.BeamBotTeeSection_Grade_Name = var_data[6];
         }
@@ -905,9 +906,9 @@ namespace Lorvara.CellbeamCbxFileHandler
                 // Only the FENVAVIA layout stores default spacings here. Cellbeam files carry them
                 // later in the optional trailing blocks.
                 var_data = GetData(re.ReadLine(), 3);
-                cbxFileData.BeamRestraint.TopDefaultSpacing = Convert.ToSingle(var_data[0]);
-                cbxFileData.BeamRestraint.BottomDefaultSpacing = Convert.ToSingle(var_data[1]);
-                cbxFileData.BeamRestraint.AxialDefaultSpacing = Convert.ToSingle(var_data[2]);
+                cbxFileData.BeamRestraint.TopDefaultSpacing = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
+                cbxFileData.BeamRestraint.BottomDefaultSpacing = Convert.ToSingle(var_data[1], CultureInfo.InvariantCulture);
+                cbxFileData.BeamRestraint.AxialDefaultSpacing = Convert.ToSingle(var_data[2], CultureInfo.InvariantCulture);
             }
 
             var_data = GetData(re.ReadLine(), 1);
@@ -915,31 +916,31 @@ namespace Lorvara.CellbeamCbxFileHandler
             // only receives an effective length factor, read before any per-restraint line. The
             // order is fixed: three end factors (top, bottom, axial), then the top, bottom and
             // axial restraint lines.
-            cbxFileData.BeamRestraint.TopRestraintsInfo[noOftopRestraints].EffectiveLengthFactor = Convert.ToSingle(var_data[0]);
+            cbxFileData.BeamRestraint.TopRestraintsInfo[noOftopRestraints].EffectiveLengthFactor = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
 
             var_data = GetData(re.ReadLine(), 1);
-            cbxFileData.BeamRestraint.BottomRestraintsInfo[noofBottomRestraints].EffectiveLengthFactor = Convert.ToSingle(var_data[0]);
+            cbxFileData.BeamRestraint.BottomRestraintsInfo[noofBottomRestraints].EffectiveLengthFactor = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
 
             var_data = GetData(re.ReadLine(), 1);
-            cbxFileData.BeamRestraint.AxialRestraintsInfo[noofAxialRestraints].EffectiveLengthFactor = Convert.ToSingle(var_data[0]);
+            cbxFileData.BeamRestraint.AxialRestraintsInfo[noofAxialRestraints].EffectiveLengthFactor = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
 
             for (int i = 0; i < noOftopRestraints; i++)
             {
                 var_data = GetData(re.ReadLine(), 2);
-                cbxFileData.BeamRestraint.TopRestraintsInfo[i].DistanceFromLHS = Convert.ToSingle(var_data[0]);
-                cbxFileData.BeamRestraint.TopRestraintsInfo[i].EffectiveLengthFactor = Convert.ToSingle(var_data[1]);
+                cbxFileData.BeamRestraint.TopRestraintsInfo[i].DistanceFromLHS = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
+                cbxFileData.BeamRestraint.TopRestraintsInfo[i].EffectiveLengthFactor = Convert.ToSingle(var_data[1], CultureInfo.InvariantCulture);
             }
             for (int i = 0; i < noofBottomRestraints; i++)
             {
                 var_data = GetData(re.ReadLine(), 2);
-                cbxFileData.BeamRestraint.BottomRestraintsInfo[i].DistanceFromLHS = Convert.ToSingle(var_data[0]);
-                cbxFileData.BeamRestraint.BottomRestraintsInfo[i].EffectiveLengthFactor = Convert.ToSingle(var_data[1]);
+                cbxFileData.BeamRestraint.BottomRestraintsInfo[i].DistanceFromLHS = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
+                cbxFileData.BeamRestraint.BottomRestraintsInfo[i].EffectiveLengthFactor = Convert.ToSingle(var_data[1], CultureInfo.InvariantCulture);
             }
             for (int i = 0; i < noofAxialRestraints; i++)
             {
                 var_data = GetData(re.ReadLine(), 2);
-                cbxFileData.BeamRestraint.AxialRestraintsInfo[i].DistanceFromLHS = Convert.ToSingle(var_data[0]);
-                cbxFileData.BeamRestraint.AxialRestraintsInfo[i].EffectiveLengthFactor = Convert.ToSingle(var_data[1]);
+                cbxFileData.BeamRestraint.AxialRestraintsInfo[i].DistanceFromLHS = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
+                cbxFileData.BeamRestraint.AxialRestraintsInfo[i].EffectiveLengthFactor = Convert.ToSingle(var_data[1], CultureInfo.InvariantCulture);
             }
 
         }
@@ -954,8 +955,8 @@ namespace Lorvara.CellbeamCbxFileHandler
             if (cellbeam)
             {
                 var_data = GetData(re.ReadLine(), 2);
-                cbxFileData.Cost = Convert.ToSingle(var_data[0]);
-                cbxFileData.CostP = Convert.ToSingle(var_data[1]);
+                cbxFileData.Cost = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
+                cbxFileData.CostP = Convert.ToSingle(var_data[1], CultureInfo.InvariantCulture);
             }
             else
             {
