@@ -644,6 +644,7 @@ namespace Lorvara.CellbeamModel.ModelData.Bay
                 {
                     LorvaraChangeEventArgs e = new LorvaraCellBeamChangeEventArgs(GetType(), __TransverseBeams, m_Model.TransverseBeams, value, true);
                     m_Model.TransverseBeams = value;
+                    ConnectToChildChangeEvents();
                     OnChanged(this, e);
                 }
             }
@@ -1084,11 +1085,15 @@ namespace Lorvara.CellbeamModel.ModelData.Bay
         /// </summary>
         public void SetCellElement(LorvaraBeamElement element)
         {
+            LorvaraBeamElement oldElement = m_Model.ModelElementBase[0];
             m_Model.ModelElementBase[0] = element;
             ConnectToChildChangeEvents();
 
             // Negated test: true for Compsite and any other type except Steel.
             element.GeometryProfile.UniformSpacing = ! (m_Model.ModelBeamType == LorvaraCellBeamSingleBeamModelType.Steel);
+
+            LorvaraChangeEventArgs e = new LorvaraCellBeamChangeEventArgs(GetType(), "CellBeam", oldElement, element, true);
+            OnChanged(this, e);
         }
 
         /// <summary>
