@@ -149,15 +149,15 @@ namespace Lorvara.CellbeamModel.ModelData.Composite
 
         /// <summary>
         /// Walks every standard type and returns the first one whose standard height exactly equals
-        /// Height. Throws NotSupportedException when no height matches, for example when Height is
+        /// h. Throws NotSupportedException when no height matches, for example when h is
         /// 100.
         /// </summary>
         public LorvaraCellBeamHiltiStudType GetStandardHiltiType(double h)
         {
             foreach (LorvaraCellBeamHiltiStudType item in Enum.GetValues(typeof(LorvaraCellBeamHiltiStudType)))
             {
-                // This comparison is exact, so a Height of 110.49 will not match the 110.5 type.
-                if (GetStandardHiltiHeight(item) == Height)
+                // This comparison is exact, so an h of 110.49 will not match the 110.5 type.
+                if (GetStandardHiltiHeight(item) == h)
                     return item;
             }
             throw new NotSupportedException();
@@ -221,9 +221,9 @@ namespace Lorvara.CellbeamModel.ModelData.Composite
             (NewObj as LorvaraStudArrangement).m_Height = m_Height;
             (NewObj as LorvaraStudArrangement).m_Cost = m_Cost;
             (NewObj as LorvaraStudArrangement).m_Type = m_Type;
-            (NewObj as LorvaraStudArrangement).m_Spacings = (double[])m_Spacings.Clone();
-            (NewObj as LorvaraStudArrangement).m_ZoneLengths = (double[])m_ZoneLengths.Clone();
-            (NewObj as LorvaraStudArrangement).m_NumberInTroughOrGroup = (double[])m_NumberInTroughOrGroup.Clone();
+            (NewObj as LorvaraStudArrangement).m_Spacings = (double[])m_Spacings?.Clone();
+            (NewObj as LorvaraStudArrangement).m_ZoneLengths = (double[])m_ZoneLengths?.Clone();
+            (NewObj as LorvaraStudArrangement).m_NumberInTroughOrGroup = (double[])m_NumberInTroughOrGroup?.Clone();
             (NewObj as LorvaraStudArrangement).m_UltimateTensileStrength = m_UltimateTensileStrength;
             return (NewObj as LorvaraStudArrangement);
         }
