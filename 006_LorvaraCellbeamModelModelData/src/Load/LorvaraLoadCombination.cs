@@ -298,8 +298,7 @@ namespace Lorvara.CellbeamModel.ModelData.Load
         }
         /// <summary>
         /// Fields are written directly so no change events fire and the UseMinDeadLoad rule is not
-        /// re-applied. LimitState, DesignSituation and No are not copied, so the copy keeps its own
-        /// newly drawn number.
+        /// re-applied. No is not copied, so the copy keeps its own newly drawn number.
         /// </summary>
         protected override ILorvaraObjectBase CopyData(ILorvaraObjectBase NewObj, System.Collections.Generic.IDictionary<ILorvaraObjectBase, ILorvaraObjectBase> mapDict)
         {
@@ -313,6 +312,8 @@ namespace Lorvara.CellbeamModel.ModelData.Load
             newComb.m_SafetyPartialWindUpFactor = m_SafetyPartialWindUpFactor;
             newComb.m_SafetyPartialWindDownFactor = m_SafetyPartialWindDownFactor;
             newComb.m_UseMinDeadLoad = m_UseMinDeadLoad;
+            newComb.m_LimitState = m_LimitState;
+            newComb.m_DesignSituation = m_DesignSituation;
             return newComb;
         }
 
