@@ -629,7 +629,10 @@ namespace Lorvara.CellbeamModel.ModelExtensions
                 calculatedSpacing = spacing;
                 double leftSpacing = (span - (((double)calculatedRestraintNo - 1) * spacing)) / 2;
                 XfromLHS = new double[calculatedRestraintNo];
-                XfromLHS[0] = leftSpacing;
+                if (calculatedRestraintNo > 0)
+                {
+                    XfromLHS[0] = leftSpacing;
+                }
                 for (int i = 1; i < calculatedRestraintNo; i++)
                 {
                     XfromLHS[i] = XfromLHS[i - 1] + spacing;
@@ -917,7 +920,7 @@ namespace Lorvara.CellbeamModel.ModelExtensions
             bool flag = false;
             foreach (ILorvaraLoadBase item in model.CellBeam.Loads)
             {
-                if (item.LoadSource.IsSubTypeOf(LorvaraLoadSource.ExceptionalSnow))
+                if (item.LoadSource.IsEqualOrSubTypeOf(LorvaraLoadSource.ExceptionalSnow))
                 {
                     flag = true;
                 }
