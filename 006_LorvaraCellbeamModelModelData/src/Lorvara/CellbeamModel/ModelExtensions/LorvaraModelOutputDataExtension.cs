@@ -597,7 +597,7 @@ namespace Lorvara.CellbeamModel.ModelExtensions
             var factors = new List<LorvaraCellEngineCheckUnityFactor>();
             foreach (var status in results.Statuses)
             {
-                if (status.Status != LorvaraCellBeamOutputValueStatus.Passed)
+                if (status.Status == LorvaraCellBeamOutputValueStatus.Passed)
                 {
                     continue;
                 }
