@@ -579,12 +579,18 @@ namespace Lorvara.CellbeamModel.ModelData
             {
                 if (relativeNode == inserted[q] && before)
                 {
+                    int p = inserted.IndexOf(objToInsert);
+                    if (p >= 0 && p < q)
+                        q--;
                     inserted.Remove(objToInsert);
                     inserted.Insert(q, objToInsert);
                     break;
                 }
                 else if (relativeNode == inserted[q] && (!before))
                 {
+                    int p = inserted.IndexOf(objToInsert);
+                    if (p >= 0 && p < q)
+                        q--;
                     inserted.Remove(objToInsert);
                     // After objToInsert is removed the list is one shorter. If relativeNode is now
                     // last, appending keeps q+1 within range.
