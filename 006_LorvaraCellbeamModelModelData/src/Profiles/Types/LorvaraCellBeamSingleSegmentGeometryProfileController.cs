@@ -1103,6 +1103,10 @@ namespace Lorvara.CellbeamModel.ModelData.Profiles.Types
                     newOpening = new LorvaraCellBeamElongatedWebOpening();
                     ((LorvaraCellBeamElongatedWebOpening)newOpening).ElongatationType = LorvaraCellBeamElongatedWebOpening.LorvaraElongatationType.TwoCells;
                 }
+                if (newOpening == null)
+                {
+                    return;
+                }
                 newOpening.DistanceFromLeft = Openings[openingIndex].DistanceFromLeft;
                 newOpening.Diameter = Diameter;
                 newOpening.Length = Diameter;
