@@ -180,7 +180,7 @@ namespace Lorvara.CellbeamSerialization
         {
             try
             {
-                using (Stream reader = File.Open(filename, FileMode.Open))
+                using (Stream reader = File.Open(filename, FileMode.Open, FileAccess.Read, FileShare.Read))
                 {
                     LorvaraCellBeamProject mProject;
 
