@@ -54,6 +54,10 @@ namespace Lorvara.CellbeamSerialization
         foreach (var model in project.Models)
         {
           LorvaraSingleBeamModel cellbeamModel = model as LorvaraSingleBeamModel;
+          if (cellbeamModel == null)
+          {
+            continue;
+          }
           // A zero infill thickness is taken as unset and replaced with the default worked out
           // from the top and bottom web thicknesses.
           if (cellbeamModel.GetProfile().InfilStiffThk == 0)
@@ -111,6 +115,10 @@ namespace Lorvara.CellbeamSerialization
         foreach (var model in project.Models)
         {
           var cellbeamModel = model as LorvaraSingleBeamModel;
+          if (cellbeamModel == null)
+          {
+            continue;
+          }
           //update Guids
           if (string.IsNullOrEmpty(cellbeamModel.SerializableGUID))
           {
