@@ -43,60 +43,60 @@ namespace Lorvara.CommonData.Output
         /// Attributes of Shear Capacity (Vertical Shear)
         /// </summary>
         [DataMember]
-        public LorvaraVShearOutput VShear { get; } =new LorvaraVShearOutput();
+        public LorvaraVShearOutput VShear { get; private set; } =new LorvaraVShearOutput();
         
         /// <summary>
         /// MV Attributes of Moment Capacity Under Shear (MV Interaction)
         /// </summary>
         [DataMember]
-        public LorvaraMVOutput MV { get; } = new LorvaraMVOutput();
+        public LorvaraMVOutput MV { get; private set; } = new LorvaraMVOutput();
       
         /// <summary>
         /// Attributes of Vierendeel Bending Moment Capacity 
         /// </summary>
         [DataMember]
-        public LorvaraVieOutput Vie { get; } = new LorvaraVieOutput();
+        public LorvaraVieOutput Vie { get; private set; } = new LorvaraVieOutput();
         
         /// <summary>
         /// LTB
         /// </summary>
         [DataMember]
-        public LorvaraLTBOutput LTB { get; } = new LorvaraLTBOutput();
+        public LorvaraLTBOutput LTB { get; private set; } = new LorvaraLTBOutput();
         
         /// <summary>
         /// LTBTorsion
         /// </summary>
         [DataMember]
-        public LorvaraLTBTorsioOutput LTBTorsion { get; } = new LorvaraLTBTorsioOutput();
+        public LorvaraLTBTorsioOutput LTBTorsion { get; private set; } = new LorvaraLTBTorsioOutput();
         
         /// <summary>
         /// InForces
         /// </summary>
         [DataMember]
-        public LorvaraInternalForcesOutput InForces { get; } = new LorvaraInternalForcesOutput();
+        public LorvaraInternalForcesOutput InForces { get; private set; } = new LorvaraInternalForcesOutput();
         
         /// <summary>
         /// ANFDMoment
         /// </summary>
         [DataMember]
-        public LorvaraAnalysisForcesOutput AnaForces { get; } = new LorvaraAnalysisForcesOutput();
+        public LorvaraAnalysisForcesOutput AnaForces { get; private set; } = new LorvaraAnalysisForcesOutput();
         
         /// <summary>
         /// SLS ANFDMoment for output
         /// </summary>
         [DataMember]
-        public LorvaraAnalysisSLSForcesOutput AnaSLSForces { get; } = new LorvaraAnalysisSLSForcesOutput();
+        public LorvaraAnalysisSLSForcesOutput AnaSLSForces { get; private set; } = new LorvaraAnalysisSLSForcesOutput();
         
         /// <summary>
         /// SecDef
         /// </summary>
         [DataMember]
-        public LorvaraSecDefOutput SecDef { get; } = new LorvaraSecDefOutput();
+        public LorvaraSecDefOutput SecDef { get; private set; } = new LorvaraSecDefOutput();
 
         /// <summary>
         /// Section Stress
         /// </summary>
         [DataMember]
-        public LorvaraSecStressOutput SecStress { get; } = new LorvaraSecStressOutput();
+        public LorvaraSecStressOutput SecStress { get; private set; } = new LorvaraSecStressOutput();
     }
 }
