@@ -432,7 +432,7 @@ namespace Lorvara.Core.Math
                     }
                     else
                     {
-                        m = (xi[i + 1] - x) > (x - xi[i]) ? i + 1 : i;
+                        m = (xi[i + 1] - x) < (x - xi[i]) ? i + 1 : i;
                     }
                     return m;
                 }
