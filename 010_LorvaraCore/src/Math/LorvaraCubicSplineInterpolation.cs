@@ -107,9 +107,10 @@ namespace Lorvara.Core.Math
         public double FindMaxY(ref double xmax)
         {
             int n = m_yCoords.Length;
-            // yMax starts at 0. If every sample is negative, 0 is returned and xmax keeps the
-            // caller's value.
+            // yMax is taken from the first point evaluated, so a curve that is negative everywhere still
+            // gives its true maximum. With no samples, 0 is returned and xmax keeps the caller's value.
             double yMax = 0;
+            bool found = false;
             for (int i = 1; i <= n - 1; i++)
             {
                 for (int j = 1; j <= precision; j++)
@@ -118,8 +119,9 @@ namespace Lorvara.Core.Math
                     double p = h[i] - delta;
                     double x = m_xCoords[i - 1] + delta;
                     double ynew = ((-a[i - 1] / 6.0 * (p + h[i]) * delta + m_yCoords[i - 1]) * p + (-a[i] / 6.0 * (delta + h[i]) * p + m_yCoords[i]) * delta) / h[i];
-                    if (yMax < ynew)
+                    if (!found || yMax < ynew)
                     {
+                        found = true;
                         yMax = ynew;
                         xmax = x;
                     }
