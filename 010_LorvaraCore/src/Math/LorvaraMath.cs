@@ -188,9 +188,9 @@ namespace Lorvara.Core.Math
             double i1 = FindMax(ar);
             double i2 = FindMin(ar);
 
-            // The tolerance is compared with the absolute spread max - min. For example, {10,
-            // 10.4} with tolerance 0.5 gives true.
-            if(System.Math.Abs(i1 - i2) > tolerance)
+            // The spread max - min is compared with the tolerance times the larger absolute of max
+            // and min. For example, {10, 10.4} with tolerance 0.05 gives true.
+            if(System.Math.Abs(i1 - i2) > tolerance * System.Math.Max(System.Math.Abs(i1), System.Math.Abs(i2)))
             {
                 return false;
             }
