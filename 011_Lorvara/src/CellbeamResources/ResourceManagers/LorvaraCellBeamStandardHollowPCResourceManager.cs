@@ -1,5 +1,6 @@
 using System;
 using System.Collections.Generic;
+using System.Globalization;
 using System.IO;
 using System.Reflection;
 using Lorvara.BeamDataTemplates;
@@ -117,14 +118,14 @@ namespace Lorvara.CellbeamResources.ResourceManagers
                             unit.PublicId = Int32.Parse(PublicId);
                             unit.Manufacturer = Manufacturer;
                             unit.UnitName = UnitName;
-                            unit.UnitDepth = Double.Parse(UnitDepth);
-                            unit.UnitWeight = Double.Parse(UnitWeight);
-                            unit.UnitBreadth = Double.Parse(UnitBreadth);
-                            unit.CellBreadth = Double.Parse(CellBreadth);
-                            unit.CellDepth = Double.Parse(CellDepth);
-                            unit.CellPitch = Double.Parse(CellPitch);
-                            unit.CellEdgeDistance = Double.Parse(CellEdgeDistance);
-                            unit.EndShearRes = Double.Parse(EndShearResistance);
+                            unit.UnitDepth = Double.Parse(UnitDepth, CultureInfo.InvariantCulture);
+                            unit.UnitWeight = Double.Parse(UnitWeight, CultureInfo.InvariantCulture);
+                            unit.UnitBreadth = Double.Parse(UnitBreadth, CultureInfo.InvariantCulture);
+                            unit.CellBreadth = Double.Parse(CellBreadth, CultureInfo.InvariantCulture);
+                            unit.CellDepth = Double.Parse(CellDepth, CultureInfo.InvariantCulture);
+                            unit.CellPitch = Double.Parse(CellPitch, CultureInfo.InvariantCulture);
+                            unit.CellEdgeDistance = Double.Parse(CellEdgeDistance, CultureInfo.InvariantCulture);
+                            unit.EndShearRes = Double.Parse(EndShearResistance, CultureInfo.InvariantCulture);
                             // Every unit from this file is marked standard, and the concrete
                             // infill width is fixed at 500 rather than read from the file.
                             unit.Standard = true;
@@ -141,6 +142,7 @@ namespace Lorvara.CellbeamResources.ResourceManagers
             catch {
                 // Also covers a missing resource, because StreamReader throws on a null stream
                 // inside this try.
+                m_HollowCorePCUnits.Clear();
                 throw new LorvaraNativeException("Failed to read the hollow pc data file");
             }
         }
