@@ -74,10 +74,10 @@ namespace Lorvara.ProductDataResources
                         string val2 = datas[2];
                         var pc = new LorvaraCellBeamPCUnitResourceData();
                         pc.PublicId = int.Parse(val0);
-                        // Parsed with the current culture, unlike the deck data, so a culture that
-                        // uses a decimal comma would misread these values or fail on them.
-                        pc.UnitDepth = double.Parse(val1);
-                        pc.UnitWeight = double.Parse(val2);
+                        // Parsed with the invariant culture, like the deck data, so a culture that
+                        // uses a decimal comma reads these values the same way.
+                        pc.UnitDepth = double.Parse(val1, System.Globalization.CultureInfo.InvariantCulture);
+                        pc.UnitWeight = double.Parse(val2, System.Globalization.CultureInfo.InvariantCulture);
                         pc.Standard = true;
                         m_SolidPCUnits.Add(pc);
                     }
