@@ -104,8 +104,8 @@ namespace Lorvara.CommonData.Output
 
             private void Serialize(XmlWriter writer, Object obj)
             {
-                // SerializeReadOnlyTypes lets DataContractSerializer write types whose data
-                // members have no setters, such as the get-only outputs on LorvaraCrossSecOutput.
+                // DataContractSerializer still needs a setter, if only a private one, on each
+                // data member, such as the outputs on LorvaraCrossSecOutput.
                 DataContractSerializerSettings settings = new DataContractSerializerSettings();
                 settings.SerializeReadOnlyTypes = true;
                 DataContractSerializer ser =

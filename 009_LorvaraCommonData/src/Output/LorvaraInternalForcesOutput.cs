@@ -10,8 +10,8 @@ namespace Lorvara.CommonData.Output
         /// Get-only, so the instance created here is the only one and callers change its contents
         /// in place.
         /// </summary>
-        [DataMember] public LorvaraDoubleEngTeeParam Pi { get; } = new LorvaraDoubleEngTeeParam();
+        [DataMember] public LorvaraDoubleEngTeeParam Pi { get; private set; } = new LorvaraDoubleEngTeeParam();
 
-        [DataMember] public LorvaraDoubleEngTeeParam T { get; } = new LorvaraDoubleEngTeeParam();
+        [DataMember] public LorvaraDoubleEngTeeParam T { get; private set; } = new LorvaraDoubleEngTeeParam();
     }
 }

@@ -11,13 +11,13 @@ namespace Lorvara.CommonData.Output
     public class LorvaraMVOutput
     {
         /// <summary>
-        /// The getter has no setter, so this instance is created with the object and never
+        /// The setter is private, so this instance is created with the object and never
         /// replaced; callers fill in its contents instead of assigning a new one.
         /// </summary>
-        [DataMember] public LorvaraDoubleEngTeeParam MV_TeeUF { get; } = new LorvaraDoubleEngTeeParam();
-        [DataMember] public LorvaraDoubleEngTeeParam MV_Vr { get; } = new LorvaraDoubleEngTeeParam();
-        [DataMember] public LorvaraDoubleEngTeeParam MV_Pp { get; } = new LorvaraDoubleEngTeeParam();
-        [DataMember] public LorvaraDoubleEngTeeParam MV_te { get; } = new LorvaraDoubleEngTeeParam();
+        [DataMember] public LorvaraDoubleEngTeeParam MV_TeeUF { get; private set; } = new LorvaraDoubleEngTeeParam();
+        [DataMember] public LorvaraDoubleEngTeeParam MV_Vr { get; private set; } = new LorvaraDoubleEngTeeParam();
+        [DataMember] public LorvaraDoubleEngTeeParam MV_Pp { get; private set; } = new LorvaraDoubleEngTeeParam();
+        [DataMember] public LorvaraDoubleEngTeeParam MV_te { get; private set; } = new LorvaraDoubleEngTeeParam();
         public double MV_Mpc { get; set; }
         public double MV_Ppc { get; set; }
         public double MV_UF { get; set; }

@@ -10,11 +10,11 @@ namespace Lorvara.CommonData.Output
     public class LorvaraVShearOutput
     {
         public double UF_VerticalShear { get; set; }
-        [DataMember] public LorvaraDoubleEngTeeParam VShear_Vi { get; } = new LorvaraDoubleEngTeeParam();
-        [DataMember] public LorvaraDoubleEngTeeParam VShear_Vp { get; } = new LorvaraDoubleEngTeeParam();
+        [DataMember] public LorvaraDoubleEngTeeParam VShear_Vi { get; private set; } = new LorvaraDoubleEngTeeParam();
+        [DataMember] public LorvaraDoubleEngTeeParam VShear_Vp { get; private set; } = new LorvaraDoubleEngTeeParam();
         /// <summary>
         /// This uses the extended tee parameter type, unlike the other two members.
         /// </summary>
-        [DataMember] public LorvaraDoubleEngTeeParamEx FENVAVIA_Venc { get; } = new LorvaraDoubleEngTeeParamEx();
+        [DataMember] public LorvaraDoubleEngTeeParamEx FENVAVIA_Venc { get; private set; } = new LorvaraDoubleEngTeeParamEx();
     }
 }
