@@ -85,6 +85,7 @@ namespace Lorvara.ProductDataResources
             }
             catch
             {
+                m_SolidPCUnits.Clear();
                 throw new LorvaraNativeException("Failed to read the solid PC data file", true);
             }
         }
