@@ -1,5 +1,7 @@
+using System.Globalization;
 using System.IO;
 using System.Linq;
+using System.Threading;
 using System.Windows.Forms;
 using Lorvara.BeamModelCommands.ModelCommands;
 using Lorvara.CellbeamCbxFileHandler;
@@ -91,10 +93,19 @@ namespace Lorvara.Tests
         }
 
         [Fact]
-        public void CellbeamModelComesBackFromCbx()
+        public void CellbeamModelComesBackFromCbxUnderADecimalCommaCulture()
         {
-            var model = Loaded(LorvaraCellBeamSingleBeamModelType.Cellbeam);
-            AssertSameBeam(model, ExportAndImport(model, ".cbx"));
+            var culture = Thread.CurrentThread.CurrentCulture;
+            Thread.CurrentThread.CurrentCulture = new CultureInfo("de-DE");
+            try
+            {
+                var model = Loaded(LorvaraCellBeamSingleBeamModelType.Cellbeam);
+                AssertSameBeam(model, ExportAndImport(model, ".cbx"));
+            }
+            finally
+            {
+                Thread.CurrentThread.CurrentCulture = culture;
+            }
         }
 
         [Fact]

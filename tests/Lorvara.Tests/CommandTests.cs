@@ -53,6 +53,10 @@ namespace Lorvara.Tests
             Assert.Equal(new[] { new[] { 1.35, 1.35, 1.05, 0, 0, 0 }, new[] { 1.25, 1.25, 1.5, 0, 0, 0 }, new[] { 1, 1, 0.5, 0, 0, 0.0 }, new[] { 1, 1, 1, 0, 0, 0.0 } },
                 Factors(ec).Select(f => f.Select(v => System.Math.Round(v, 6)).ToArray()));
 
+            // The studs of a decking slab spanning onto the beam sit at the deck's trough spacing.
+            Assert.Equal(LorvaraSlabType.ConcreteDecking, ec.SlabDetails.SlabType);
+            Assert.All(ec.CellBeam.StudArrangement.Spacings, s => Assert.Equal(ec.GetTroughSpacing(), s));
+
             // A load-case builder factors the live loads by the combination of its code.
             foreach (var model in new[] { bs, ec })
             {
@@ -95,6 +99,16 @@ namespace Lorvara.Tests
             AssertResult(Commands.CommandChangeSpacing.Execute(model, model.GetProfile().Spacing * 2), G.ProfileData, G.RestraintsData);
             Assert.InRange(model.GetProfile().GetWebOpeningCount(), 1, openings / 2 + 1);
 
+            // Restraints: a default spacing longer than the beam places none.
+            model.CellBeam.Restraints.SetTopRestraintsNumber(0);
+            model.CellBeam.Restraints.DefaultTopSpacing = model.GetProfile().Length * 2;
+            AssertResult(Commands.CommandCalculateAutoRestraintsSpacing.Execute(model, "Top"), G.RestraintsData);
+            Assert.Equal(0, model.CellBeam.Restraints.GetTopRestraintsNo());
+
+            // Direct loadings: a new point load may need infills, as a moved one does.
+            AssertResult(Commands.CommandAddNewAdditionalPointLoad.Execute(model, new object[] { new object[] {
+                LorvaraLoadSource.AdditionalDeadLoad, LorvaraLoadType.LT_Force, 2500.0, 10000.0 } }), G.DirectLoadingData, G.ProfileData);
+
             // Floor and roof loadings.
             AssertResult(Commands.CommandChangeConstructionLoad.Execute(model, 0.0015), G.FloorRoofLoadingData);
             Assert.Equal(0.0015, model.ConstructionLoad);
@@ -112,6 +126,27 @@ namespace Lorvara.Tests
             model = NewModel(T.FloorComposite, LorvaraDesignCodeType.BS5950);
             AssertResult(Commands.CommandChangeBuildingType.Execute(model, LorvaraBuildingType.Warehouse), G.MiscData, G.LoadCombinationsData);
             Assert.Equal(1.0, model.GetLoadCombs().Single(c => c.DesignSituation == LorvaraDesignSituation.Fire).SafetyPartialLiveFactor);
+        }
+
+        [Fact]
+        public void AnOpeningBeyondTheLoadingStripDeductsNothing()
+        {
+            var model = NewModel(T.FloorComposite, LorvaraDesignCodeType.BS5950);
+            model.Side1Perpendicular = true;
+            double spacing = model.FloorSide1Spacing;
+            var side1 = LorvaraSlabOpeningSide.Side1;
+            double[] Loads(params double[] y)
+            {
+                var x = y.Select(v => 1000.0).ToArray();
+                Commands.CommandChangeSlabOpenings.Execute(model, new object[] { x, y, y.Select(v => 3000.0).ToArray(),
+                    y.Select(v => spacing / 4).ToArray(), y.Select(v => side1).ToArray() });
+                return LorvaraCellBeamNormalOrFireLoadBuilder.Instance.ConstructLoads("plain", LorvaraCellBeamLoadingSituation.Overview_VMinLoad, model, true)
+                    .GetLoads().Select(Value).ToArray();
+            }
+
+            var withOpening = Loads(0);
+            Assert.NotEqual(Loads(), withOpening);
+            Assert.Equal(withOpening, Loads(0, spacing * 1.5));
         }
 
         [Fact]

@@ -68,7 +68,12 @@ namespace Lorvara.Tests
             var manager = new LorvaraCellBeamProjectFileManager();
             manager.SaveProject(project, Xml, file);
 
-            var opened = manager.OpenProject(file, Xml, out LorvaraCellbeamFileInfo info, out string upgradeLog);
+            LorvaraCellBeamProject opened;
+            LorvaraCellbeamFileInfo info;
+            string upgradeLog;
+            // A file that another program holds open for reading opens too.
+            using (File.OpenRead(file))
+                opened = manager.OpenProject(file, Xml, out info, out upgradeLog);
             manager.GetProjectHeaderInfo(file, Xml, out string header, out string version, out string build);
 
             AssertSameModels(project, opened);
