@@ -63,7 +63,7 @@ namespace Lorvara.Tests
         [Fact]
         public void ConcreteClassesAndStrengthsByGrade()
         {
-            // The grade lists and strength lookups of 003 and 006 go through the class names.
+            // The grade lists and strength lookups of BeamDataTemplates and CellbeamModel go through the class names.
             var normal = LorvaraDefaultModelDataProvider.GetNormalGradeList(LorvaraDesignCodeType.EC);
             var light = LorvaraDefaultModelDataProvider.GetLightGradeList(LorvaraDesignCodeType.EC);
             Assert.Equal(new[] { "C20/25", "C60/75", "LC20/22", "LC60/66" }, new[] { normal.First(), normal.Last(), light.First(), light.Last() });

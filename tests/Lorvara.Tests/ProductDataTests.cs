@@ -16,7 +16,7 @@ namespace Lorvara.Tests
 {
     public class ProductDataTests
     {
-        // Serves the templates' decks and precast units from 011, as the program's provider does.
+        // Serves the templates' decks and precast units from ProductDataResources, as the program's provider does.
         private class ProductDataProvider : LorvaraBeamDefaultProductDataProviderBase
         {
             public override LorvaraCellBeamSteelDeckResourceData GetDefaultStandardDeck(LorvaraCellBeamSingleBeamModelType beamModelType, LorvaraECAnnexType annex)

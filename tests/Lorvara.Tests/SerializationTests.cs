@@ -97,7 +97,7 @@ namespace Lorvara.Tests
 
     /// <summary>
     /// Fills the load's context when it is a Holder; with HeaderOnly it stops after the name, as
-    /// 008's project surrogate does.
+    /// CellbeamSerialization's project surrogate does.
     /// </summary>
     private class HolderSurrogate : LorvaraSerializationSurrogate
     {
