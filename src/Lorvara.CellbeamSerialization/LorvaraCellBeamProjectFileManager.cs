@@ -129,7 +129,7 @@ namespace Lorvara.CellbeamSerialization
 
       //{Project had model update} = {File working scope doesn't match application working scope}  OR {File version doesn't match application version}
       bool projectHadModelUpdate = (fileInfo.FileWorkingScope != LorvaraCellBeamVersion.WorkingScope ||
-                                   fileInfo.FileBuildNo != "170");
+                                   fileInfo.FileBuildNo != LorvaraCellBeamVersion.BuildNo);
       foreach (var item in project.Models)
       {
         bool isDefaultData = (item.DataSource == LorvaraStringEnum.GetStringValue(LorvaraCellBeamDataSource.Default));
@@ -182,7 +182,7 @@ namespace Lorvara.CellbeamSerialization
         //If a brace type model made by 3rd party, we need to check if we should open and save the file using serializationver5
         if (item.GeneratedBy3Party && (item.DataSource == LorvaraCellBeamDataSource.NDS.ToString() || item.DataSource == LorvaraCellBeamDataSource.EN1993.ToString()))
         {
-          if (fileInfo.FileSerializationVersion == "5.0")
+          if (fileInfo.FileSerializationVersion == LorvaraCellbeamSerializationManager.SerializationVersion5)
           {
             LorvaraCellbeamSerializationManager.SaveUsingSerV5 = true;
             LorvaraCellbeamSerializationManager.OpenedSerializationVersion = fileInfo.FileSerializationVersion;

@@ -68,7 +68,7 @@ namespace Lorvara.CellbeamSerialization
 
             if (!CanOpenProject(fileInfo))
                 throw new LorvaraCellBeamVersionException(fileInfo.FileSoftwareVersion, fileInfo.FileBuildNo,
-                    LorvaraCellBeamVersion.VERSION, LorvaraCellBeamVersion.LastOpenableFileBuild, "170");
+                    LorvaraCellBeamVersion.VERSION, LorvaraCellBeamVersion.LastOpenableFileBuild, LorvaraCellBeamVersion.BuildNo);
 
             // The file is read a second time in full, and fileInfo is replaced with the header
             // from that read.
@@ -210,7 +210,7 @@ namespace Lorvara.CellbeamSerialization
             InputFileInfo.FileHeaderInfo = "";
             InputFileInfo.FileSoftwareVersion = LorvaraCellBeamVersion.VERSION;
             InputFileInfo.FileSerializationVersion = SerializationVersion6;
-            InputFileInfo.FileBuildNo = "170";
+            InputFileInfo.FileBuildNo = LorvaraCellBeamVersion.BuildNo;
         }
     }
 }

@@ -110,7 +110,7 @@ namespace Lorvara.CellbeamSerialization
     {
       List<string> bayMessages = new List<string>();
       // Upgrades apply only to files whose build differs from the build this code writes.
-      if (fileInfo.FileBuildNo != "170")
+      if (fileInfo.FileBuildNo != Core.LorvaraCellBeamVersion.BuildNo)
       {
         foreach (var model in project.Models)
         {

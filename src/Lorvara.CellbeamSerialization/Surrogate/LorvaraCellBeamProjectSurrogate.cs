@@ -123,11 +123,11 @@ namespace Lorvara.CellbeamSerialization.Surrogate
             if (LorvaraCellbeamSerializationManager.SaveUsingSerV5)
                 w.Write(LorvaraCellbeamSerializationManager.OpenedSerializationVersion, "Version");
             else
-                w.Write("6.0", "Version");
+                w.Write(LorvaraCellbeamSerializationManager.SerializationVersion6, "Version");
 
             w.Write(LorvaraCellBeamVersion.VERSION, "SoftwareVersion");
-            // The build number written here is a fixed string.
-            w.Write("170", "BuildNo");
+            // The build number written here is this build's.
+            w.Write(LorvaraCellBeamVersion.BuildNo, "BuildNo");
             w.Write(prj.Name, "Name");
             w.Write(LorvaraCellBeamSerializableGUIDController.GetSerializableGUID(prj.SerializableGUID), "SerializableGUID");
             w.Write(prj.ProjectType, "ProjectType");

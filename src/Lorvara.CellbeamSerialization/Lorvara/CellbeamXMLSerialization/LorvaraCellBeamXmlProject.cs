@@ -73,9 +73,9 @@ namespace Lorvara.CellbeamXMLSerialization
         public void Save(LorvaraCellBeamProject project)
         {
             CellbeamVer = LorvaraCellBeamVersion.VERSION;
-            // Must match the "170" checks in the update helper and file manager, or every freshly
+            // Must match the BuildNo checks in the update helper and file manager, or every freshly
             // saved file would be treated as outdated on reopen.
-            Build = "170";
+            Build = LorvaraCellBeamVersion.BuildNo;
             WorkingScope = LorvaraCellBeamVersion.WorkingScope;
             Name = project.Name;
             string des, cName, clName, r, j, e;
