@@ -112,7 +112,7 @@ Partial Public Class FloorVibrationInterface
 
     End Sub
 
-    Private Sub SteelBizButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ElvaLorButton.Click
+    Private Sub ElvaLorButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ElvaLorButton.Click
         'From:
         'http://stackoverflow.com/questions/10105/opening-website-from-a-vb-chm-help-file
         'I'm opening the website

@@ -10,7 +10,7 @@ Partial Public Class FloorVibrationInterface
     'graphics
 
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FloorVibrationInterface_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim lControl As Control
         ' Me.Controls lists only direct children, so each group box's own Controls collection is
         ' walked separately. A control nested any deeper gets no GotFocus handler.

@@ -76,7 +76,7 @@ ByVal nShowCmd As Long) As Long
     ''' keys typed into child controls while KeyPreview is on. Because e.Handled is not set, the
     ''' focused control still receives the Enter as well.
     ''' </summary>
-    Private Sub Form1_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
+    Private Sub FloorVibrationInterface_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
         If e.KeyChar = Chr(13) Then
             My.Computer.Keyboard.SendKeys("{TAB}")
         End If

@@ -20,7 +20,7 @@ Public Class FrmLoadings
         End If
     End Sub
 
-    Private Sub Form_Loadings_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FrmLoadings_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         SetInterface_Loadings()
         Dim ctl As Control
         For Each ctl In Me.Controls

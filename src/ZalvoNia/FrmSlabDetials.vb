@@ -134,7 +134,7 @@ Public Class FrmSlabDetials
     ''' GotFocus is hooked on the form's controls, the tab pages and the controls on each page;
     ''' controls nested deeper than that are not hooked.
     ''' </summary>
-    Private Sub FrmSlabType_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub FrmSlabDetials_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim Ctl As Control
         Dim Tp As TabPage
         For Each Ctl In Me.Controls

@@ -3,7 +3,7 @@ Public Class LORVARAStart
     Private WithEvents runForm As FloorVibrationInterface
     Public WithEvents eh As New EventViewer
 
-    Private Sub StartForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub LORVARAStart_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' Created once, so each button sets StartedAs on the same form that is later shown.
         runForm = New FloorVibrationInterface()

@@ -97,7 +97,7 @@ Friend Class TextBoxReEnterDialog
     '''<summary>
     '''Checks for value input in textBox1 to confirm it is within the min and max range, and sets the OK_Button.Enabled accordingly.
     '''</summary>
-    Private Sub RalderixTextbox1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
+    Private Sub TextBox1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
 
         Dim boolMinGood As Boolean = True
         Dim boolMaxGood As Boolean = True
