@@ -172,16 +172,16 @@ Public Class SectionManager
                             AdvanceVar = False
                     End Select
                 Case "h"
-                    ' CDbl reads the decimal separator of the current culture.
-                    depth = CDbl(tarr(i + 1))
+                    ' The catalogues write a decimal point, so they are read with the invariant culture.
+                    depth = Double.Parse(tarr(i + 1), Globalization.CultureInfo.InvariantCulture)
                 Case "b"
-                    width = CDbl(tarr(i + 1))
+                    width = Double.Parse(tarr(i + 1), Globalization.CultureInfo.InvariantCulture)
                 Case "tweb"
-                    webThick = CDbl(tarr(i + 1))
+                    webThick = Double.Parse(tarr(i + 1), Globalization.CultureInfo.InvariantCulture)
                 Case "tflange"
-                    flangeThick = CDbl(tarr(i + 1))
+                    flangeThick = Double.Parse(tarr(i + 1), Globalization.CultureInfo.InvariantCulture)
                 Case "root"
-                    rootRadius = CDbl(tarr(i + 1))
+                    rootRadius = Double.Parse(tarr(i + 1), Globalization.CultureInfo.InvariantCulture)
                 Case Else
             End Select
 
