@@ -84,6 +84,11 @@ Partial Public Class FloorVibrationInterface
 		' starts from the same value, so OverWriteFlag governs both.
 		LoadingsStopFlag = StopFlag
 		
+        ' CBX numbers carry a decimal point, so the file is read with the invariant culture; what
+        ' the form then shows stays in the user's.
+        Dim UserCulture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.InvariantCulture
+        Try
         Using objReader As New System.IO.StreamReader(FileName)
 
             ' Every ReadLine is preceded by Peek, so a short file ends the import with a message
@@ -726,6 +731,9 @@ Partial Public Class FloorVibrationInterface
             'Close the file
             objReader.Close()
         End Using
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = UserCulture
+        End Try
 
         '--------------------------------------------------------------------------------
         ' Now the checks are done we can start to import the data that passes the checks
@@ -877,8 +885,8 @@ Partial Public Class FloorVibrationInterface
                 FVS.FVSSlabDetails.SlabType = FVSMain.SlabTypes.Concrete
                 If TempSCType = 1 Then 'Precast
                     FVS.FVSSlabDetails.ConstructionType = FVSMain.ConstructionTypes.PrecastComposite
-                    FVS.FVSSlabDetails.PlankThickness = System.Math.Round(CDbl(TempHoloPlank), 2)
-                    FVS.FVSSlabDetails.PlankWeight = System.Math.Round(CDbl(TempWeightPlank), 2)
+                    FVS.FVSSlabDetails.PlankThickness = System.Math.Round(Double.Parse(TempHoloPlank, Globalization.CultureInfo.InvariantCulture), 2)
+                    FVS.FVSSlabDetails.PlankWeight = System.Math.Round(Double.Parse(TempWeightPlank, Globalization.CultureInfo.InvariantCulture), 2)
 
                 ElseIf TempSCType = 2 Then 'Solid
                     FVS.FVSSlabDetails.ConstructionType = FVSMain.ConstructionTypes.Solid

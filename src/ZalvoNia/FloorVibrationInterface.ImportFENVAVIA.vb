@@ -45,6 +45,11 @@ Partial Public Class FloorVibrationInterface
         AbortFlag = Not OverWriteFlag
         AbortFlag2 = AbortFlag
 
+        ' CBX numbers carry a decimal point, so the file is read with the invariant culture; what
+        ' the form then shows stays in the user's.
+        Dim UserCulture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.InvariantCulture
+        Try
         Using ledc As New StreamReader(FileName)
 
             ' Each ReadLine is preceded by Peek, so a short file aborts with a message instead of
@@ -645,6 +650,9 @@ Partial Public Class FloorVibrationInterface
             ' leaves the bay or column untouched and SuccessFlag False.
             ledc.Close()
         End Using
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = UserCulture
+        End Try
 
         ' Write information to the interface and class
         If Not mEditingX Then
@@ -785,8 +793,8 @@ Partial Public Class FloorVibrationInterface
                 FVS.FVSSlabDetails.SlabType = FVSMain.SlabTypes.Concrete
                 If FloorType = 1 Then
                     FVS.FVSSlabDetails.ConstructionType = FVSMain.ConstructionTypes.PrecastComposite
-                    FVS.FVSSlabDetails.PlankThickness = Math.Round(CDbl(PlankThickness), 2)
-                    FVS.FVSSlabDetails.PlankWeight = Math.Round(CDbl(PlankWeight), 2)
+                    FVS.FVSSlabDetails.PlankThickness = Math.Round(Double.Parse(PlankThickness, Globalization.CultureInfo.InvariantCulture), 2)
+                    FVS.FVSSlabDetails.PlankWeight = Math.Round(Double.Parse(PlankWeight, Globalization.CultureInfo.InvariantCulture), 2)
                 ElseIf FloorType = 2 Then
                     FVS.FVSSlabDetails.ConstructionType = FVSMain.ConstructionTypes.Solid
                 End If

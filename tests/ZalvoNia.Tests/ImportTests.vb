@@ -10,38 +10,44 @@ Imports ZalvoNia
 ''' <summary>
 ''' Import data from a Cellbeam project: the program's LoadFrom_Cbxx_USFX shows frmMain on a .cbxx
 ''' made through the libraries, the user picks a beam, and ImportCBX reads its CBX text into the bay.
+''' The user's culture writes a decimal comma, while the section catalogue and the CBX text hold points.
 ''' </summary>
 Public Class ImportTests
 
-    <Fact>
-    Public Sub ChosenBeamOfACbxxProjectIsImportedIntoTheSelectedBay()
+    <Theory>
+    <InlineData(LorvaraCellBeamSingleBeamModelType.Cellbeam, LorvaraCellBeamSingleBeamModelTemplate.FloorComposite, ".cbxx", "ImportCBX", 722.1, 453.4)>
+    <InlineData(LorvaraCellBeamSingleBeamModelType.FENVAVIA, LorvaraCellBeamSingleBeamModelTemplate.FloorNonComposite, ".usfx", "ImportFENVAVIA", 323.7, 539.5)>
+    Public Sub ChosenBeamOfAProjectIsImportedIntoTheSelectedBay(ByVal type As LorvaraCellBeamSingleBeamModelType, ByVal template As LorvaraCellBeamSingleBeamModelTemplate, ByVal extension As String, ByVal import As String, ByVal depth As Double, ByVal topHeight As Double)
         LorvaraCellBeamSurrogateRegistry.Register()
         Dim factory As New LorvaraCellBeamSingleBeamModelFactory(New LorvaraCellBeamDefaultTemplateManager())
         Dim project As New LorvaraCellBeamProject
         For Each name In {"B1", "B2"}
-            Dim model = factory.CreateNew(LorvaraCellBeamSingleBeamModelTemplate.FloorComposite, LorvaraCellBeamSingleBeamModelType.Cellbeam, LorvaraDesignCodeType.BS5950, LorvaraECAnnexType.UK, True)
+            Dim model = factory.CreateNew(template, type, LorvaraDesignCodeType.BS5950, LorvaraECAnnexType.UK, True)
             model.Name = name
             project.AddNewModel(Nothing, model)
         Next
-        project.Models(1).CellBeam.Span = 9000
-        Dim projectFile = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".cbxx")
+        project.Models(1).CellBeam.Span = 7500
+        Dim projectFile = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & extension)
         Call New LorvaraCellBeamProjectFileManager().SaveProject(project, LorvaraSerializationManager.LorvaraSerializationType.Xml, projectFile)
 
         ' The input form is shown as the program shows it.
         Dim periodicity As String = NeverCheckForUpdates()
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
         Dim input As New FloorVibrationInterface
         Try
             input.Show()
             Dim listed As New List(Of String), shown As New List(Of String)
             Dim cbxFile = CStr(Run(input, "LoadFrom_Cbxx_USFX", {projectFile, False, Nothing}, listed, shown)(2))
-            Dim imported = CBool(Run(input, "ImportCBX", {cbxFile, False, False}, listed, shown)(2))
+            Dim imported = CBool(Run(input, import, {cbxFile, False, False}, listed, shown)(2))
 
             Assert.Equal({"B1", "B2"}, listed)
             Assert.Empty(shown)
             Assert.True(imported)
             Dim bay = input.FVS.FVSRow(0)
-            Assert.Equal({9.0, 722.1}, {bay.Span, bay.Depth})
-            Assert.Equal({"UB 457x191x67", "UB 610x229x113"}, {bay.SectionTop.SectionName, bay.SectionBot.SectionName})
+            Assert.Equal({7.5, depth, topHeight / 1000}, {bay.Span, bay.Depth, bay.SectionTop.h})
+            Run(input, "SetInterface_BeamDetails", {}, listed, shown)
+            Assert.Equal("7,5", Find(Of TextBox)(input, "RalderixTextbox3").Text)
 
             ' A file that is no project is reported, and nothing is left to import.
             File.WriteAllText(projectFile, "not a project")
@@ -54,6 +60,7 @@ Public Class ImportTests
         Finally
             Run(input, "Close", {}, New List(Of String), New List(Of String))
             PutBackUpdateCheck(periodicity)
+            Threading.Thread.CurrentThread.CurrentCulture = culture
         End Try
     End Sub
 
