@@ -53,10 +53,10 @@ Partial Public Class FloorVibrationInterface
                 Writer.WriteLine("Engineer = " & Project.Engineer)
                 Writer.WriteLine("Revision = " & Project.Revision)
 
-                ' These write the text box contents. The loops below write one block per bay from
-                ' FVS.FVSNumberofBaysX and FVS.FVSNumberofBaysY, so the two must agree.
-                Writer.WriteLine("NumberofBaysX = " & RalderixTextbox1.Text)
-                Writer.WriteLine("NumberofBaysY = " & RalderixTextbox2.Text)
+                ' The counts come from FVS.FVSNumberofBaysX and FVS.FVSNumberofBaysY, as do the
+                ' blocks the loops below write one per bay, so the two agree.
+                Writer.WriteLine("NumberofBaysX = " & FVS.FVSNumberofBaysX)
+                Writer.WriteLine("NumberofBaysY = " & FVS.FVSNumberofBaysY)
 
                 ' The legend after the three spaces is part of the same line. The type comes from FVS: a
                 ' FENVAVIA start lists FENVAVIA alone, at index 0.

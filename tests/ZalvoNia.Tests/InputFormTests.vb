@@ -128,6 +128,9 @@ Public Class InputFormTests
         Find(Of CheckBox)(input, "CBPCladding").Checked = False
         Find(Of ComboBox)(input, "RalderixComboBox8").SelectedIndex = 2
         Find(Of ComboBox)(input, "RalderixComboBox7").SelectedIndex = 1
+        ' A bay count still being typed is not the floor's: Save writes the floor's count.
+        Find(Of TextBox)(input, "RalderixTextbox1").Focus()
+        Find(Of TextBox)(input, "RalderixTextbox1").Text = "3"
         Dim path As String = SaveAs(input)
         Click(input, "NewToolStripButton")
         Open(input, path)
