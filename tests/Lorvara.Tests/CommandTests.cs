@@ -150,6 +150,27 @@ namespace Lorvara.Tests
         }
 
         [Fact]
+        public void ConstructionLoadClearedOnOneSideStaysOnTheOther()
+        {
+            var model = ProjectFileTests.NewModel(LorvaraCellBeamSingleBeamModelType.FENVAVIA, "B1");
+            Commands.CommandChangeSide1Perpendicular.Execute(model, false);
+            Commands.CommandChangeSide2Perpendicular.Execute(model, true);
+            Commands.CommandChangeConstructionLoad.Execute(model, 0.0015);
+            double Construction(params LorvaraTransverseBeam[] beams)
+            {
+                Commands.CommandChangeTransverseBeams.Execute(model, beams);
+                return LorvaraCellBeamConstructionUltimateLimitStateLoadBuilder.Instance.ConstructLoads("c",
+                    LorvaraCellBeamLoadingSituation.ConstULSwAdDLatCompositeUnpropTransBeamNormalToSpan, model, true)
+                    .GetLoads().Where(l => l.LoadSource == LorvaraLoadSource.AreaConstruction && l.LoadType == LorvaraLoadType.LT_Force).Sum(Value);
+            }
+
+            // Side 1 is the parallel side, whose construction load this situation clears; side 2 keeps its own.
+            double side2 = Construction();
+            Assert.Equal(0.0015 * model.FloorSide2Spacing / 2, side2, 9);
+            Assert.Equal(side2, Construction(new LorvaraTransverseBeam { Location = 3000, Side = LorvaraBeamSides.Side1 }), 9);
+        }
+
+        [Fact]
         public void FireDesignAddsTheFireCombinationOnce()
         {
             var model = NewModel(T.RoofStandardRafter, LorvaraDesignCodeType.EC);

@@ -271,12 +271,16 @@ namespace Lorvara.BeamConfigurations.LoadCaseBuilders
 
 							double x_t = transBeams[i].Location;
 
-							// The values are passed by ref, so any change made by an override
-							// builds up over each transverse beam and side. They also carry into
-							// the distributed floor loads computed afterwards.
-							ConsiderLoadArrangement(Side, ref dld, ref dlp, ref ilc, ref dlc);
+							// Copies are passed, so a change made by an override stays with this
+							// transverse beam and side, and off the distributed floor loads
+							// computed afterwards.
+							double dldSide = dld;
+							double dlpSide = dlp;
+							double ilcSide = ilc;
+							double dlcSide = dlc;
+							ConsiderLoadArrangement(Side, ref dldSide, ref dlpSide, ref ilcSide, ref dlcSide);
 
-							AddFloorPointLoads(tmploadcase, (end - start) * spacing, x_t, i, dld, dlp, ilc, ILR, ssd, scs, dLMin, snow, wdown, wup, dlc);
+							AddFloorPointLoads(tmploadcase, (end - start) * spacing, x_t, i, dldSide, dlpSide, ilcSide, ILR, ssd, scs, dLMin, snow, wdown, wup, dlcSide);
 						}
 					}
 				}
