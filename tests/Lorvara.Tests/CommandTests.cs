@@ -6,6 +6,7 @@ using Lorvara.CellbeamModel.ModelData.Bay;
 using Lorvara.CellbeamModel.ModelData.Load;
 using Lorvara.CellbeamModel.ModelExtensions;
 using Lorvara.Core.Enums;
+using Lorvara.Core.Exceptions;
 using Lorvara.Core.Model;
 using Lorvara.Engineering.Eurocode;
 using Xunit;
@@ -103,6 +104,10 @@ namespace Lorvara.Tests
             model.CellBeam.Restraints.SetTopRestraintsNumber(0);
             model.CellBeam.Restraints.DefaultTopSpacing = model.GetProfile().Length * 2;
             AssertResult(Commands.CommandCalculateAutoRestraintsSpacing.Execute(model, "Top"), G.RestraintsData);
+            Assert.Equal(0, model.CellBeam.Restraints.GetTopRestraintsNo());
+            // A location past the beam refuses the whole edit and leaves the count.
+            Assert.Throws<LorvaraCellBeamCommandException>(() => Commands.CommandSetRestraintData.Execute(model,
+                new object[] { 3, new[] { 1000.0, 2000.0, 99999.0 }, new double[3], "Top" }));
             Assert.Equal(0, model.CellBeam.Restraints.GetTopRestraintsNo());
 
             // Direct loadings: a new point load may need infills, as a moved one does.

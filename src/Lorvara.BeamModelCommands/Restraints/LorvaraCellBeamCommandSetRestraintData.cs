@@ -26,10 +26,19 @@ namespace Lorvara.BeamModelCommands.ModelCommands.Restraints
             double[] valueK = (double[]) obj[2];
             string which = (string) obj[3];
 
+            // The location and stiffness arrays need at least num entries. Every location is
+            // checked before anything is changed, so a rejected edit leaves the restraints alone.
+            for (int i = 0; i < num; i++)
+            {
+                if (locations[i] < 0.0 || locations[i] > length)
+                {
+                    throw new LorvaraCellBeamCommandException("Invalid value for restraint location", "Invalid Input",
+                                                          Key);
+                }
+            }
+
             if (which == "Top")
             {
-                // The count is changed before the location check, so an invalid location throws
-                // with the count already changed and some entries already written.
                 restraints.SetTopRestraintsNumber(num);
             }
             else if (which == "Axial")
@@ -45,14 +54,8 @@ namespace Lorvara.BeamModelCommands.ModelCommands.Restraints
                 throw new System.NotSupportedException();
             }
 
-            // The location and stiffness arrays need at least num entries.
             for (int i = 0; i < num; i++)
             {
-                if (locations[i] < 0.0 || locations[i] > length)
-                {
-                    throw new LorvaraCellBeamCommandException("Invalid value for restraint location", "Invalid Input",
-                                                          Key);
-                }
                 if (which == "Top")
                 {
                     restraints.SetDistance(restraints.Top, i, locations[i]);
