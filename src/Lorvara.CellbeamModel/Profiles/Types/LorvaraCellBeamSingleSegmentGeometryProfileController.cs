@@ -1084,8 +1084,8 @@ namespace Lorvara.CellbeamModel.ModelData.Profiles.Types
                 __WebOpeningType, new object[] { openingIndex, m_UnderlyingObject.Openings[openingIndex].Type },
                 new object[] { openingIndex, type });
             // Without uniform spacing the opening is replaced in place and the list length is
-            // kept. No Update is run and no change event is raised. A request for a toothed type,
-            // or for a two-cell type on one of the last two openings, leaves newOpening null.
+            // kept. A request for a toothed type, or for a two-cell type on one of the last two
+            // openings, leaves newOpening null.
             if (!UniformSpacing)
             {
                 LorvaraCellBeamWebOpeningBase newOpening = null;
@@ -1111,6 +1111,8 @@ namespace Lorvara.CellbeamModel.ModelData.Profiles.Types
                 newOpening.Diameter = Diameter;
                 newOpening.Length = Diameter;
                 Openings[openingIndex] = newOpening;
+                Update();
+                OnChanged(this, e);
                 return;
             }
 
