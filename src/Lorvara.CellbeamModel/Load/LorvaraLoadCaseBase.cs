@@ -29,6 +29,7 @@ namespace Lorvara.CellbeamModel.ModelData.Load
                 {
                     var e = new LorvaraChangeEventArgs(GetType(), __LoadCombination, m_LoadCombination, value);
                     m_LoadCombination = value;
+                    ConnectToChildChangeEvents();
                     OnChanged(this, e);
                 }
             }
@@ -148,8 +149,8 @@ namespace Lorvara.CellbeamModel.ModelData.Load
         }
 
         /// <summary>
-        /// Children listed here are the ones whose change events are connected, so a replaced
-        /// LoadCombination is not in the list that was connected at construction.
+        /// Children listed here are the ones whose change events are connected. The
+        /// LoadCombination setter reconnects them, so a replaced combination is connected too.
         /// </summary>
         protected override System.Collections.Generic.List<ILorvaraObjectBase> GetRelatedChilderen()
         {
