@@ -120,8 +120,8 @@ namespace Lorvara.CellbeamModel.ModelData.Load
 
 
         /// <summary>
-        /// Copies type, source, direction and Tag. DesignSituation, LimitState, LoadingSituation,
-        /// PFactor and the eccentricity are not copied and keep their defaults on the new object.
+        /// Copies type, source, direction, Tag, DesignSituation, LimitState, LoadingSituation and
+        /// PFactor. The eccentricity is not copied and keeps its default on the new object.
         /// </summary>
         protected override ILorvaraObjectBase CopyData(ILorvaraObjectBase NewObj, System.Collections.Generic.IDictionary<ILorvaraObjectBase, ILorvaraObjectBase> mapDict)
         {
@@ -133,6 +133,10 @@ namespace Lorvara.CellbeamModel.ModelData.Load
             newLoadBase.LoadSource = LoadSource;
             newLoadBase.LoadDirection = LoadDirection;
             newLoadBase.Tag = Tag;
+            newLoadBase.DesignSituation = DesignSituation;
+            newLoadBase.LimitState = LimitState;
+            newLoadBase.LoadingSituation = LoadingSituation;
+            newLoadBase.PFactor = PFactor;
             return newLoadBase;
         }
     }
