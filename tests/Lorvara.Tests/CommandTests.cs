@@ -6,6 +6,7 @@ using Lorvara.CellbeamModel.ModelData.Bay;
 using Lorvara.CellbeamModel.ModelData.Load;
 using Lorvara.CellbeamModel.ModelExtensions;
 using Lorvara.Core.Enums;
+using Lorvara.Core.Exceptions;
 using Lorvara.Core.Model;
 using Lorvara.Engineering.Eurocode;
 using Xunit;
@@ -104,6 +105,10 @@ namespace Lorvara.Tests
             model.CellBeam.Restraints.DefaultTopSpacing = model.GetProfile().Length * 2;
             AssertResult(Commands.CommandCalculateAutoRestraintsSpacing.Execute(model, "Top"), G.RestraintsData);
             Assert.Equal(0, model.CellBeam.Restraints.GetTopRestraintsNo());
+            // A location past the beam refuses the whole edit and leaves the count.
+            Assert.Throws<LorvaraCellBeamCommandException>(() => Commands.CommandSetRestraintData.Execute(model,
+                new object[] { 3, new[] { 1000.0, 2000.0, 99999.0 }, new double[3], "Top" }));
+            Assert.Equal(0, model.CellBeam.Restraints.GetTopRestraintsNo());
 
             // Direct loadings: a new point load may need infills, as a moved one does.
             AssertResult(Commands.CommandAddNewAdditionalPointLoad.Execute(model, new object[] { new object[] {
@@ -147,6 +152,27 @@ namespace Lorvara.Tests
             var withOpening = Loads(0);
             Assert.NotEqual(Loads(), withOpening);
             Assert.Equal(withOpening, Loads(0, spacing * 1.5));
+        }
+
+        [Fact]
+        public void ConstructionLoadClearedOnOneSideStaysOnTheOther()
+        {
+            var model = ProjectFileTests.NewModel(LorvaraCellBeamSingleBeamModelType.FENVAVIA, "B1");
+            Commands.CommandChangeSide1Perpendicular.Execute(model, false);
+            Commands.CommandChangeSide2Perpendicular.Execute(model, true);
+            Commands.CommandChangeConstructionLoad.Execute(model, 0.0015);
+            double Construction(params LorvaraTransverseBeam[] beams)
+            {
+                Commands.CommandChangeTransverseBeams.Execute(model, beams);
+                return LorvaraCellBeamConstructionUltimateLimitStateLoadBuilder.Instance.ConstructLoads("c",
+                    LorvaraCellBeamLoadingSituation.ConstULSwAdDLatCompositeUnpropTransBeamNormalToSpan, model, true)
+                    .GetLoads().Where(l => l.LoadSource == LorvaraLoadSource.AreaConstruction && l.LoadType == LorvaraLoadType.LT_Force).Sum(Value);
+            }
+
+            // Side 1 is the parallel side, whose construction load this situation clears; side 2 keeps its own.
+            double side2 = Construction();
+            Assert.Equal(0.0015 * model.FloorSide2Spacing / 2, side2, 9);
+            Assert.Equal(side2, Construction(new LorvaraTransverseBeam { Location = 3000, Side = LorvaraBeamSides.Side1 }), 9);
         }
 
         [Fact]
