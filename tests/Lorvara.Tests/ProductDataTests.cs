@@ -1,7 +1,9 @@
 using System;
+using System.Globalization;
 using System.IO;
 using System.Linq;
 using System.Text;
+using System.Threading;
 using Lorvara.BeamDataTemplates;
 using Lorvara.CellbeamResources;
 using Lorvara.CellbeamResources.ResourceManagers;
@@ -115,6 +117,39 @@ namespace Lorvara.Tests
             // An old TR60 is not in the catalogue: the importer then takes TR60+ by the name it returns.
             Assert.Null(Decks.FindDeckUsingCBXId(true, LorvaraCountry.UK, 11, ref name));
             Assert.Equal("TR60", name);
+        }
+
+        // Runs in a new domain, which starts with the catalogues unloaded as a new process does, and
+        // gives back what the code there stored as "r".
+        static object InNewDomain(CrossAppDomainDelegate run)
+        {
+            var domain = AppDomain.CreateDomain("new", null, AppDomain.CurrentDomain.SetupInformation);
+            var culture = Thread.CurrentThread.CurrentCulture;
+            try
+            {
+                domain.DoCallBack(run);
+                return domain.GetData("r");
+            }
+            finally
+            {
+                Thread.CurrentThread.CurrentCulture = culture;
+                AppDomain.Unload(domain);
+            }
+        }
+
+        [Fact]
+        public void CataloguesLoadOnFirstUseAndNeverHalf()
+        {
+            // A plus sign of "5" fails deck No.5 after four decks have loaded; the next call loads them all.
+            Assert.Equal(new[] { "ComFlor 46", "ComFlor 51", "ComFlor 60", "ComFlor 80", "ComFlor 100", "TR60+", "TR80+" }, InNewDomain(() =>
+            {
+                var plusFive = (CultureInfo)CultureInfo.InvariantCulture.Clone();
+                plusFive.NumberFormat.PositiveSign = "5";
+                Thread.CurrentThread.CurrentCulture = plusFive;
+                if (!(Record.Exception(() => Decks.GetDecks()) is LorvaraCellBeamAppException)) return;
+                Thread.CurrentThread.CurrentCulture = CultureInfo.InvariantCulture;
+                AppDomain.CurrentDomain.SetData("r", Decks.GetStandardDeckNameList(LorvaraCountry.UK, LorvaraCellBeamSingleBeamModelType.Cellbeam, LorvaraDesignCodeType.BS5950));
+            }));
         }
 
         [Fact]

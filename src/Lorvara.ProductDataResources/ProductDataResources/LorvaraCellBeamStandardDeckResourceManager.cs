@@ -438,9 +438,9 @@ namespace Lorvara.ProductDataResources
                 }
                 catch (Exception e)
                 {
-                    // The first bad deck aborts the load, but the decks already added stay in
-                    // m_Decks. Because the list is no longer empty, the next call will not reload
-                    // it.
+                    // The first bad deck aborts the load and clears the decks already added, so
+                    // the next call loads the catalogue again instead of keeping part of it.
+                    m_Decks.Clear();
                     throw (new LorvaraCellBeamAppException(
                         "Failed to process steel deck No." + deck.Element("Id").Value, e));
                 }
