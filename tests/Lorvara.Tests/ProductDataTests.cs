@@ -140,6 +140,10 @@ namespace Lorvara.Tests
         [Fact]
         public void CataloguesLoadOnFirstUseAndNeverHalf()
         {
+            Assert.Equal(new[] { 75.0, 100, 150 }, InNewDomain(() =>
+                AppDomain.CurrentDomain.SetData("r", LorvaraCellBeamStandardSolidPCResourceManager.GetStandardSolidPCDepthList())));
+            Assert.Equal(3.6, InNewDomain(() =>
+                AppDomain.CurrentDomain.SetData("r", LorvaraCellBeamStandardSolidPCResourceManager.FindByDepth(150)?.UnitWeight)));
             // A plus sign of "5" fails deck No.5 after four decks have loaded; the next call loads them all.
             Assert.Equal(new[] { "ComFlor 46", "ComFlor 51", "ComFlor 60", "ComFlor 80", "ComFlor 100", "TR60+", "TR80+" }, InNewDomain(() =>
             {

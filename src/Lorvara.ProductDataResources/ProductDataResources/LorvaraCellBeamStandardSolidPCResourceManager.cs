@@ -23,11 +23,12 @@ namespace Lorvara.ProductDataResources
         }
 
         /// <summary>
-        /// Does not trigger loading, so it returns null until GetSolidPCUnits has been called. The
-        /// depth is matched with exact equality.
+        /// Loads the catalogue first, as GetSolidPCUnits does. The depth is matched with exact
+        /// equality.
         /// </summary>
         public static LorvaraCellBeamPCUnitResourceData FindByDepth(double depth)
         {
+            if (m_SolidPCUnits.Count == 0) BuildPcUnits();
             for (int i = 0; i < m_SolidPCUnits.Count; i++)
             {
                 if (m_SolidPCUnits[i].UnitDepth == depth)
@@ -40,11 +41,11 @@ namespace Lorvara.ProductDataResources
         }
 
         /// <summary>
-        /// Does not trigger loading either, so it returns an empty array until GetSolidPCUnits has
-        /// run.
+        /// Loads the catalogue first too, so the depths are there before GetSolidPCUnits has run.
         /// </summary>
         public static double[] GetStandardSolidPCDepthList()
         {
+            if (m_SolidPCUnits.Count == 0) BuildPcUnits();
             var resulArr = new double[m_SolidPCUnits.Count];
             for (int i = 0; i < m_SolidPCUnits.Count; i++)
             {
