@@ -117,6 +117,9 @@ namespace Lorvara.Tests
             // An old TR60 is not in the catalogue: the importer then takes TR60+ by the name it returns.
             Assert.Null(Decks.FindDeckUsingCBXId(true, LorvaraCountry.UK, 11, ref name));
             Assert.Equal("TR60", name);
+            // An id no row holds (UK 20) leaves the name as it was.
+            Assert.Null(Decks.FindDeckUsingCBXId(false, LorvaraCountry.UK, 20, ref name));
+            Assert.Equal("TR60", name);
         }
 
         // Runs in a new domain, which starts with the catalogues unloaded as a new process does, and

@@ -258,8 +258,8 @@ namespace Lorvara.ProductDataResources
         }
 
         /// <summary>
-        /// Does the reverse of GetCbxDeck_Id. cbxName is overwritten on every row it reads, so when
-        /// no row matches it holds the mapped name of the last row and the method returns null.
+        /// Does the reverse of GetCbxDeck_Id. cbxName is set to the mapped name of the matching row
+        /// only, so when no row matches it keeps its value and the method returns null.
         /// </summary>
         public static LorvaraCellBeamSteelDeckResourceData FindDeckUsingCBXId
             (bool cellbeamFile, LorvaraCountry importedcountry, int importedId, ref string cbxName)
@@ -281,16 +281,16 @@ namespace Lorvara.ProductDataResources
                     string[] datas = line.Split(',');
                     var count = datas.Length;
                     string val0 = datas[0];
-                    cbxName = datas[1];
+                    string val1 = datas[1];
                     string val2 = datas[2];
                     string val3 = datas[3];
                     // Maps the CBX name back to the catalogue name, for example "CORUS CF80"
                     // becomes "ComFlor 80", before the catalogue lookup.
                     foreach (var mvalue in m_MappingLst)
                     {
-                        if (mvalue.Value == cbxName)
+                        if (mvalue.Value == val1)
                         {
-                            cbxName = mvalue.Key;
+                            val1 = mvalue.Key;
                             break;
                         }
                     }
@@ -298,11 +298,13 @@ namespace Lorvara.ProductDataResources
                     {
                         // The thickness is not taken into account, so the first loaded thickness
                         // of the deck is returned.
+                        cbxName = val1;
                         deck = GetStandardDeckByName(importedcountry, cbxName);
                         break;
                     }
                     else if (!cellbeamFile && val3 == importedId.ToString() && val0 == importedcountry.ToString())
                     {
+                        cbxName = val1;
                         deck = GetStandardDeckByName(importedcountry, cbxName);
                         break;
                     }
