@@ -37,12 +37,12 @@ namespace Lorvara.BeamConfigurations
         /// <returns>The default standard PC unit.</returns>
         public override LorvaraCellBeamPCUnitResourceData GetDefaultStandardPCUnit(LorvaraSlabType type)
         {
-            // Only hollowcore and solid slabs have a default unit; other slab types throw. The
+            // Only hollowcore and precast solid slabs have a default unit; others throw. The
             // first unit in each list is the default, so reordering the resource list changes the
             // default.
             if (type == LorvaraSlabType.Hollowcore)
                 return CellbeamResources.ResourceManagers.LorvaraCellBeamStandardHollowPCResourceManager.GetHollowCorePCUnits()[0].Copy();
-            else if (type == LorvaraSlabType.Solid)
+            else if (type == LorvaraSlabType.PCSolidUnit)
                 return LorvaraCellBeamStandardSolidPCResourceManager.GetSolidPCUnits()[0].Copy();
             else
                 throw new System.NotSupportedException();

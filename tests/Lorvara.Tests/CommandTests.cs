@@ -1,6 +1,7 @@
 using System.Linq;
 using Lorvara.BeamConfigurations;
 using Lorvara.BeamConfigurations.LoadCaseBuilders;
+using Lorvara.BeamDataTemplates;
 using Lorvara.BeamModelCommands.ModelCommands;
 using Lorvara.CellbeamModel.ModelData.Bay;
 using Lorvara.CellbeamModel.ModelData.Load;
@@ -147,6 +148,21 @@ namespace Lorvara.Tests
             var withOpening = Loads(0);
             Assert.NotEqual(Loads(), withOpening);
             Assert.Equal(withOpening, Loads(0, spacing * 1.5));
+        }
+
+        [Fact]
+        public void APrecastSolidSlabTakesTheStandardUnitOfItsDepth()
+        {
+            // The program's own provider serves the default unit.
+            LorvaraDefaultModelDataProvider.DefaultProductDataProvider = new LorvaraBeamDefaultProductDataProvider();
+            var model = NewModel(T.FloorComposite, LorvaraDesignCodeType.BS5950);
+
+            Commands.CommandChangeSlabType.Execute(model, LorvaraSlabType.PCSolidUnit);
+            Assert.Equal(75, model.GetPcuSlab().UnitDepth);
+            Commands.CommandChangePCUnitDepth.Execute(model, 150.0);
+            Assert.Equal(3.6, model.GetPcuSlab().UnitWeight);
+            Commands.CommandChangePCStandard.Execute(model, true);
+            Assert.Equal(75, model.GetPcuSlab().UnitDepth);
         }
 
         [Fact]
