@@ -1,7 +1,6 @@
 using System.Linq;
 using Lorvara.BeamConfigurations;
 using Lorvara.BeamConfigurations.LoadCaseBuilders;
-using Lorvara.BeamDataTemplates;
 using Lorvara.BeamModelCommands.ModelCommands;
 using Lorvara.CellbeamModel.ModelData.Bay;
 using Lorvara.CellbeamModel.ModelData.Load;
@@ -179,8 +178,6 @@ namespace Lorvara.Tests
         [Fact]
         public void APrecastSolidSlabTakesTheStandardUnitOfItsDepth()
         {
-            // The program's own provider serves the default unit.
-            LorvaraDefaultModelDataProvider.DefaultProductDataProvider = new LorvaraBeamDefaultProductDataProvider();
             var model = NewModel(T.FloorComposite, LorvaraDesignCodeType.BS5950);
 
             Commands.CommandChangeSlabType.Execute(model, LorvaraSlabType.PCSolidUnit);

@@ -4,6 +4,7 @@ using System.IO;
 using System.Linq;
 using System.Text;
 using System.Threading;
+using Lorvara.BeamConfigurations;
 using Lorvara.BeamDataTemplates;
 using Lorvara.CellbeamResources;
 using Lorvara.CellbeamResources.ResourceManagers;
@@ -18,25 +19,6 @@ namespace Lorvara.Tests
 {
     public class ProductDataTests
     {
-        // Serves the templates' decks and precast units from ProductDataResources, as the program's provider does.
-        private class ProductDataProvider : LorvaraBeamDefaultProductDataProviderBase
-        {
-            public override LorvaraCellBeamSteelDeckResourceData GetDefaultStandardDeck(LorvaraCellBeamSingleBeamModelType beamModelType, LorvaraECAnnexType annex)
-            {
-                if (beamModelType == LorvaraCellBeamSingleBeamModelType.FENVAVIA)
-                    return Decks.GetPublicDeck(Decks.LorvaraCellBeamPublicDeckType.FENVAVIA_2in22).Copy();
-                return Decks.GetPublicDeck(annex == LorvaraECAnnexType.Netherlands
-                    ? Decks.LorvaraCellBeamPublicDeckType.CB805max : Decks.LorvaraCellBeamPublicDeckType.CB210).Copy();
-            }
-
-            public override LorvaraCellBeamPCUnitResourceData GetDefaultStandardPCUnit(LorvaraSlabType type)
-            {
-                return type == LorvaraSlabType.PCHollowCoreUnit
-                    ? LorvaraCellBeamStandardHollowPCResourceManager.GetHollowCorePCUnits()[0].Copy()
-                    : LorvaraCellBeamStandardSolidPCResourceManager.GetSolidPCUnits()[0].Copy();
-            }
-        }
-
         [Fact]
         public void SectionsByIndexAndByName()
         {
@@ -176,7 +158,7 @@ namespace Lorvara.Tests
         [Fact]
         public void DefaultTemplatesBuildForBsAndEc()
         {
-            LorvaraDefaultModelDataProvider.BuildDefaultTemplateData(new ProductDataProvider());
+            LorvaraDefaultModelDataProvider.BuildDefaultTemplateData(new LorvaraBeamDefaultProductDataProvider());
             var templates = Enum.GetValues(typeof(LorvaraCellBeamSingleBeamModelTemplate)).Cast<LorvaraCellBeamSingleBeamModelTemplate>();
             var types = new[] { LorvaraCellBeamSingleBeamModelType.Cellbeam, LorvaraCellBeamSingleBeamModelType.FENVAVIA };
             var codes = new[] { Tuple.Create(LorvaraDesignCodeType.BS5950, LorvaraECAnnexType.UK), Tuple.Create(LorvaraDesignCodeType.EC, LorvaraECAnnexType.UK),
