@@ -424,7 +424,7 @@ namespace Lorvara.CellbeamModel.ModelData.Composite
                     {
                         // Area of one bar times bars per 1000 of width; e.g. 10 diameter at 200
                         // centres gives 3.1416/4 × 100 × 1000 / 200 ≈ 392.7.
-                        return (Math.PI / 4 * BarDia * BarDia * 1000 / PCUBarCentres).ToString();//for barPU
+                        return (Math.PI / 4 * BarDia * BarDia * 1000 / PCUBarCentres).ToString(System.Globalization.CultureInfo.InvariantCulture);//for barPU
                     }
                     else
                     {
