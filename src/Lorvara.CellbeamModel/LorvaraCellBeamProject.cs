@@ -674,9 +674,9 @@ namespace Lorvara.CellbeamModel.ModelData
 
                 if (allChildren[i] is LorvaraCellBeamModelGroup)
                 {
-                    ((LorvaraCellBeamModelGroup)allChildren[i]).TreeIndex = ((LorvaraCellBeamModelGroup)allChildren[i]).TreeIndex.Replace(oldIndex, newIndex);
-                    // don't forget that the new tree index must be also on all the levels of the group
-                    UpdateGroupTreeIndex(((LorvaraCellBeamModelGroup)allChildren[i]).TreeIndex, (LorvaraCellBeamModelGroup)allChildren[i]);
+                    // don't forget that the new tree index must be also on all the levels of the group:
+                    // the call sets the subgroup's index last, so its own old index still leads its children
+                    UpdateGroupTreeIndex(((LorvaraCellBeamModelGroup)allChildren[i]).TreeIndex.Replace(oldIndex, newIndex), (LorvaraCellBeamModelGroup)allChildren[i]);
                 }
             }
 
