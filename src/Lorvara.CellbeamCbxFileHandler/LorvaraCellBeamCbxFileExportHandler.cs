@@ -22,12 +22,13 @@ namespace Lorvara.CellbeamCbxFileHandler
         #region Private Functions
 
         /// <summary>
-        /// The text the writer returns through its out parameter is thrown away here. Callers only
-        /// see exceptions.
+        /// The writer catches every failure and returns false; it is thrown here with the writer's
+        /// message, so callers only see exceptions.
         /// </summary>
         private static void WritecbxFile(string filename, bool cellbeamFile, LorvaraCellBeamCbxFileData cbxFileData)
         {
-            LorvaraCellBeamCbxExport.WritecbxFile(filename, cbxFileData, cellbeamFile, out string _);
+            if (!LorvaraCellBeamCbxExport.WritecbxFile(filename, cbxFileData, cellbeamFile, out string message))
+                throw new LorvaraCellBeamAppException("Failed to write the data file " + filename + ".(" + message + ")");
         }
         /// <summary>
         /// Fills cbxFileData step by step from m_Model. The Eurocode check runs first so an

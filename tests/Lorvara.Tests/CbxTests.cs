@@ -10,6 +10,7 @@ using Lorvara.CellbeamModel.ModelData.Composite;
 using Lorvara.CellbeamModel.ModelData.Load;
 using Lorvara.CellbeamModel.ModelExtensions;
 using Lorvara.Core.Enums;
+using Lorvara.Core.Exceptions;
 using Xunit;
 
 namespace Lorvara.Tests
@@ -122,6 +123,15 @@ namespace Lorvara.Tests
             LorvaraCellBeamCommandManager.Instance.CommandChangeCellsNumber.Execute(model, 0);
             Assert.Equal(0, model.GetProfile().ActualWebOpeningTotalNumber);
             AssertSameBeam(model, ExportAndImport(model, ".cbx"));
+        }
+
+        [Fact]
+        public void ExportIntoAFolderThatDoesNotExistThrowsTheWritersFailure()
+        {
+            var model = Loaded(LorvaraCellBeamSingleBeamModelType.Cellbeam);
+            string path = Path.Combine(ProjectFileTests.TempFile(""), "B1");
+            var ex = Assert.Throws<LorvaraCellBeamAppException>(() => new LorvaraCellBeamCbxFileExportHandler().WriteBeamModelData(path, model, ""));
+            Assert.StartsWith("Failed to write the data file " + path + ".cbx", ex.Message);
         }
     }
 }
