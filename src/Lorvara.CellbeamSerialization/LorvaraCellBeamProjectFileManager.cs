@@ -77,9 +77,7 @@ namespace Lorvara.CellbeamSerialization
       //save to temp, then chance
       string tempFile = filename + "." + Guid.NewGuid().ToString().Substring(0, 5) + ".temp";
       LorvaraCellbeamSerializationManager.SaveProject(project, type, tempFile);
-      // The project is marked clean once the temp file is written, before it is moved into place.
-      project.OverrideModified(false); //sets isDirty to false
-                                       //Check for log
+      //Check for log
       bool saveLog = false;
       foreach (var model in project.Models)
       {
@@ -113,7 +111,8 @@ namespace Lorvara.CellbeamSerialization
       {
         File.Move(tempFile, filename);
       }
-
+      // The project is marked clean only once the file is in place.
+      project.OverrideModified(false); //sets isDirty to false
     }
 
     public LorvaraCellBeamProject OpenProject(string filename, LorvaraSerializationManager.LorvaraSerializationType type)

@@ -136,5 +136,21 @@ namespace Lorvara.Tests
                 actual.CellBeam.HorizForce_ExSnow.Value, actual.CellBeam.RightEndMoment_winddown.Value });
             File.Delete(file);
         }
+
+        [Fact]
+        public void SaveThatCannotPutTheFileInPlaceLeavesTheProjectUnsaved()
+        {
+            var project = TwoBeamProject();
+            string folder = TempFile("");
+            Directory.CreateDirectory(folder);
+            Assert.True(project.IsDirty);
+
+            Assert.ThrowsAny<IOException>(() => new LorvaraCellBeamProjectFileManager().SaveProject(project, Xml, folder));
+
+            Assert.True(project.IsDirty);
+            foreach (string temp in Directory.GetFiles(Path.GetTempPath(), Path.GetFileName(folder) + ".*.temp"))
+                File.Delete(temp);
+            Directory.Delete(folder);
+        }
     }
 }
