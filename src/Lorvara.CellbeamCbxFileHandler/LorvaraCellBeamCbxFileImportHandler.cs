@@ -1298,9 +1298,9 @@ namespace Lorvara.CellbeamCbxFileHandler
       /// <summary>
       /// Returns true only when the stud zones line up with the transverse beams. With no
       /// transverse beams, any zones pass. Otherwise there must be exactly one more zone than
-      /// beams. The running sum of the zones (in mm) must also equal each beam position (in m,
-      /// converted to mm) exactly. Example: beams at 3 m and 6 m with zones 3000, 3000, 2000 give
-      /// sums 3000 and 6000, which match.
+      /// beams. The running sum of the zones (in mm, converted to m) must also equal each beam
+      /// position at the single precision the position is held in. Example: beams at 3 m and 6 m
+      /// with zones 3000, 3000, 2000 give sums 3000 and 6000, which match.
       /// </summary>
       static Boolean StudLengthsTieWithTransversebeams(double[] zonelengths, List<LorvaraCbxTransverseBeam> transversebeams)
       {
@@ -1315,9 +1315,9 @@ namespace Lorvara.CellbeamCbxFileHandler
          for (int i = 0; i < transversebeams.Count; i++)
          {
             sum += zonelengths[i];
-            // The comparison is exact, with no tolerance. The caller passes the file's raw zone
-            // lengths, not the values rounded to 0.1 that were stored on the model.
-            if (sum != LorvaraUnitConverter.MToMM(transversebeams[i].X))
+            // The caller passes the file's raw zone lengths, not the values rounded to 0.1 that
+            // were stored on the model.
+            if ((float)LorvaraUnitConverter.MMToM(sum, -1) != transversebeams[i].X)
                return false;
          }
 

@@ -1,3 +1,4 @@
+using System.Collections.Generic;
 using System.Globalization;
 using System.IO;
 using System.Linq;
@@ -38,14 +39,14 @@ namespace Lorvara.Tests
 
         /// <summary>
         /// Exports the model as the program does, then imports the file into a fresh model of the
-        /// same kind, answering every prompt with yes.
+        /// same kind, answering every prompt with yes (and noting it in prompts).
         /// </summary>
-        private static LorvaraSingleBeamModel ExportAndImport(LorvaraSingleBeamModel model, string extension)
+        private static LorvaraSingleBeamModel ExportAndImport(LorvaraSingleBeamModel model, string extension, List<string> prompts = null)
         {
             string path = ProjectFileTests.TempFile("");
             new LorvaraCellBeamCbxFileExportHandler().WriteBeamModelData(path, model, "");
             var fresh = ProjectFileTests.NewModel(model.ModelBeamType, "fresh");
-            new LorvaraCellBeamCbxFileImportHandler().SetBeamModelData(path + extension, fresh, (id, text, title, buttons, icon) => DialogResult.Yes);
+            new LorvaraCellBeamCbxFileImportHandler().SetBeamModelData(path + extension, fresh, (id, text, title, buttons, icon) => { prompts?.Add(text); return DialogResult.Yes; });
             File.Delete(path + extension);
             return fresh;
         }
@@ -132,6 +133,20 @@ namespace Lorvara.Tests
             string path = Path.Combine(ProjectFileTests.TempFile(""), "B1");
             var ex = Assert.Throws<LorvaraCellBeamAppException>(() => new LorvaraCellBeamCbxFileExportHandler().WriteBeamModelData(path, model, ""));
             Assert.StartsWith("Failed to write the data file " + path + ".cbx", ex.Message);
+        }
+
+        [Fact]
+        public void StudZonesEndingAtATransverseBeamComeBackWithNoPrompt()
+        {
+            var model = Loaded(LorvaraCellBeamSingleBeamModelType.Cellbeam);
+            LorvaraCellBeamCommandManager.Instance.CommandChangeTransverseBeams.Execute(model, new[] { new LorvaraTransverseBeam(50, 3600, LorvaraBeamSides.Both) });
+            Assert.Equal(3600, model.CellBeam.StudArrangement.ZoneLengths[0]);
+            var prompts = new List<string>();
+
+            var fresh = ExportAndImport(model, ".cbx", prompts);
+
+            Assert.Empty(prompts);
+            Assert.Equal(model.CellBeam.StudArrangement.ZoneLengths, fresh.CellBeam.StudArrangement.ZoneLengths);
         }
     }
 }
