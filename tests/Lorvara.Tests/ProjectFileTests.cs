@@ -64,6 +64,10 @@ namespace Lorvara.Tests
             var project = TwoBeamProject();
             byte[] bytes = Enumerable.Range(0, 256).Select(i => (byte)i).ToArray();
             project.Attachments.Add(new LorvaraCellBeamAttachment { Name = "cxl", FileFormat = LorvaraCellBeamAttachment.LorvaraCellBeamAttachmentFileFormat.Bin, Data = bytes });
+            project.AddNewModelGroup("Level 1", null, out LorvaraCellBeamModelGroup folder);
+            project.AddNewModelGroup("Grid A", folder, out LorvaraCellBeamModelGroup subFolder);
+            subFolder.LastModified = new DateTime(2024, 6, 6);
+            folder.LastModified = new DateTime(2020, 1, 1);
             string file = TempFile(".cbxx");
             var manager = new LorvaraCellBeamProjectFileManager();
             manager.SaveProject(project, Xml, file);
@@ -80,6 +84,8 @@ namespace Lorvara.Tests
             Assert.Equal(10500, opened.Models[0].CellBeam.Span);
             Assert.Equal(project.Description, opened.Description);
             Assert.Equal(bytes, opened.Attachments[0].Data);
+            // Each folder keeps its own time, not that of the last subfolder read.
+            Assert.Equal(new[] { new DateTime(2020, 1, 1), new DateTime(2024, 6, 6) }, new[] { opened.ModelGroups[0].LastModified, opened.ModelGroups[0].SubModelGroups[0].LastModified });
             Assert.Equal("6.0", info.FileSerializationVersion);
             Assert.Equal("", upgradeLog);
             Assert.Equal(new[] { "10.3.1", "170" }, new[] { version, build });

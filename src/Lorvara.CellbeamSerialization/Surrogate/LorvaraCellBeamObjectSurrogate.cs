@@ -11,8 +11,8 @@ namespace Lorvara.CellbeamSerialization.Surrogate
 	internal class LorvaraCellBeamObjectSurrogate : LorvaraCellBeamSerializationSurrogate
 	{
 		/// <summary>
-		/// Holds the time read in the header until the object's data has been read. It is then
-		/// applied to the object.
+		/// Hands the time read in the header to ReadDirect, which keeps it for its own object
+		/// while the object's data (sub-objects of the same type among them) is read.
 		/// </summary>
 		private DateTime m_LastModified;
 
@@ -59,10 +59,11 @@ namespace Lorvara.CellbeamSerialization.Surrogate
 		{
 			var lorvaraObjectBase = (ILorvaraObjectBase)graph;
 			ReadLorvaraObject(r, lorvaraObjectBase);
+			DateTime lastModified = m_LastModified;
 			ReadData(r, lorvaraObjectBase);
 			// LastModified is set after ReadData, so any change that data reading makes to the
 			// timestamp is overwritten by the stored value.
-			lorvaraObjectBase.LastModified = m_LastModified;
+			lorvaraObjectBase.LastModified = lastModified;
 			return lorvaraObjectBase;
 		}
 
