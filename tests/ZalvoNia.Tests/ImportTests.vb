@@ -8,8 +8,9 @@ Imports Lorvara.Serialization
 Imports ZalvoNia
 
 ''' <summary>
-''' Import data from a Cellbeam project: the program's LoadFrom_Cbxx_USFX shows frmMain on a .cbxx
-''' made through the libraries, the user picks a beam, and ImportCBX reads its CBX text into the bay.
+''' Import data from a Cellbeam (.cbxx) or FENVAVIA (.usfx) project: the program's LoadFrom_Cbxx_USFX shows
+''' frmMain on a project made through the libraries, the user picks a beam, and ImportCBX or ImportFENVAVIA
+''' reads its text into the bay.
 ''' The user's culture writes a decimal comma, while the section catalogue and the CBX text hold points.
 ''' </summary>
 Public Class ImportTests
