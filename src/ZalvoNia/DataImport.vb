@@ -375,8 +375,9 @@ Public Class DataImport
                 temp = tempLine.Split(","c)
                 Dim i As Integer
                 For i = 0 To temp.GetUpperBound(0)
-                    If CDbl(temp(cnt)) <> 0 Then
+                    If CDbl(temp(i)) <> 0 Then
                         Me.Message("End force defined. Import terminated")
+                        Exit Sub
                     End If
                 Next
             Next
