@@ -87,6 +87,7 @@ Public Class FVGraphics
             For i = 0 To pointsSecB.GetUpperBound(0)
                 DrawLine(pointsSecB(i, 0), pointsSecB(i, 1), pen)
             Next
+            pen.Dispose()
         End If
         Dim pen1, pen2, pen3, pen4 As Pen
         pen1 = New Pen(Color.Black)
@@ -148,6 +149,10 @@ Public Class FVGraphics
                 DrawColumn(mPoints(i, j), brush)
             Next
         Next
+        pen1.Dispose()
+        pen2.Dispose()
+        pen3.Dispose()
+        pen4.Dispose()
 
     End Sub
 
