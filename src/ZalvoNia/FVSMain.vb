@@ -140,7 +140,7 @@ Public Class FVSMain
             m_DesignCode = value
             ' Raised only when the value actually changes.
             If OldValue <> m_DesignCode Then
-                RaiseEvent InputValueUpdated("DesignCode", CStr(OldValue), CStr(m_DesignCode))
+                InputValueChanged("DesignCode", CStr(OldValue), CStr(m_DesignCode))
             End If
         End Set
     End Property
@@ -158,7 +158,7 @@ Public Class FVSMain
             Return lNumberOfBaysX
         End Get
         Set(ByVal value As Long)
-            If lNumberOfBaysX < 1 Then Throw New ArgumentOutOfRangeException("Class FVS: Property Set FVSNumberofBaysX Value should be greater or equal to 1")
+            If value < 1 Then Throw New ArgumentOutOfRangeException("Class FVS: Property Set FVSNumberofBaysX Value should be greater or equal to 1")
             ' Setting the same value rebuilds nothing and keeps cached results.
             If lNumberOfBaysX <> value Then
                 Dim OldNumberOfBays As Long
@@ -201,7 +201,7 @@ Public Class FVSMain
             Return lNumberOfBaysY
         End Get
         Set(ByVal value As Long)
-            If lNumberOfBaysY < 1 Then Throw New ArgumentOutOfRangeException("Class FVS: Property Set FVSNumberofBaysY Value should be greater or equal to 1")
+            If value < 1 Then Throw New ArgumentOutOfRangeException("Class FVS: Property Set FVSNumberofBaysY Value should be greater or equal to 1")
             If lNumberOfBaysY <> value Then
 
                 Dim OldNumberOfBays As Long
@@ -1931,6 +1931,7 @@ Public Class FVSMain
         For i = 0 To lBays.GetLength(0) - 1
             lBays(i) = New Bay()
         Next
+        AnalyseDoneFlag = False
 
     End Sub
 
