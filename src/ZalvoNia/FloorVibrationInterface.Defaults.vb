@@ -624,6 +624,7 @@ Partial Public Class FloorVibrationInterface
             ' caller's value is left as it was.
             iSECdesignCode = f.ISECDesign
         End If
+        f.Dispose()
 
         Me.Cursor = Cursors.Default
 
