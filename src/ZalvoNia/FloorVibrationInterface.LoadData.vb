@@ -91,7 +91,7 @@ Partial Public Class FloorVibrationInterface
                 Exit Sub
             End If
             stringArray = Split(FileLine, "=")
-            If stringArray.GetLength(0) < 1 Then
+            If stringArray.GetLength(0) < 2 Then
                 FileStr.Close()
                 MsgBox("Invalid line 2 format or file is corrupted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Exit Sub
@@ -104,7 +104,7 @@ Partial Public Class FloorVibrationInterface
             End If
 
             arrayA = Split(Trim(stringArray(1)), ".")
-            If arrayA.GetLength(0) < 3 Then
+            If arrayA.GetLength(0) < 4 Then
                 FileStr.Close()
                 MsgBox("Invalid line 2 format or file is corrupted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Exit Sub
@@ -136,7 +136,7 @@ Partial Public Class FloorVibrationInterface
             FileLine = FileStr.ReadLine()
             stringArray = Split(FileLine, "=")
 
-            If stringArray.GetLength(0) < 1 Then
+            If stringArray.GetLength(0) < 2 Then
                 FileStr.Close()
                 MsgBox("Invalid line 3 format or file is corrupted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Exit Sub
@@ -159,7 +159,7 @@ Partial Public Class FloorVibrationInterface
             FileLine = FileStr.ReadLine()
             stringArray = Split(FileLine, "=")
 
-            If stringArray.GetLength(0) < 1 Then
+            If stringArray.GetLength(0) < 2 Then
                 FileStr.Close()
                 MsgBox("Invalid line 4 format or file is corrupted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Exit Sub
@@ -182,7 +182,7 @@ Partial Public Class FloorVibrationInterface
             FileLine = FileStr.ReadLine()
             stringArray = Split(FileLine, "=")
 
-            If stringArray.GetLength(0) < 1 Then
+            If stringArray.GetLength(0) < 2 Then
                 FileStr.Close()
                 MsgBox("Invalid line 5 format or file is corrupted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Exit Sub
@@ -205,7 +205,7 @@ Partial Public Class FloorVibrationInterface
             FileLine = FileStr.ReadLine()
             stringArray = Split(FileLine, "=")
 
-            If stringArray.GetLength(0) < 1 Then
+            If stringArray.GetLength(0) < 2 Then
                 FileStr.Close()
                 MsgBox("Invalid line 6 format or file is corrupted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Exit Sub
@@ -228,7 +228,7 @@ Partial Public Class FloorVibrationInterface
             FileLine = FileStr.ReadLine()
             stringArray = Split(FileLine, "=")
 
-            If stringArray.GetLength(0) < 1 Then
+            If stringArray.GetLength(0) < 2 Then
                 FileStr.Close()
                 MsgBox("Invalid line 7 format or file is corrupted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Exit Sub
@@ -251,7 +251,7 @@ Partial Public Class FloorVibrationInterface
             FileLine = FileStr.ReadLine()
             stringArray = Split(FileLine, "=")
 
-            If stringArray.GetLength(0) < 1 Then
+            If stringArray.GetLength(0) < 2 Then
                 FileStr.Close()
                 MsgBox("Invalid line 8 format or file is corrupted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Exit Sub
@@ -274,7 +274,7 @@ Partial Public Class FloorVibrationInterface
             FileLine = FileStr.ReadLine()
             stringArray = Split(FileLine, "=")
 
-            If stringArray.GetLength(0) < 1 Then
+            If stringArray.GetLength(0) < 2 Then
                 FileStr.Close()
                 MsgBox("Invalid line 9 format or file is corrupted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Exit Sub
@@ -532,7 +532,7 @@ Partial Public Class FloorVibrationInterface
 
                 If stringArray.GetLength(0) < 2 Then
                     FileStr.Close()
-                    MsgBox("Invalid line " + CStr(LineNumber) + " format or file is corrupted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
+                    MsgBox("Invalid line 16 format or file is corrupted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                     Exit Sub
                 End If
 
@@ -766,9 +766,11 @@ Partial Public Class FloorVibrationInterface
             If CDbl(stringArray(1)) < CDbl(SlabDetailsForm.PlankThickness.Minimum) Or CDbl(stringArray(1)) > CDbl(SlabDetailsForm.PlankThickness.Maximum) Then
                 FileStr.Close()
                 MsgBox("Line " + CStr(LineNumber) + ": Slab plank thickness value: " + stringArray(1) + "  is out of range (" + SlabDetailsForm.PlankThickness.Minimum + "-" + SlabDetailsForm.PlankThickness.Maximum + ").", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
+                SlabDetailsForm.Dispose()
                 SlabDetailsForm = Nothing
                 Exit Sub
             End If
+            SlabDetailsForm.Dispose()
             SlabDetailsForm = Nothing
 
             ' Kept only for the in-situ depth test. Plank weight below is range-checked but not
@@ -808,9 +810,11 @@ Partial Public Class FloorVibrationInterface
             If CDbl(stringArray(1)) < CDbl(SlabDetailsForm.PlankWeight.Minimum) Or CDbl(stringArray(1)) > CDbl(SlabDetailsForm.PlankWeight.Maximum) Then
                 FileStr.Close()
                 MsgBox("Line " + CStr(LineNumber) + ": Slab plank weight value: " + stringArray(1) + "  is out of range (" + SlabDetailsForm.PlankWeight.Minimum + "-" + SlabDetailsForm.PlankWeight.Maximum + ").", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
+                SlabDetailsForm.Dispose()
                 SlabDetailsForm = Nothing
                 Exit Sub
             End If
+            SlabDetailsForm.Dispose()
             SlabDetailsForm = Nothing
             '------------------------------------------------------------------------------------------------------------------------
             ' Check of end of file
@@ -848,9 +852,11 @@ Partial Public Class FloorVibrationInterface
             If CDbl(stringArray(1)) < CDbl(SlabDetailsForm.RalderixTextbox1.Minimum) Or CDbl(stringArray(1)) > CDbl(SlabDetailsForm.RalderixTextbox1.Maximum) Then
                 FileStr.Close()
                 MsgBox("Line " + CStr(LineNumber) + ": Slab depth value: " + stringArray(1) + "  is out of range (" + SlabDetailsForm.RalderixTextbox1.Minimum + "-" + SlabDetailsForm.RalderixTextbox1.Maximum + ").", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
+                SlabDetailsForm.Dispose()
                 SlabDetailsForm = Nothing
                 Exit Sub
             End If
+            SlabDetailsForm.Dispose()
             SlabDetailsForm = Nothing
 
             ' Kept for the in-situ depth test that follows.
@@ -933,9 +939,11 @@ Partial Public Class FloorVibrationInterface
             If CDbl(stringArray(1)) < CDbl(SlabDetailsForm.RalderixTextbox2.Minimum) Or CDbl(stringArray(1)) > CDbl(SlabDetailsForm.RalderixTextbox2.Maximum) Then
                 FileStr.Close()
                 MsgBox("Line " + CStr(LineNumber) + ": Slab dynamic inertia value: " + stringArray(1) + "  is out of range (" + SlabDetailsForm.RalderixTextbox2.Minimum + "-" + SlabDetailsForm.RalderixTextbox2.Maximum + ").", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
+                SlabDetailsForm.Dispose()
                 SlabDetailsForm = Nothing
                 Exit Sub
             End If
+            SlabDetailsForm.Dispose()
             SlabDetailsForm = Nothing
 
             '------------------------------------------------------------------------------------------------------------------------
@@ -977,9 +985,11 @@ Partial Public Class FloorVibrationInterface
             If CDbl(stringArray(1)) < CDbl(LoadingsForm.RalderixTextbox1.Minimum) Or CDbl(stringArray(1)) > CDbl(LoadingsForm.RalderixTextbox1.Maximum) Then
                 FileStr.Close()
                 MsgBox("Line " + CStr(LineNumber) + ": Loading details ceilings, services and finishes value: " + stringArray(1) + "  is out of range (" + LoadingsForm.RalderixTextbox1.Minimum + "-" + LoadingsForm.RalderixTextbox1.Maximum + ").", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
+                LoadingsForm.Dispose()
                 LoadingsForm = Nothing
                 Exit Sub
             End If
+            LoadingsForm.Dispose()
             LoadingsForm = Nothing
 
             '------------------------------------------------------------------------------------------------------------------------
@@ -1019,9 +1029,11 @@ Partial Public Class FloorVibrationInterface
             If CDbl(stringArray(1)) < CDbl(LoadingsForm.RalderixTextbox2.Minimum) Or CDbl(stringArray(1)) > CDbl(LoadingsForm.RalderixTextbox2.Maximum) Then
                 FileStr.Close()
                 MsgBox("Line " + CStr(LineNumber) + ": Loading details imposed load occupation value: " + stringArray(1) + "  is out of range (" + LoadingsForm.RalderixTextbox2.Minimum + "-" + LoadingsForm.RalderixTextbox2.Maximum + ").", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
+                LoadingsForm.Dispose()
                 LoadingsForm = Nothing
                 Exit Sub
             End If
+            LoadingsForm.Dispose()
             LoadingsForm = Nothing
 
             '------------------------------------------------------------------------------------------------------------------------
@@ -1062,9 +1074,11 @@ Partial Public Class FloorVibrationInterface
             If CDbl(stringArray(1)) < CDbl(LoadingsForm.RalderixTextbox3.Minimum) Or CDbl(stringArray(1)) > CDbl(LoadingsForm.RalderixTextbox3.Maximum) Then
                 FileStr.Close()
                 MsgBox("Line " + CStr(LineNumber) + ": Loading details imposed loads partitions value: " + stringArray(1) + "  is out of range (" + LoadingsForm.RalderixTextbox3.Minimum + "-" + LoadingsForm.RalderixTextbox3.Maximum + ").", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
+                LoadingsForm.Dispose()
                 LoadingsForm = Nothing
                 Exit Sub
             End If
+            LoadingsForm.Dispose()
             LoadingsForm = Nothing
 
             '------------------------------------------------------------------------------------------------------------------------
@@ -2220,13 +2234,17 @@ Partial Public Class FloorVibrationInterface
             FVS.DesignCode = FVSMain.DesignCodes.BS
 
             ' An optional design-code line may follow the last row. DesignCode stays BS unless
-            ' more text follows. If it does, the number before ':' on that line is used.
+            ' more text follows. If that line holds a number before ':' after its '=', that number is used.
             If FileStr.Peek > 0 Then
                 FileLine = FileStr.ReadLine()
                 stringArray = Split(FileLine, "=")
-                arrayA = Split(stringArray(1), ":")
-                arrayA(0) = Trim(arrayA(0))
-                FVS.DesignCode = CLng(arrayA(0))
+                If stringArray.GetLength(0) >= 2 Then
+                    arrayA = Split(stringArray(1), ":")
+                    arrayA(0) = Trim(arrayA(0))
+                    If IsNumeric(arrayA(0)) Then
+                        FVS.DesignCode = CLng(arrayA(0))
+                    End If
+                End If
             End If
 
             FileStr.Close()
