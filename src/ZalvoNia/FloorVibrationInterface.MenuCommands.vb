@@ -59,8 +59,9 @@ Partial Public Class FloorVibrationInterface
             ' analysis runs on stale input.
             If Me.Validate() = False Then Exit Sub
             FVS.Analyse()
-            Dim ResultsForm As New Form_Outputs(FVS, LastFileName, Project)
-            ResultsForm.ShowDialog(Me)
+            Using ResultsForm As New Form_Outputs(FVS, LastFileName, Project)
+                ResultsForm.ShowDialog(Me)
+            End Using
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
         End Try
