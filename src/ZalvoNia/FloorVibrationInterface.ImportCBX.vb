@@ -101,7 +101,7 @@ Partial Public Class FloorVibrationInterface
             Line = objReader.ReadLine
             Pos1 = InStr(Line, "!$", CompareMethod.Text)
             Pos2 = InStrRev(Line, "!$", -1, CompareMethod.Text)
-            If (Pos1 = 0 Or Pos2 = 0) Then
+            If (Pos1 = 0 Or Pos2 = 0 Or Pos2 = Pos1) Then
                 objReader.Close()
                 MsgBox("File format not compatible with this software." & vbNewLine & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Exit Sub
@@ -733,6 +733,8 @@ Partial Public Class FloorVibrationInterface
         End Using
         Finally
             Threading.Thread.CurrentThread.CurrentCulture = UserCulture
+            SlabDetails.Dispose()
+            Loadings.Dispose()
         End Try
 
         '--------------------------------------------------------------------------------
