@@ -63,7 +63,7 @@ Partial Public Class FloorVibrationInterface
             StrLine = ledc.ReadLine
             nStart = InStr(StrLine, "!$", CompareMethod.Text)
             nEnd = InStrRev(StrLine, "!$", -1, CompareMethod.Text)
-            If nStart = 0 Or nEnd = 0 Then
+            If nStart = 0 Or nEnd = 0 Or nEnd = nStart Then
                 ledc.Close()
                 MsgBox("File format not compatible with this software." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
@@ -652,6 +652,8 @@ Partial Public Class FloorVibrationInterface
         End Using
         Finally
             Threading.Thread.CurrentThread.CurrentCulture = UserCulture
+            SD.Dispose()
+            LD.Dispose()
         End Try
 
         ' Write information to the interface and class
