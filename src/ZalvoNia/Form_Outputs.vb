@@ -606,7 +606,7 @@ Public Class Form_Outputs
 
 
         'Save bays details
-        ReDim Bays(FVS.FVSNumberofBaysX * FVS.FVSNumberofBaysY)
+        ReDim Bays(FVS.FVSNumberofBaysX * FVS.FVSNumberofBaysY - 1)
         ' TopY uses RowY(NumberofBaysY - j - 1) because rows are numbered from the bottom.
         ' Example: with 3 rows, j = 0 takes RowY(2) to RowY(3), the bottom strip.
         For IndexBay = 0 To FVS.FVSNumberofBaysX - 1
@@ -675,7 +675,10 @@ Public Class Form_Outputs
         PenPlan.Dispose()
         PenBeams.Dispose()
         aBrush.Dispose()
+        bBrush.Dispose()
+        afont.Dispose()
         brushcolour.Dispose()
+        brushcolouryellow.Dispose()
 
 
     End Sub
@@ -709,6 +712,9 @@ Public Class Form_Outputs
         'Remove first lines of RTFB output to have a smaller string
         FloorPlanRtfString = Microsoft.VisualBasic.Mid(RTFB.Rtf.ToString, 110)
         FloorPlanRtfString = Microsoft.VisualBasic.Mid(FloorPlanRtfString, 1, FloorPlanRtfString.Length - 4)
+
+        gr.Dispose()
+        FloorPlanBitMap.Dispose()
 
         Return True
     End Function
