@@ -48,7 +48,7 @@ Public Class Form_WebUpdateOptions
             WM.VersionCheckPeriodicity = Me.ComboBoxPeriodicity.SelectedIndex
             WM.SaveSettings()
             Me.ButtonExit.Focus()
-            Me.ButtonSaveConfiguration.Enabled = True
+            Me.ButtonSaveConfiguration.Enabled = False
         Catch ex As Exception
             MsgBox("Unable to save settings", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
         End Try
