@@ -40,10 +40,11 @@ Module RTFReportGenerator
                 FileName = res
             End If
         End If
-        ' Backslashes are doubled because RTF reads a single backslash as the start of a control
-        ' word. This happens after truncation so that the measured width is the width of the
-        ' displayed text.
-        FileNameInReport = Replace(FileName, "\", "\\")
+        CatFont.Dispose()
+        ' Backslashes and braces are escaped because RTF reads a single backslash as the start of a
+        ' control word and a brace as a group. This happens after truncation so that the measured
+        ' width is the width of the displayed text.
+        FileNameInReport = EscapeRtf(FileName)
 
         ' The document group opens here and is closed by the single "}" at the end, so every
         ' appended fragment must keep its own braces balanced. Font 0 is Times New Roman and font
@@ -114,6 +115,7 @@ Module RTFReportGenerator
         End If
         If NumberOfBays = 0 Then
             FileInDoc = FileInDoc & "None\par" & vbCrLf
+            LineNo = LineNo + 1
         End If
         ' Reset so that the LORVARA list decides on "None" by itself.
         NumberOfBays = 0
@@ -438,7 +440,7 @@ Module RTFReportGenerator
         End With
         ' Only the full report adds a trailing blank line here, because in the summary report this
         ' is the last section.
-        If TypeOfReport = 1 Then
+        If TypeOfReport <> 0 Then
             CheckNewPage(buf)
             buf = buf & "\pard\lang1033\f0 \par" & vbCrLf
 
@@ -646,10 +648,10 @@ Module RTFReportGenerator
         buf = buf & "\pard\f0\fs22  \lang1033\f1\fs12\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\'be\f0\fs16\par"
         ' Each value is cut to a pixel width that fits between its tab stops: 296 for the left
         ' column, 138 for the right column and 505 for the full-width Floor Ref line.
-        buf = buf & "\pard\tx994\tx5396\tx6532  \lang2057\fs22 Company:\tab " & EllipsisByWidthinPixels(Project.Company, 296) & "\tab Job number:\tab " & EllipsisByWidthinPixels(Project.JobNumber, 138) & "\par"
-        buf = buf & "\pard\nowidctlpar\tx994\tx5396\tx6532  Client: \tab " & EllipsisByWidthinPixels(Project.Client, 296) & "\tab Engineer: \tab " & EllipsisByWidthinPixels(Project.Engineer, 138) & "\tab\par"
-        buf = buf & "\pard\nowidctlpar\tx994\tx5396\tx6532  Project:\tab " & EllipsisByWidthinPixels(Project.Project, 296) & "\tab Revision: \tab " & EllipsisByWidthinPixels(Project.Revision, 138) & "\par"
-        buf = buf & "\pard\nowidctlpar\tx994\tx2835\tx3969  Floor Ref:\tab " & EllipsisByWidthinPixels(Project.FloorRef, 505) & "\tab\par"
+        buf = buf & "\pard\tx994\tx5396\tx6532  \lang2057\fs22 Company:\tab " & EscapeRtf(EllipsisByWidthinPixels(Project.Company, 296)) & "\tab Job number:\tab " & EscapeRtf(EllipsisByWidthinPixels(Project.JobNumber, 138)) & "\par"
+        buf = buf & "\pard\nowidctlpar\tx994\tx5396\tx6532  Client: \tab " & EscapeRtf(EllipsisByWidthinPixels(Project.Client, 296)) & "\tab Engineer: \tab " & EscapeRtf(EllipsisByWidthinPixels(Project.Engineer, 138)) & "\tab\par"
+        buf = buf & "\pard\nowidctlpar\tx994\tx5396\tx6532  Project:\tab " & EscapeRtf(EllipsisByWidthinPixels(Project.Project, 296)) & "\tab Revision: \tab " & EscapeRtf(EllipsisByWidthinPixels(Project.Revision, 138)) & "\par"
+        buf = buf & "\pard\nowidctlpar\tx994\tx2835\tx3969  Floor Ref:\tab " & EscapeRtf(EllipsisByWidthinPixels(Project.FloorRef, 505)) & "\tab\par"
         buf = buf & "\pard\nowidctlpar\fi720\tx2835\tx3969\tab\par"
         buf = buf & "\pard\nowidctlpar Analysis in accordance with the Simplified Method given in \i Design of Floors for Vibration: \par"
         buf = buf & "\pard\nowidctlpar A New Approach,\i0  LORVARA P-354, Example Engineering Bureau 2008.\par"
@@ -719,6 +721,9 @@ Module RTFReportGenerator
     Public Function ConvertIndices(ByVal i As Long, ByVal j As Long) As String
         ConvertIndices = Chr(65 + i) & j
     End Function
+    Private Function EscapeRtf(ByVal Str As String) As String
+        Return Replace(Replace(Replace(Str, "\", "\\"), "{", "\{"), "}", "\}")
+    End Function
     ''' <summary>
     ''' Limit is a character count, turned into the width of a run of "W" characters of length Limit
     ''' - 1, so Limit 10 measures nine W's. Limit must be at least 1, because PadRight throws on a
@@ -760,7 +765,7 @@ Module RTFReportGenerator
     ''' unchanged. Text that cannot fit at all returns "..." alone.
     ''' </summary>
     Public Function EllipsisByWidthinPixels(ByVal Str As String, ByVal WidthLimit As Integer) As String
-        Dim CatFont = New Font("Times New Roman", 11, FontStyle.Italic)
+        Using CatFont As New Font("Times New Roman", 11, FontStyle.Italic)
         Dim Mt As SizeF
         Dim AddEll As Boolean = False
         Str = Trim(Str)
@@ -783,5 +788,6 @@ Module RTFReportGenerator
         Else
             EllipsisByWidthinPixels = Str
         End If
+        End Using
     End Function
 End Module
