@@ -36,9 +36,9 @@ Public Class RichTextBoxPrinter
     Private Const EM_FORMATRANGE As Integer = WM_USER + 57
     ''' <summary>
     ''' EM_FORMATRANGE takes twips, while PrintPageEventArgs bounds are in hundredths of an
-    ''' inch. A 100 margin becomes 1400.
+    ''' inch. A 100 margin becomes 1440.
     ''' </summary>
-    Private Const Hundredth2Twips As Integer = 14
+    Private Const Hundredth2Twips As Double = 14.4
     <DllImport("user32.dll", EntryPoint:="SendMessage", CharSet:=CharSet.Auto, SetLastError:=True)> _
     Private Shared Function SendMessage(ByVal hWnd As IntPtr, ByVal msg As Integer, ByVal wp As IntPtr, ByVal lp As IntPtr) As IntPtr
     End Function
@@ -83,7 +83,7 @@ Public Class RichTextBoxPrinter
 
         ' InStr is 1-based and returns 0 when no form feed follows. The page then runs to the
         ' end of the text.
-        charTo = InStr(charFrom + 1, box.Rtf.ToString, vbFormFeed)
+        charTo = InStr(charFrom + 1, box.Text, vbFormFeed)
         If charTo > 0 Then
             isKeepLastHeaderFooter = True
             fmt.chrg.cpMax = charTo - 2
