@@ -39,14 +39,14 @@ Public Class SectionManager
         Dim ctr As Long
         If UCase(Mid(SName, 1, 2)) = "UB" Then
             For ctr = 0 To mUB.GetUpperBound(0)
-                If StrComp(mUB(ctr).Name, SName, CompareMethod.Text) = 0 Then
+                If Not mUB(ctr) Is Nothing AndAlso StrComp(mUB(ctr).Name, SName, CompareMethod.Text) = 0 Then
                     index = ctr
                     Exit For
                 End If
             Next
         ElseIf UCase(Mid(SName, 1, 2)) = "UC" Then
             For ctr = 0 To mUC.GetUpperBound(0)
-                If StrComp(mUC(ctr).Name, SName, CompareMethod.Text) = 0 Then
+                If Not mUC(ctr) Is Nothing AndAlso StrComp(mUC(ctr).Name, SName, CompareMethod.Text) = 0 Then
                     index = ctr
                     Exit For
                 End If
@@ -71,6 +71,7 @@ Public Class SectionManager
                 Dim str As String
                 Dim SISect As SymetricalISection
                 Dim enteredData As Boolean = False
+                Try
 
                 Do While Not sr.EndOfStream
                     str = sr.ReadLine()
@@ -88,7 +89,9 @@ Public Class SectionManager
                         End Select
                     End If
                 Loop
+                Finally
                 sr.Close()
+                End Try
                 sr = Nothing
                 ' A type is listed only if its file gave at least one section, so the order is UB
                 ' then UC. When nothing loads, the list keeps its single Nothing slot.
@@ -187,7 +190,7 @@ Public Class SectionManager
 
         Next
 
-        If AdvanceVar Then
+        If AdvanceVar And name <> "" Then
             ' Inserts K after the first letter, so "UB X" becomes "UKB X".
             name = name.Substring(0, 1) & ("K") + name.Substring(1)
         End If
