@@ -59,6 +59,16 @@ Friend Class TextBoxReEnterDialog
 
         Dim moreSpace As Boolean = False
 
+        ' A read-only text box takes no new value, so the dialog closes as cancelled.
+        If txtbox.ReadOnly = True Then
+
+            Me.DialogResult = Windows.Forms.DialogResult.Cancel
+            Me.Close()
+
+            Exit Sub
+
+        End If
+
 
         Me.Text = My.Application.Info.Title & " ver. " & My.Application.Info.Version.ToString & ", Error message - Input value"
 
