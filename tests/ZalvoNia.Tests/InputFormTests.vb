@@ -155,10 +155,17 @@ Public Class InputFormTests
         Dim input As FloorVibrationInterface = Start("Button1")
         Enter(input, "RalderixTextbox1", "1")
         Open(input, SaveAs(input))
+        input.Project.Company = "Smith {UK}"
         Dim frequency As String = Nothing
+        Dim corner As Boolean = True
         Dim report As String = IO.Path.Combine(folder, "FullReport.rtf")
         Answer(Sub(f)
                    frequency = Find(Of Label)(f, "lblCriticalFundamentalFrequency").Text
+                   ' The plan's top-left corner lies outside every bay.
+                   Dim plan As PictureBox = Find(Of PictureBox)(f, "PictureBox1")
+                   plan.Refresh()
+                   GetType(Control).GetMethod("OnMouseMove", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(plan, {New MouseEventArgs(MouseButtons.None, 0, 0, 0, 0)})
+                   corner = Find(Of Label)(f, "lblCursorFundamentalFrequency").Visible
                    Answer(FileName(report), Press("OK"))
                    Click(f, "SaveFullReportMenuItem")
                    Click(f, "ToolStripButtonClose")
@@ -169,6 +176,11 @@ Public Class InputFormTests
         Assert.True(input.FVS.FVSResponseFactor > 0)
         Assert.Equal("Critical Fundamental Frequency, f0: " & Math.Round(input.FVS.FVSCriticalFundamentalFrequency, 2) & " Hz", frequency)
         Assert.Contains("Critical response factor: " & Math.Round(input.FVS.FVSResponseFactor, 2), IO.File.ReadAllText(report))
+        Assert.False(corner)
+        Using saved As New RichTextBox
+            saved.LoadFile(report)
+            Assert.Contains("Company:" & vbTab & "Smith {UK}", saved.Text)
+        End Using
     End Sub
 
     <Fact>
@@ -206,6 +218,7 @@ Public Class InputFormTests
     <InlineData("Floor Vibrations Software Data File", "A text file")>
     <InlineData("NumberofBaysX = 1", "NumberofBaysX = 9")>
     <InlineData("Column(0)TopSectionName = UB 457x152x52", "Column(0)TopSectionName = UB 1x1x1")>
+    <InlineData("Company = ", "Company")>
     <InlineData("DesignCode", "")>
     Public Sub OpenRefusesABadFileAndKeepsTheProject(ByVal line As String, ByVal bad As String)
         Dim input As FloorVibrationInterface = Start("Button1")
