@@ -356,19 +356,19 @@ namespace Lorvara.Core.Math
                 double v2 = d / 2.0 * System.Math.Sin(psi1);
 
                 spanw = b_span + h1 + h2;
-                double debug_one = s_offset - v1 + v2;
-                double debug_a_two = spanw * spanw + debug_one * debug_one;
+                double chordHeight = s_offset - v1 + v2;
+                double chordSquared = spanw * spanw + chordHeight * chordHeight;
 
-                double debug_two = System.Math.Sqrt(debug_a_two);
-                double debug_three = b_radius + d / 2.0;
-                debug_three = System.Math.Sqrt(debug_three * debug_three - debug_two * debug_two / 4);
+                double chord = System.Math.Sqrt(chordSquared);
+                double centreToChord = b_radius + d / 2.0;
+                centreToChord = System.Math.Sqrt(centreToChord * centreToChord - chord * chord / 4);
 
-                double debug_four = (b_radius + d / 2.0);
-                debug_four -= debug_three;
+                double rise = (b_radius + d / 2.0);
+                rise -= centreToChord;
 
                 // rise = R - sqrt(R^2 - c^2/4), with R the outer radius r + d/2 and c the chord
                 // joining the widened support points.
-                rise1 = debug_four;
+                rise1 = rise;
             }
             else
             {
@@ -385,21 +385,21 @@ namespace Lorvara.Core.Math
             // 2.0 * d / 2.0 is just d: the span is extended by d/2 * cos(Gamma) at each end.
             double L1 = L + 2.0 * d / 2.0 * System.Math.Cos(Gamma);
 
-            double debug_one = r + d / 2.0;
-            double debug_two = L1 / 2.0 / debug_one;
+            double outerRadius = r + d / 2.0;
+            double halfSpanRatio = L1 / 2.0 / outerRadius;
 
-            double debug_four;
+            double theta;
 
             // Values of the ratio at or just past 1 clamp to angle 0 instead of producing NaN.
-            if (System.Math.Round(-debug_two * debug_two + 1.0, 3) <= 0)
+            if (System.Math.Round(-halfSpanRatio * halfSpanRatio + 1.0, 3) <= 0)
             {
-                debug_four = 0;
+                theta = 0;
             }
             else
             {
-                debug_four = System.Math.Atan(-debug_two / System.Math.Sqrt(-debug_two * debug_two + 1.0)) + 2.0 * System.Math.Atan(1.0);
+                theta = System.Math.Atan(-halfSpanRatio / System.Math.Sqrt(-halfSpanRatio * halfSpanRatio + 1.0)) + 2.0 * System.Math.Atan(1.0);
             }
-            rise1 = debug_one * (1.0 - System.Math.Sin(debug_four));
+            rise1 = outerRadius * (1.0 - System.Math.Sin(theta));
         }
 
         /// <summary>
