@@ -1,5 +1,6 @@
 using System;
 using Lorvara.Core.Enums;
+using Lorvara.Core.Utility;
 using Lorvara.CommonData.Output;
 using Lorvara.Engineering.Eurocode;
 
@@ -26,7 +27,7 @@ namespace Lorvara.Engineering
         /// </summary>
         public double SteelDensity
         {
-            get { return 7850; }
+            get { return LorvaraConstants.STEELDENSITY; }
         }
 
         /// <summary>
