@@ -3,6 +3,7 @@ using System.Collections.Generic;
 using System.Linq;
 using Lorvara.Core.Enums;
 using Lorvara.Core.Math;
+using Lorvara.Core.Utility;
 
 namespace Lorvara.CommonData.Output
 {
@@ -98,7 +99,7 @@ namespace Lorvara.CommonData.Output
         /// <summary>
         /// A ratio of exactly 1 passes; only values above 1 after UnityFactor fail.
         /// </summary>
-        public bool Passed => LorvaraCellBeamMath.UnityFactor(Value) > 1 ? false : true;
+        public bool Passed => LorvaraCellBeamMath.UnityFactor(Value) > LorvaraConstants.UNITYFACTORLIMIT ? false : true;
 
         /// <summary>
         /// NotApplicable is tested before NotAvailable. Only round values 1 and 2 are supported;
@@ -205,7 +206,7 @@ namespace Lorvara.CommonData.Output
         /// </summary>
         public bool Passed()
         {
-            if (LorvaraCellBeamMath.UnityFactor(MaxUnityFactor.Value) <= 1.0)
+            if (LorvaraCellBeamMath.UnityFactor(MaxUnityFactor.Value) <= LorvaraConstants.UNITYFACTORLIMIT)
                 return true;
 
             return false;
