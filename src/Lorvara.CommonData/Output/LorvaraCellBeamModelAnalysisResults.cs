@@ -194,8 +194,7 @@ namespace Lorvara.CommonData.Output
             // Expects a matching status entry, since its Status is read without a null test.
             var checkStatus = Statuses.FirstOrDefault(x =>
                 x.FailureType == type && x.LimitState == state && x.DesignSituation == stage);
-            LorvaraCellEngineCheckUnityFactor result = LorvaraCellEngineCheckUnityFactor.Null;
-            result = LorvaraCellEngineCheckUnityFactor.Null.Copy();
+            LorvaraCellEngineCheckUnityFactor result = LorvaraCellEngineCheckUnityFactor.Null.Copy();
             result.FailureMode = type;
             result.DesignSituation = stage;
             result.LimitState = state;
@@ -228,8 +227,7 @@ namespace Lorvara.CommonData.Output
             {
                 if (status.Status == LorvaraCellBeamOutputValueStatus.Available)
                 {
-                    var uf = GetMaxFactor(status.FailureType, status.DesignSituation, status.LimitState);
-                    result.Add(uf);
+                    result.Add(GetMaxFactor(status.FailureType, status.DesignSituation, status.LimitState));
                 }
             }
 
