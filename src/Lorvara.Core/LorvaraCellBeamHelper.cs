@@ -44,8 +44,7 @@ namespace Lorvara.Core
     /// </summary>
     public static string GetAppSettingsPath()
     {
-      DirectoryInfo dirInfo = new DirectoryInfo(new FileInfo(Application.ExecutablePath).DirectoryName);
-      return dirInfo.FullName;
+      return new DirectoryInfo(new FileInfo(Application.ExecutablePath).DirectoryName).FullName;
     }
 
     /// <summary>

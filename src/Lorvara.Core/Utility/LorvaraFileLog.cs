@@ -30,8 +30,7 @@ namespace Lorvara.Core.Utility
         }
         public void PrintOut(string str, params object[] objs)
         {
-            string text = String.Format(str, objs);
-            writer.WriteLine(text);
+            writer.WriteLine(String.Format(str, objs));
         }
         public void PrintOut(string str, FontStyle fontstyle, params object[] objs)
         {
