@@ -121,9 +121,9 @@ namespace Lorvara.CellbeamModel.ModelData.Load
             {
                 if (m_IncludeInReporting != value)
                 {
-                    var noobid = new LorvaraChangeEventArgs(GetType(), __IncludeInReporting, m_IncludeInReporting, value);
+                    var e = new LorvaraChangeEventArgs(GetType(), __IncludeInReporting, m_IncludeInReporting, value);
                     m_IncludeInReporting = value;
-                    OnChanged(this, noobid);
+                    OnChanged(this, e);
                 }
             }
         }

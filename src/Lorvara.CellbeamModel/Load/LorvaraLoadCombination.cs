@@ -74,9 +74,9 @@ namespace Lorvara.CellbeamModel.ModelData.Load
                 {
                     // The extra true argument is passed for every property of this class but not
                     // for the load and case classes, which use LorvaraChangeEventArgs.
-                    var noobid = new LorvaraCellBeamChangeEventArgs(GetType(), __LoadCombNo, m_No, value, true);
+                    var e = new LorvaraCellBeamChangeEventArgs(GetType(), __LoadCombNo, m_No, value, true);
                     m_No = value;
-                    OnChanged(this, noobid);
+                    OnChanged(this, e);
                 }
             }
         }
@@ -104,9 +104,9 @@ namespace Lorvara.CellbeamModel.ModelData.Load
             set {
                 if (m_LimitState != value)
                 {
-                    var noobid = new LorvaraCellBeamChangeEventArgs(GetType(), __LoadCombLimitState, m_LimitState, value, true);
+                    var e = new LorvaraCellBeamChangeEventArgs(GetType(), __LoadCombLimitState, m_LimitState, value, true);
                     m_LimitState = value;
-                    OnChanged(this, noobid);
+                    OnChanged(this, e);
                 }
             }
         }
@@ -119,9 +119,9 @@ namespace Lorvara.CellbeamModel.ModelData.Load
             set {
                 if (m_DesignSituation != value)
                 {
-                    var noobid = new LorvaraCellBeamChangeEventArgs(GetType(), __LoadCombDesignSituation, m_DesignSituation, value, true);
+                    var e = new LorvaraCellBeamChangeEventArgs(GetType(), __LoadCombDesignSituation, m_DesignSituation, value, true);
                     m_DesignSituation = value;
-                    OnChanged(this, noobid);
+                    OnChanged(this, e);
                 }                
             }
         }
@@ -134,9 +134,9 @@ namespace Lorvara.CellbeamModel.ModelData.Load
             set {
                 if (m_SafetyPartialDeadFactor != value)
                 {
-                    var noobid = new LorvaraCellBeamChangeEventArgs(GetType(), __LoadCombDF, m_SafetyPartialDeadFactor, value, true);
+                    var e = new LorvaraCellBeamChangeEventArgs(GetType(), __LoadCombDF, m_SafetyPartialDeadFactor, value, true);
                     m_SafetyPartialDeadFactor = value;
-                    OnChanged(this, noobid);
+                    OnChanged(this, e);
                 }
             }
         }
@@ -149,9 +149,9 @@ namespace Lorvara.CellbeamModel.ModelData.Load
             set {
                 if (m_SafetyPartialLiveFactor != value)
                 {
-                    var noobid = new LorvaraCellBeamChangeEventArgs(GetType(), __LoadCombLF, m_SafetyPartialLiveFactor, value, true);
+                    var e = new LorvaraCellBeamChangeEventArgs(GetType(), __LoadCombLF, m_SafetyPartialLiveFactor, value, true);
                     m_SafetyPartialLiveFactor = value;
-                    OnChanged(this, noobid);
+                    OnChanged(this, e);
                 }
             }
         }
@@ -164,9 +164,9 @@ namespace Lorvara.CellbeamModel.ModelData.Load
             set {
                 if (m_SafetyPartialSuperDeadFactor != value)
                 {
-                    var noobid = new LorvaraCellBeamChangeEventArgs(GetType(), __LoadCombSDF, m_SafetyPartialSuperDeadFactor, value, true);
+                    var e = new LorvaraCellBeamChangeEventArgs(GetType(), __LoadCombSDF, m_SafetyPartialSuperDeadFactor, value, true);
                     m_SafetyPartialSuperDeadFactor = value;
-                    OnChanged(this, noobid);
+                    OnChanged(this, e);
                 }
             }
         }
@@ -179,9 +179,9 @@ namespace Lorvara.CellbeamModel.ModelData.Load
             set {
                 if (m_SafetyPartialNormalSnowFactor != value)
                 {
-                    var noobid = new LorvaraCellBeamChangeEventArgs(GetType(), __LoadCombNSNF, m_SafetyPartialNormalSnowFactor, value, true);
+                    var e = new LorvaraCellBeamChangeEventArgs(GetType(), __LoadCombNSNF, m_SafetyPartialNormalSnowFactor, value, true);
                     m_SafetyPartialNormalSnowFactor = value;
-                    OnChanged(this, noobid);
+                    OnChanged(this, e);
                 }
             }
         }
@@ -194,9 +194,9 @@ namespace Lorvara.CellbeamModel.ModelData.Load
             set {
                 if (m_SafetyPartialExceptionalSnowFactor != value)
                 {
-                    var noobid = new LorvaraCellBeamChangeEventArgs(GetType(), __LoadCombESNF, m_SafetyPartialExceptionalSnowFactor, value, true);
+                    var e = new LorvaraCellBeamChangeEventArgs(GetType(), __LoadCombESNF, m_SafetyPartialExceptionalSnowFactor, value, true);
                     m_SafetyPartialExceptionalSnowFactor = value;
-                    OnChanged(this, noobid);
+                    OnChanged(this, e);
                 }
             }
         }
@@ -209,9 +209,9 @@ namespace Lorvara.CellbeamModel.ModelData.Load
             set {
                 if (m_SafetyPartialWindUpFactor != value)
                 {
-                    var noobid = new LorvaraCellBeamChangeEventArgs(GetType(), __LoadCombWUF, m_SafetyPartialWindUpFactor, value, true);
+                    var e = new LorvaraCellBeamChangeEventArgs(GetType(), __LoadCombWUF, m_SafetyPartialWindUpFactor, value, true);
                     m_SafetyPartialWindUpFactor = value;
-                    OnChanged(this, noobid);
+                    OnChanged(this, e);
                 }
             }
         }
@@ -224,9 +224,9 @@ namespace Lorvara.CellbeamModel.ModelData.Load
             set {
                 if (m_SafetyPartialWindDownFactor != value)
                 {
-                    var noobid = new LorvaraCellBeamChangeEventArgs(GetType(), __LoadCombWDF, m_SafetyPartialWindDownFactor, value, true);
+                    var e = new LorvaraCellBeamChangeEventArgs(GetType(), __LoadCombWDF, m_SafetyPartialWindDownFactor, value, true);
                     m_SafetyPartialWindDownFactor = value;
-                    OnChanged(this, noobid);
+                    OnChanged(this, e);
                 }
             }
         }
@@ -239,9 +239,9 @@ namespace Lorvara.CellbeamModel.ModelData.Load
             set {
                 if (m_UseMinDeadLoad != value)
                 {
-                    var noobid = new LorvaraCellBeamChangeEventArgs(GetType(), __LoadCombMinD, m_UseMinDeadLoad, value, true);
+                    var e = new LorvaraCellBeamChangeEventArgs(GetType(), __LoadCombMinD, m_UseMinDeadLoad, value, true);
                     m_UseMinDeadLoad = value;
-                    OnChanged(this, noobid);
+                    OnChanged(this, e);
                 }
             }
         }
