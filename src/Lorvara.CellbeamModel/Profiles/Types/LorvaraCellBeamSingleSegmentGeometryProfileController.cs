@@ -1850,17 +1850,17 @@ namespace Lorvara.CellbeamModel.ModelData.Profiles.Types
             // later Update runs.
             if (!CallUpdate)
                 return;
-            double springyS = Spacing;
-            double springylOp = Diameter;
+            double pitch = Spacing;
+            double openingDiameter = Diameter;
             if (!UniformSpacing)
             {
                 // Without uniform spacing, the pitch is taken from the gap between the last two
                 // openings. This only happens when there are more than two openings; otherwise
                 // Spacing is used.
-                springyS = (Openings.Count > 2) ? Openings[Openings.Count - 1].DistanceFromLeft - Openings[Openings.Count - 2].DistanceFromLeft : Spacing;
+                pitch = (Openings.Count > 2) ? Openings[Openings.Count - 1].DistanceFromLeft - Openings[Openings.Count - 2].DistanceFromLeft : Spacing;
                 // Without uniform spacing, the opening size comes from the last opening once there
                 // is more than one. Every repositioned opening below is then given this size.
-                springylOp = Openings.Count > 1 ? Openings[Openings.Count - 1].Diameter : Diameter;
+                openingDiameter = Openings.Count > 1 ? Openings[Openings.Count - 1].Diameter : Diameter;
             }
             // The cached length is cleared before the early return on a zero or negative span.
             // This makes the next read of Length recalculate it, or give 0 when the span is 0.
@@ -1874,7 +1874,7 @@ namespace Lorvara.CellbeamModel.ModelData.Profiles.Types
                 // the far end, less half an opening. Example: length 10000, first distance 500,
                 // opening 400, spacing 600 gives ceil((10000 - 500 - 200) / 600) = ceil(15.5) =
                 // 16.
-                m_MaxOpeningsPossible = (int)Math.Ceiling((length - FirstWebOpeningDistanceToLeftSupport - (springylOp / 2)) / springyS);
+                m_MaxOpeningsPossible = (int)Math.Ceiling((length - FirstWebOpeningDistanceToLeftSupport - (openingDiameter / 2)) / pitch);
 
                 // Each elongated opening takes up the pitch of extra openings and so lowers the
                 // capacity. A two-cell type removes one slot and a toothed three-cell type removes
@@ -1924,7 +1924,7 @@ namespace Lorvara.CellbeamModel.ModelData.Profiles.Types
                     if (Openings[opLocIndex - 1].Type == LorvaraWebOpeningType.Circular ||
                         Openings[opLocIndex - 1].Type == LorvaraWebOpeningType.Rectangular)
                     {
-                        currentOpDisFromLeft = Openings[opLocIndex - 1].DistanceFromLeft + springyS;
+                        currentOpDisFromLeft = Openings[opLocIndex - 1].DistanceFromLeft + pitch;
                     }
                     else if (Openings[opLocIndex - 1].Type == LorvaraWebOpeningType.Elongated3CellElongated)
                     {
@@ -1932,14 +1932,14 @@ namespace Lorvara.CellbeamModel.ModelData.Profiles.Types
                         // past that opening's stored position. That stored position was already
                         // moved half a pitch to its centre. With pitch 600 the next opening is 900
                         // beyond the centre.
-                        currentOpDisFromLeft = Openings[opLocIndex - 1].DistanceFromLeft + springyS + (springyS / 2);
+                        currentOpDisFromLeft = Openings[opLocIndex - 1].DistanceFromLeft + pitch + (pitch / 2);
                     }
                     else if (Openings[opLocIndex - 1].Type == LorvaraWebOpeningType.Elongated3CellToothed)
                     {
                         // An opening that follows a three-cell toothed opening sits 2 pitches past
                         // the toothed opening's centre. The toothed centre itself was already
                         // moved one pitch from its start.
-                        currentOpDisFromLeft = Openings[opLocIndex - 1].DistanceFromLeft + (2 * springyS);
+                        currentOpDisFromLeft = Openings[opLocIndex - 1].DistanceFromLeft + (2 * pitch);
                     }
                 }
 
@@ -1948,13 +1948,13 @@ namespace Lorvara.CellbeamModel.ModelData.Profiles.Types
                     // Don't need to check later for ring stiffness because this data
                     // is copied from previous openings to the new ones as it generates them.
                     ((LorvaraCellBeamCircularWebOpening)Openings[opLocIndex]).UpdateData(currentOpDisFromLeft,
-                                                springylOp, InfilStiffThk, InfilStiffGrade,
+                                                openingDiameter, InfilStiffThk, InfilStiffGrade,
                                                 RingStiffWidth, RingStiffThk, RingStiffGrade);
                 }
                 else if (Openings[opLocIndex].Type == LorvaraWebOpeningType.Rectangular)
                 {
-                    Openings[opLocIndex].Diameter = springylOp;
-                    Openings[opLocIndex].Length = springylOp;
+                    Openings[opLocIndex].Diameter = openingDiameter;
+                    Openings[opLocIndex].Length = openingDiameter;
                     Openings[opLocIndex].DistanceFromLeft = currentOpDisFromLeft;
                 }
                 else if (Openings[opLocIndex].Type == LorvaraWebOpeningType.Elongated3CellElongated)
@@ -1963,20 +1963,20 @@ namespace Lorvara.CellbeamModel.ModelData.Profiles.Types
                     // place a circular opening would occupy. Its length spans one pitch plus one
                     // opening. Example: pitch 600 and opening 400 give length 1000, centred 300
                     // further on.
-                    currentOpDisFromLeft += (springyS) / 2;
+                    currentOpDisFromLeft += (pitch) / 2;
                     Openings[opLocIndex].DistanceFromLeft = currentOpDisFromLeft;
-                    Openings[opLocIndex].Diameter = springylOp;
-                    Openings[opLocIndex].Length = springyS + springylOp;
+                    Openings[opLocIndex].Diameter = openingDiameter;
+                    Openings[opLocIndex].Length = pitch + openingDiameter;
                 }
                 else if (Openings[opLocIndex].Type == LorvaraWebOpeningType.Elongated3CellToothed)
                 {
                     // A three-cell toothed opening is stored at its middle cell, one pitch past
                     // the start. Its length is two pitches plus one opening. Example: pitch 600
                     // and opening 400 give length 1600.
-                    currentOpDisFromLeft += (springyS);
+                    currentOpDisFromLeft += (pitch);
                     Openings[opLocIndex].DistanceFromLeft = currentOpDisFromLeft;
-                    Openings[opLocIndex].Diameter = springylOp;
-                    Openings[opLocIndex].Length = (2 * springyS) + springylOp;
+                    Openings[opLocIndex].Diameter = openingDiameter;
+                    Openings[opLocIndex].Length = (2 * pitch) + openingDiameter;
                 }
                 else
                 {
