@@ -1827,15 +1827,15 @@ namespace Lorvara.CellbeamModel.ModelData.Profiles.Types
         {
             foreach (LorvaraCellBeamWebOpeningBase op in Openings)
             {
-                int nThermalArcPostsEnd = 0;
+                int extraCells = 0;
                 if (op.Type == LorvaraWebOpeningType.Elongated3CellElongated)
-                    nThermalArcPostsEnd = 1;
+                    extraCells = 1;
                 if (op.Type == LorvaraWebOpeningType.Elongated3CellToothed)
-                    nThermalArcPostsEnd = 2;
+                    extraCells = 2;
                 // The opening length is reset to one opening plus one pitch for each extra cell: 0
                 // for a single opening, 1 for two-cell, 2 for three-cell. Example: opening 400 and
                 // pitch 600 give 400, 1000 or 1600. Positions are not touched.
-                double length = Diameter + (Spacing * nThermalArcPostsEnd);
+                double length = Diameter + (Spacing * extraCells);
                 op.Length = length;
             }
         }
