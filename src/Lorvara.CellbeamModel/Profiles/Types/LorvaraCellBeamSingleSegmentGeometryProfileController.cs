@@ -2059,7 +2059,7 @@ namespace Lorvara.CellbeamModel.ModelData.Profiles.Types
                                                           out double mass, out double Am_surf, out double A_surf)
         {
             double sectionAreaSum = 0;
-            double geHoleVolume = 0;
+            double holeVolume = 0;
             double topflangeWidth = ((LorvaraCellBeamUCrossSec)m_UnderlyingObject.TopSide.CorssSection).WidthOfSection;
             double topflangeThk = ((LorvaraCellBeamUCrossSec)m_UnderlyingObject.TopSide.CorssSection).ThicknessOfFlange;
             double topradius = ((LorvaraCellBeamUCrossSec)m_UnderlyingObject.TopSide.CorssSection).Radius;
@@ -2122,7 +2122,7 @@ namespace Lorvara.CellbeamModel.ModelData.Profiles.Types
                         // Hole volumes are kept as signed contributions, with openings negative
                         // and stiffener plates positive, using the average of the two web
                         // thicknesses.
-                        geHoleVolume += -Math.PI * Math.Pow(dia, 2) / 4 * ((topwebThk + botwebThk) / 2);
+                        holeVolume += -Math.PI * Math.Pow(dia, 2) / 4 * ((topwebThk + botwebThk) / 2);
                         // A circular hole removes both web faces (2 · pi d²/4) and adds its bore
                         // surface, taken as half the circumference times the summed web
                         // thicknesses.
@@ -2137,7 +2137,7 @@ namespace Lorvara.CellbeamModel.ModelData.Profiles.Types
                             {
                                 // A rigid-1 infill fills the whole opening disc at plate
                                 // thickness. Other infill types add half of that volume.
-                                geHoleVolume += Math.PI * Math.Pow(dia, 2) / 4 *
+                                holeVolume += Math.PI * Math.Pow(dia, 2) / 4 *
                                         (circularWebOpening.InfilStiff.Thickness);
                                 A_surf += 2 * (Math.PI * Math.Pow(dia, 2) / 4) -
                                                     ((Math.PI * dia) * (
@@ -2145,7 +2145,7 @@ namespace Lorvara.CellbeamModel.ModelData.Profiles.Types
                             }
                             else
                             {
-                                geHoleVolume += Math.PI * Math.Pow(dia, 2) / 4 *
+                                holeVolume += Math.PI * Math.Pow(dia, 2) / 4 *
                                         ((circularWebOpening.InfilStiff.Thickness) / 2);
                                 A_surf +=
                                     (Math.PI * Math.Pow(dia, 2) / 4) +
@@ -2156,7 +2156,7 @@ namespace Lorvara.CellbeamModel.ModelData.Profiles.Types
 
                         if (circularWebOpening.HasRingStiff())
                         {
-                            geHoleVolume += (2 * Math.PI * dia) * circularWebOpening.RingStiff.Thickness *
+                            holeVolume += (2 * Math.PI * dia) * circularWebOpening.RingStiff.Thickness *
                                             circularWebOpening.RingStiff.Width;
                             A_surf +=
                                 ((2 * Math.PI * dia) - (2 * Math.PI * circularWebOpening.RingStiff.Thickness)) *
@@ -2169,7 +2169,7 @@ namespace Lorvara.CellbeamModel.ModelData.Profiles.Types
                     {
                         double dia = opening.Diameter;
                         double length1 = opening.Length;
-                        geHoleVolume += -(length1 * dia) * ((topwebThk + botwebThk) / 2);
+                        holeVolume += -(length1 * dia) * ((topwebThk + botwebThk) / 2);
                         A_surf += -(2 * (length1 * dia)) + ((dia + length1) * (topwebThk + botwebThk));
                     }
                     else if (opening.Type == LorvaraWebOpeningType.Elongated3CellElongated ||
@@ -2181,7 +2181,7 @@ namespace Lorvara.CellbeamModel.ModelData.Profiles.Types
                         double diffFromOpCentreToOpCentre = (opening.Type == LorvaraWebOpeningType.Elongated3CellElongated) ? Spacing : Spacing * 2.0;
 
                         // Web Area
-                        geHoleVolume += -(diffFromOpCentreToOpCentre * dia + Math.PI * Math.Pow(dia, 2) / 4) * ((topwebThk + botwebThk) / 2);
+                        holeVolume += -(diffFromOpCentreToOpCentre * dia + Math.PI * Math.Pow(dia, 2) / 4) * ((topwebThk + botwebThk) / 2);
                         A_surf += -(2 * (Math.PI * Math.Pow(dia, 2) / 4 + (diffFromOpCentreToOpCentre * dia))) +
                                               ((Math.PI * dia / 2 + diffFromOpCentreToOpCentre) * (topwebThk + botwebThk));
 
@@ -2202,8 +2202,8 @@ namespace Lorvara.CellbeamModel.ModelData.Profiles.Types
                             double btmPlateWidth = elongatedWebOpening.HorizStiff.BtmPlate.Width;
 
                             // Volumes
-                            geHoleVolume += (topPlateWidth * topPlateThk) * topAppliedSides * (distEndOfTopPlate);
-                            geHoleVolume += (btmPlateWidth * btmPlateThk) * btmAppliedSides * (distEndOfTopPlate);
+                            holeVolume += (topPlateWidth * topPlateThk) * topAppliedSides * (distEndOfTopPlate);
+                            holeVolume += (btmPlateWidth * btmPlateThk) * btmAppliedSides * (distEndOfTopPlate);
 
                             A_surf += ((distEndOfTopPlate * topPlateWidth) + (topPlateThk * topPlateWidth)) * topAppliedSides * 2;
                             A_surf += ((distEndOfTopPlate * btmPlateWidth) + (btmPlateThk * btmPlateWidth)) * btmAppliedSides * 2;
@@ -2223,7 +2223,7 @@ namespace Lorvara.CellbeamModel.ModelData.Profiles.Types
             double crossSectionalAvgArea = sectionAreaSum / locCount;
             // The net hole volume is spread over Span rather than over Length before it is added
             // to the average solid area per unit length.
-            double holeVolumePerLength = geHoleVolume / Span;
+            double holeVolumePerLength = holeVolume / Span;
             // Density times the area per unit length is divided by 1,000,000 to give the mass
             // figure. The units depend on the units of steelDensity.
             mass = (steelDensity * (crossSectionalAvgArea + holeVolumePerLength)) / (1000 * 1000); // in kilo
