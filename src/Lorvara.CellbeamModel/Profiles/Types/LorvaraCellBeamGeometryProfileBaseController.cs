@@ -123,10 +123,10 @@ namespace Lorvara.CellbeamModel.ModelData.Profiles.Types
 			if (this.Mass == 0)
 			{
 				// One calculation fills all three caches, so the other getters reuse it.
-				CalcMassAndSurface(steelDensity, out double mess, out double Am, out double A);
+				CalcMassAndSurface(steelDensity, out double mass, out double Am, out double A);
 				MeanSurfaceArea = Am;
 				SurfaceArea = A;
-				Mass = mess;
+				Mass = mass;
 			}
 			return Mass;
 		}
@@ -135,10 +135,10 @@ namespace Lorvara.CellbeamModel.ModelData.Profiles.Types
 		{
 			if (MeanSurfaceArea == 0)
 			{
-				CalcMassAndSurface(steelDensity, out double mess, out double Am, out double A);
+				CalcMassAndSurface(steelDensity, out double mass, out double Am, out double A);
 				MeanSurfaceArea = Am;
 				SurfaceArea = A;
-				Mass = mess;
+				Mass = mass;
 			}
 			return MeanSurfaceArea;
 		}
@@ -147,10 +147,10 @@ namespace Lorvara.CellbeamModel.ModelData.Profiles.Types
 		{
 			if (SurfaceArea == 0)
 			{
-				CalcMassAndSurface(steelDensity, out double mes, out double Am, out double A);
+				CalcMassAndSurface(steelDensity, out double mass, out double Am, out double A);
 				MeanSurfaceArea = Am;
 				SurfaceArea = A;
-				Mass = mes;
+				Mass = mass;
 			}
 			return SurfaceArea;
 		}
