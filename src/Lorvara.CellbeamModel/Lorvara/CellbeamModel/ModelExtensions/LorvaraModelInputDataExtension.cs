@@ -2393,8 +2393,8 @@ namespace Lorvara.CellbeamModel.ModelExtensions
                 // each side. For a 400 mm opening at 600 mm pitch that is min(300, 250) = 250 mm,
                 // so an opening centred at 3000 covers 2750 to 3250. The opening centre is read
                 // from d_R[i + 1], one position ahead of the opening index i.
-                double mollLHS = d_R[i + 1] - Math.Min(pitch / 2.0, diam / 2.0 + 50.0);
-                double mollRHS = d_R[i + 1] + Math.Min(pitch / 2.0, diam / 2.0 + 50.0);
+                double zoneLeft = d_R[i + 1] - Math.Min(pitch / 2.0, diam / 2.0 + 50.0);
+                double zoneRight = d_R[i + 1] + Math.Min(pitch / 2.0, diam / 2.0 + 50.0);
                 double xc = d_R[i + 1];
                 LorvaraCellBeamWebOpeningBase opening = geoProfile.Openings[i];
                 if (opening.Type == LorvaraWebOpeningType.Circular)
@@ -2405,8 +2405,8 @@ namespace Lorvara.CellbeamModel.ModelExtensions
                         // A secondary beam counts when it lands inside the zone. The opening
                         // centre itself is included from both sides, and the two zone edges are
                         // excluded.
-                        if ((secBeam.Location > mollLHS && secBeam.Location <= xc) ||
-                            (secBeam.Location >= xc && secBeam.Location < mollRHS))
+                        if ((secBeam.Location > zoneLeft && secBeam.Location <= xc) ||
+                            (secBeam.Location >= xc && secBeam.Location < zoneRight))
                         {
                             // This sets the stiffener on the profile directly. The method's effect
                             // is this change to the model, not the list it returns.
@@ -2422,7 +2422,7 @@ namespace Lorvara.CellbeamModel.ModelExtensions
                         {
                             continue;
                         }
-                        if (pointLoads[j].Location > mollLHS && pointLoads[j].Location < mollRHS)
+                        if (pointLoads[j].Location > zoneLeft && pointLoads[j].Location < zoneRight)
                         {
                             double b = geoProfile.GetTopSecPy();
                             double zx = geoProfile.GetTopDepthAt(opening.DistanceFromLeft);
@@ -2452,8 +2452,8 @@ namespace Lorvara.CellbeamModel.ModelExtensions
                             for (int k = j + 1; k < numPointLoads; k++)
                             {
                                 if (pointLoads[k].LoadType == LorvaraLoadType.Point &&
-                                    pointLoads[k].Location > mollLHS &&
-                                    pointLoads[k].Location < mollRHS)
+                                    pointLoads[k].Location > zoneLeft &&
+                                    pointLoads[k].Location < zoneRight)
                                 {
                                     point += pointLoads[k].Value;
                                 }
