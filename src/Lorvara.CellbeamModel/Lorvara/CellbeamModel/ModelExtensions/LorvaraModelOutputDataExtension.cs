@@ -2000,18 +2000,18 @@ namespace Lorvara.CellbeamModel.ModelExtensions
         /// The GetSecs.
         /// </summary>
         /// <param name="chkCol">The <see cref="LorvaraCheckCollectionOutputBag"/>.</param>
-        /// <param name="sceMode">The <see cref="LorvaraSecMode"/>.</param>
+        /// <param name="secMode">The <see cref="LorvaraSecMode"/>.</param>
         /// <returns>The <see cref="LorvaraCrossSecOutput[]"/>.</returns>
-        public static LorvaraCrossSecOutput[] GetSecs(this LorvaraCheckCollectionOutputBag chkCol, LorvaraSecMode sceMode)
+        public static LorvaraCrossSecOutput[] GetSecs(this LorvaraCheckCollectionOutputBag chkCol, LorvaraSecMode secMode)
         {
             // Any mode other than Opening or Additional returns every cross section, in the stored
             // order.
             LorvaraCrossSecOutput[] secs = chkCol.CrossSecData.ToArray();
-            if (sceMode == LorvaraSecMode.Opening)
+            if (secMode == LorvaraSecMode.Opening)
             {
                 secs = chkCol.OpeningSections();
             }
-            else if (sceMode == LorvaraSecMode.Additional)
+            else if (secMode == LorvaraSecMode.Additional)
             {
                 secs = chkCol.AdditionalSections();
             }
@@ -2049,12 +2049,12 @@ namespace Lorvara.CellbeamModel.ModelExtensions
         /// OutputSecs.
         /// </summary>
         /// <param name="chkCol">The <see cref="LorvaraCheckCollectionOutputBag"/>.</param>
-        /// <param name="sceMode">The <see cref="LorvaraSecMode"/>.</param>
+        /// <param name="secMode">The <see cref="LorvaraSecMode"/>.</param>
         /// <param name="includeEndSec">The <see cref="bool"/>.</param>
         /// <returns>The <see cref="LorvaraCrossSecOutput[]"/>.</returns>
-        public static LorvaraCrossSecOutput[] OutputSecs(this LorvaraCheckCollectionOutputBag chkCol, LorvaraSecMode sceMode, bool includeEndSec = true)
+        public static LorvaraCrossSecOutput[] OutputSecs(this LorvaraCheckCollectionOutputBag chkCol, LorvaraSecMode secMode, bool includeEndSec = true)
         {
-            LorvaraCrossSecOutput[] secs = chkCol.GetSecs(sceMode);
+            LorvaraCrossSecOutput[] secs = chkCol.GetSecs(secMode);
             // Sections that are not end sections are always kept. End sections are kept only when
             // includeEndSec is true.
             return secs.Where(x => !x.IsEndSection || x.IsEndSection == includeEndSec).ToArray();
