@@ -1733,8 +1733,8 @@ namespace Lorvara.CellbeamModel.ModelExtensions
             // + 15 − 20 = 5.
             double camber = model.Precamber;
             double deltaW = chkCol.Def.deltaW;
-            double delatCom = chkCol.Def.deltaCom;
-            return deltaW + delatCom - camber;
+            double deltaCom = chkCol.Def.deltaCom;
+            return deltaW + deltaCom - camber;
         }
 
         /// <summary>
