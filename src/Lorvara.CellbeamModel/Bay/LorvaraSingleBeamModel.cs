@@ -1104,7 +1104,7 @@ namespace Lorvara.CellbeamModel.ModelData.Bay
         {
             using (MemoryStream ms = new MemoryStream())
             {
-                string olsSerializationGUID = to_model.SerializableGUID;
+                string oldSerializationGUID = to_model.SerializableGUID;
                 Lorvara.Serialization.LorvaraSerializationManager.Save(this, Lorvara.Serialization.LorvaraSerializationManager.LorvaraSerializationType.Xml, "ModelData", ms);
 
                 // The stream must be rewound after Save. Otherwise Load would start reading at the
@@ -1113,7 +1113,7 @@ namespace Lorvara.CellbeamModel.ModelData.Bay
 
                 Lorvara.Serialization.LorvaraSerializationManager.Load<LorvaraSingleBeamModel>(ms, Lorvara.Serialization.LorvaraSerializationManager.LorvaraSerializationType.Xml,
                     "ModelData", to_model);
-                to_model.SerializableGUID = olsSerializationGUID;
+                to_model.SerializableGUID = oldSerializationGUID;
                 ms.Close();
             }
         }
