@@ -504,8 +504,7 @@ namespace Lorvara.CellbeamModel.ModelData.Profiles.Types
         /// </summary>
         private static double CalcTheta(double deepDepth, double shallowDepth, double L)
         {
-            double theta = Math.Atan((deepDepth - shallowDepth) / 2 / L) * 180 / Math.PI;
-            return theta;
+            return Math.Atan((deepDepth - shallowDepth) / 2 / L) * 180 / Math.PI;
         }
         /// <summary>
         /// Picks the entry with the smallest deep depth, the first one when equal. Throws when the

@@ -1108,8 +1108,7 @@ namespace Lorvara.CellbeamModel.ModelExtensions
             int s2 = (model.Side2Perpendicular ? 1 : 0);
             side1Spacing = s1 * side1Spacing;
             side2Spacing = s2 * side2Spacing;
-            var _area = side1Spacing + side2Spacing;
-            return _area;
+            return side1Spacing + side2Spacing;
         }
         /// <summary>
         /// This is the gross tributary area: half spacings on both sides times the span.
@@ -1122,8 +1121,7 @@ namespace Lorvara.CellbeamModel.ModelExtensions
             double span = model.GetSpan();
             double side1Area = side1Spacing * span;
             double side2Area = side2Spacing * span;
-            var _area = side1Area + side2Area;
-            return _area;
+            return side1Area + side2Area;
         }
         public static double GetBeamActualLoadedArea(this LorvaraSingleBeamModel model)
         {
@@ -1166,8 +1164,7 @@ namespace Lorvara.CellbeamModel.ModelExtensions
             }
             double side1Area = s1 * side1Spacing * s1L;
             double side2Area = s2 * side2Spacing * s2L;
-            var _area = side1Area + side2Area;
-            return _area;
+            return side1Area + side2Area;
         }
 
         public static double GetBeamSpacing(this LorvaraSingleBeamModel model)
