@@ -62,7 +62,7 @@ namespace Lorvara.CellbeamModel.ModelData.Profiles
                     ((4 - Math.PI) * mRadius * mRadius);
                 // The result is recomputed on every read and stored in m_Mass, so the stored value
                 // always reflects the current dimensions.
-                m_Mass=(area * 7850) / 1000000;
+                m_Mass=(area * LorvaraConstants.STEELDENSITY) / 1000000;
                 return (double)m_Mass;
             }
         }
