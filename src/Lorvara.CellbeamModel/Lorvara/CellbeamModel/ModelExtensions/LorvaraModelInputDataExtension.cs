@@ -2566,8 +2566,8 @@ namespace Lorvara.CellbeamModel.ModelExtensions
             // Horizontal support forces are factored per source and summed. Exact cancellation to
             // zero counts as no axial force.
             double Fy_0 = model.CellBeam.HorizForce_construction.Value, Fy_dead = model.CellBeam.HorizForce_dead.Value, Fy_live = model.CellBeam.HorizForce_live.Value, Fy_normSnow = model.CellBeam.HorizForce_NoramlSnow.Value, Fy_exSnow = model.CellBeam.HorizForce_ExSnow.Value, Fy_superdead = model.CellBeam.HorizForce_superdead.Value, Fy_winddwon = model.CellBeam.HorizForce_winddown.Value, Fy_windup = model.CellBeam.HorizForce_windup.Value;
-            LorvaraLoadCombination tBb = (LorvaraLoadCombination)model.LoadCases[loadComb].LoadCombination;
-            double gfLive = tBb.SafetyPartialLiveFactor, gfDead = tBb.SafetyPartialDeadFactor, gfPartialLive = tBb.SafetyPartialLiveFactor, gfNormSnow = tBb.SafetyPartialNormalSnowFactor, gfExSnow = tBb.SafetyPartialExceptionalSnowFactor, gfSuperDead = tBb.SafetyPartialSuperDeadFactor, gfWindDown = tBb.SafetyPartialWindDownFactor, gfWindUp = tBb.SafetyPartialWindUpFactor;
+            LorvaraLoadCombination comb = (LorvaraLoadCombination)model.LoadCases[loadComb].LoadCombination;
+            double gfLive = comb.SafetyPartialLiveFactor, gfDead = comb.SafetyPartialDeadFactor, gfPartialLive = comb.SafetyPartialLiveFactor, gfNormSnow = comb.SafetyPartialNormalSnowFactor, gfExSnow = comb.SafetyPartialExceptionalSnowFactor, gfSuperDead = comb.SafetyPartialSuperDeadFactor, gfWindDown = comb.SafetyPartialWindDownFactor, gfWindUp = comb.SafetyPartialWindUpFactor;
 
             if ((Fy_0 * gfLive) + (Fy_dead * gfDead) + (Fy_live * gfPartialLive) + (Fy_normSnow * gfNormSnow) + (Fy_exSnow * gfExSnow) + (Fy_superdead * gfSuperDead) + (Fy_winddwon * gfWindDown) + (Fy_windup * gfWindUp) == 0)
             {
