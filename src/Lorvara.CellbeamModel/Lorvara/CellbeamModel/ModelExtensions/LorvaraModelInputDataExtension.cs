@@ -118,9 +118,8 @@ namespace Lorvara.CellbeamModel.ModelExtensions
             {
                 foreach (var item in appliedLoads)
                 {
-                    // The cast to LorvaraLoadBase assumes every applied load derives from it.
                     // Loads that are zero in value do not count.
-                    if (((LorvaraLoadBase)(item)).LoadType == LorvaraLoadType.Torque &&
+                    if (item.LoadType == LorvaraLoadType.Torque &&
                         !item.IsZero())
                     {
                         return true;
