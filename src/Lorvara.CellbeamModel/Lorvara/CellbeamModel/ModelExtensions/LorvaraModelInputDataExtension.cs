@@ -118,9 +118,8 @@ namespace Lorvara.CellbeamModel.ModelExtensions
             {
                 foreach (var item in appliedLoads)
                 {
-                    // The cast to LorvaraLoadBase assumes every applied load derives from it.
                     // Loads that are zero in value do not count.
-                    if (((LorvaraLoadBase)(item)).LoadType == LorvaraLoadType.Torque &&
+                    if (item.LoadType == LorvaraLoadType.Torque &&
                         !item.IsZero())
                     {
                         return true;
@@ -1108,8 +1107,7 @@ namespace Lorvara.CellbeamModel.ModelExtensions
             int s2 = (model.Side2Perpendicular ? 1 : 0);
             side1Spacing = s1 * side1Spacing;
             side2Spacing = s2 * side2Spacing;
-            var _area = side1Spacing + side2Spacing;
-            return _area;
+            return side1Spacing + side2Spacing;
         }
         /// <summary>
         /// This is the gross tributary area: half spacings on both sides times the span.
@@ -1122,8 +1120,7 @@ namespace Lorvara.CellbeamModel.ModelExtensions
             double span = model.GetSpan();
             double side1Area = side1Spacing * span;
             double side2Area = side2Spacing * span;
-            var _area = side1Area + side2Area;
-            return _area;
+            return side1Area + side2Area;
         }
         public static double GetBeamActualLoadedArea(this LorvaraSingleBeamModel model)
         {
@@ -1166,8 +1163,7 @@ namespace Lorvara.CellbeamModel.ModelExtensions
             }
             double side1Area = s1 * side1Spacing * s1L;
             double side2Area = s2 * side2Spacing * s2L;
-            var _area = side1Area + side2Area;
-            return _area;
+            return side1Area + side2Area;
         }
 
         public static double GetBeamSpacing(this LorvaraSingleBeamModel model)
@@ -2393,8 +2389,8 @@ namespace Lorvara.CellbeamModel.ModelExtensions
                 // each side. For a 400 mm opening at 600 mm pitch that is min(300, 250) = 250 mm,
                 // so an opening centred at 3000 covers 2750 to 3250. The opening centre is read
                 // from d_R[i + 1], one position ahead of the opening index i.
-                double mollLHS = d_R[i + 1] - Math.Min(pitch / 2.0, diam / 2.0 + 50.0);
-                double mollRHS = d_R[i + 1] + Math.Min(pitch / 2.0, diam / 2.0 + 50.0);
+                double zoneLeft = d_R[i + 1] - Math.Min(pitch / 2.0, diam / 2.0 + 50.0);
+                double zoneRight = d_R[i + 1] + Math.Min(pitch / 2.0, diam / 2.0 + 50.0);
                 double xc = d_R[i + 1];
                 LorvaraCellBeamWebOpeningBase opening = geoProfile.Openings[i];
                 if (opening.Type == LorvaraWebOpeningType.Circular)
@@ -2405,8 +2401,8 @@ namespace Lorvara.CellbeamModel.ModelExtensions
                         // A secondary beam counts when it lands inside the zone. The opening
                         // centre itself is included from both sides, and the two zone edges are
                         // excluded.
-                        if ((secBeam.Location > mollLHS && secBeam.Location <= xc) ||
-                            (secBeam.Location >= xc && secBeam.Location < mollRHS))
+                        if ((secBeam.Location > zoneLeft && secBeam.Location <= xc) ||
+                            (secBeam.Location >= xc && secBeam.Location < zoneRight))
                         {
                             // This sets the stiffener on the profile directly. The method's effect
                             // is this change to the model, not the list it returns.
@@ -2422,7 +2418,7 @@ namespace Lorvara.CellbeamModel.ModelExtensions
                         {
                             continue;
                         }
-                        if (pointLoads[j].Location > mollLHS && pointLoads[j].Location < mollRHS)
+                        if (pointLoads[j].Location > zoneLeft && pointLoads[j].Location < zoneRight)
                         {
                             double b = geoProfile.GetTopSecPy();
                             double zx = geoProfile.GetTopDepthAt(opening.DistanceFromLeft);
@@ -2452,8 +2448,8 @@ namespace Lorvara.CellbeamModel.ModelExtensions
                             for (int k = j + 1; k < numPointLoads; k++)
                             {
                                 if (pointLoads[k].LoadType == LorvaraLoadType.Point &&
-                                    pointLoads[k].Location > mollLHS &&
-                                    pointLoads[k].Location < mollRHS)
+                                    pointLoads[k].Location > zoneLeft &&
+                                    pointLoads[k].Location < zoneRight)
                                 {
                                     point += pointLoads[k].Value;
                                 }
@@ -2569,8 +2565,8 @@ namespace Lorvara.CellbeamModel.ModelExtensions
             // Horizontal support forces are factored per source and summed. Exact cancellation to
             // zero counts as no axial force.
             double Fy_0 = model.CellBeam.HorizForce_construction.Value, Fy_dead = model.CellBeam.HorizForce_dead.Value, Fy_live = model.CellBeam.HorizForce_live.Value, Fy_normSnow = model.CellBeam.HorizForce_NoramlSnow.Value, Fy_exSnow = model.CellBeam.HorizForce_ExSnow.Value, Fy_superdead = model.CellBeam.HorizForce_superdead.Value, Fy_winddwon = model.CellBeam.HorizForce_winddown.Value, Fy_windup = model.CellBeam.HorizForce_windup.Value;
-            LorvaraLoadCombination tBb = (LorvaraLoadCombination)model.LoadCases[loadComb].LoadCombination;
-            double gfLive = tBb.SafetyPartialLiveFactor, gfDead = tBb.SafetyPartialDeadFactor, gfPartialLive = tBb.SafetyPartialLiveFactor, gfNormSnow = tBb.SafetyPartialNormalSnowFactor, gfExSnow = tBb.SafetyPartialExceptionalSnowFactor, gfSuperDead = tBb.SafetyPartialSuperDeadFactor, gfWindDown = tBb.SafetyPartialWindDownFactor, gfWindUp = tBb.SafetyPartialWindUpFactor;
+            LorvaraLoadCombination comb = (LorvaraLoadCombination)model.LoadCases[loadComb].LoadCombination;
+            double gfLive = comb.SafetyPartialLiveFactor, gfDead = comb.SafetyPartialDeadFactor, gfPartialLive = comb.SafetyPartialLiveFactor, gfNormSnow = comb.SafetyPartialNormalSnowFactor, gfExSnow = comb.SafetyPartialExceptionalSnowFactor, gfSuperDead = comb.SafetyPartialSuperDeadFactor, gfWindDown = comb.SafetyPartialWindDownFactor, gfWindUp = comb.SafetyPartialWindUpFactor;
 
             if ((Fy_0 * gfLive) + (Fy_dead * gfDead) + (Fy_live * gfPartialLive) + (Fy_normSnow * gfNormSnow) + (Fy_exSnow * gfExSnow) + (Fy_superdead * gfSuperDead) + (Fy_winddwon * gfWindDown) + (Fy_windup * gfWindUp) == 0)
             {
