@@ -28,7 +28,7 @@ namespace Lorvara.CellbeamSerialization
       LorvaraCellBeamProject project = null;
       //Could do this by testing against the files xsd, but this should be quicker
       bool parse = false;
-      LorvaraCellbeamFileInfo fileInfo = new LorvaraCellbeamFileInfo() { FileSerializationVersion = "1.0" };
+      LorvaraCellbeamFileInfo fileInfo = new LorvaraCellbeamFileInfo() { FileSerializationVersion = LorvaraCellbeamSerializationManager.SerializationVersion1 };
       XmlTextReader test = new XmlTextReader(filename);
       // A null resolver keeps external resources such as DTDs from being fetched while the root is
       // probed.
@@ -151,7 +151,7 @@ namespace Lorvara.CellbeamSerialization
         project.OverrideModified(false);
       }
       //Make sure old version check done before we upgrade the log object
-      if (fileInfo.FileSerializationVersion == "1.0")
+      if (fileInfo.FileSerializationVersion == LorvaraCellbeamSerializationManager.SerializationVersion1)
       {
         try
         {
