@@ -63,7 +63,7 @@ namespace Lorvara.CellbeamSerialization
         LorvaraCellbeamXmlProjectHandler.Load(project, filename);
         // The legacy XML is updated as serialization version "1.0" with the software version and
         // build of its root, and the upgrade messages are discarded.
-        var upgradeLog2 = LorvaraProjectFileUpdateHelper.Update(project, fileInfo);
+        LorvaraProjectFileUpdateHelper.Update(project, fileInfo);
       }
       else
       {

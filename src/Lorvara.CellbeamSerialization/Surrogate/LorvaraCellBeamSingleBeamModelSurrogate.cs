@@ -76,7 +76,7 @@ namespace Lorvara.CellbeamSerialization.Surrogate
 
          // The version string is read only to keep the stream position in step with what WriteData
          // writes first.
-         string version = r.ReadString("Version");
+         r.ReadString("Version");
 
          // Initiating stays true while fields are assigned and is cleared only at the end, so it
          // brackets every property set during the load.
