@@ -48,8 +48,8 @@ namespace Lorvara.CellbeamSerialization.Surrogate
 			lorvaraBeamElement.GeometryProfile = (LorvaraCellBeamSingleSegmentGeometryProfileController)r.ReadObject("GeometryProfile");
 			// SupportOffset sits between GeometryProfile and the load collection in the stream.
 			// Moving either side breaks existing files.
-			double num = r.ReadDouble("SupportOffset");
-			((LorvaraCellBeamSingleSegmentGeometryProfileController)lorvaraBeamElement.GeometryProfile).SupportOffset = num;
+			double supportOffset = r.ReadDouble("SupportOffset");
+			((LorvaraCellBeamSingleSegmentGeometryProfileController)lorvaraBeamElement.GeometryProfile).SupportOffset = supportOffset;
 			lorvaraBeamElement.Loads = (LorvaraObjCollectionBase<LorvaraLoadBase>)r.ReadObject("AdditionalLoadCollection");
 			lorvaraBeamElement.StudArrangement = (LorvaraStudArrangement)r.ReadObject("StudArrangement");
 			lorvaraBeamElement.HorizForce_dead = (LorvaraPointLoad)r.ReadObject("HorizForceDead");

@@ -33,22 +33,22 @@ namespace Lorvara.CellbeamSerialization.Surrogate
         /// <returns>Instance</returns>
         public override object ReadData(ILorvaraReader r, object graph)
         {
-            var aa = graph as LorvaraCellBeamProfileAutomateOptions;
+            var options = graph as LorvaraCellBeamProfileAutomateOptions;
             ReadVersion(r);
             // The three automation options are read in the same order WriteData writes them; the
             // file has no per-field lookup to correct a reordering.
-            aa.AutomatedDepthOption = (Core.Enums.LorvaraCellBeamAutomateOptions)r.ReadEnum(typeof(Core.Enums.LorvaraCellBeamAutomateOptions), "AutomatedDepthOption");
-            aa.AutomatedDiameterOption = (Core.Enums.LorvaraCellBeamAutomateOptions)r.ReadEnum(typeof(Core.Enums.LorvaraCellBeamAutomateOptions), "AutomatedDiameterOption");
-            aa.AutomatedPitchOption = (Core.Enums.LorvaraCellBeamAutomateOptions)r.ReadEnum(typeof(Core.Enums.LorvaraCellBeamAutomateOptions), "AutomatedPitchOption");
-            aa.AutomatedStatus = r.ReadBoolean("AutomatedStatus");
+            options.AutomatedDepthOption = (Core.Enums.LorvaraCellBeamAutomateOptions)r.ReadEnum(typeof(Core.Enums.LorvaraCellBeamAutomateOptions), "AutomatedDepthOption");
+            options.AutomatedDiameterOption = (Core.Enums.LorvaraCellBeamAutomateOptions)r.ReadEnum(typeof(Core.Enums.LorvaraCellBeamAutomateOptions), "AutomatedDiameterOption");
+            options.AutomatedPitchOption = (Core.Enums.LorvaraCellBeamAutomateOptions)r.ReadEnum(typeof(Core.Enums.LorvaraCellBeamAutomateOptions), "AutomatedPitchOption");
+            options.AutomatedStatus = r.ReadBoolean("AutomatedStatus");
 
             // The numeric targets follow the flags; adding a field means appending it to both
             // methods, guarded by a version check when reading.
-            aa.Depth = r.ReadDouble("Depth");
-            aa.Diameter = r.ReadDouble("Diameter");
-            aa.CellPitch = r.ReadDouble("CellPitch");
+            options.Depth = r.ReadDouble("Depth");
+            options.Diameter = r.ReadDouble("Diameter");
+            options.CellPitch = r.ReadDouble("CellPitch");
 
-            return aa;
+            return options;
         }
 
         /// <summary>
@@ -58,18 +58,18 @@ namespace Lorvara.CellbeamSerialization.Surrogate
         /// <param name="graph">The instance</param>
         public override void WriteData(ILorvaraWriter w, object graph)
         {
-            var aa = graph as LorvaraCellBeamProfileAutomateOptions;
+            var options = graph as LorvaraCellBeamProfileAutomateOptions;
 
             // This order is the file layout read by ReadData; changing it breaks every existing
             // file.
-            w.Write(aa.AutomatedDepthOption, "AutomatedDepthOption");
-            w.Write(aa.AutomatedDiameterOption, "AutomatedDiameterOption");
-            w.Write(aa.AutomatedPitchOption, "AutomatedPitchOption");
-            w.Write(aa.AutomatedStatus, "AutomatedStatus");
+            w.Write(options.AutomatedDepthOption, "AutomatedDepthOption");
+            w.Write(options.AutomatedDiameterOption, "AutomatedDiameterOption");
+            w.Write(options.AutomatedPitchOption, "AutomatedPitchOption");
+            w.Write(options.AutomatedStatus, "AutomatedStatus");
 
-            w.Write(aa.Depth, "Depth");
-            w.Write(aa.Diameter, "Diameter");
-            w.Write(aa.CellPitch, "CellPitch");
+            w.Write(options.Depth, "Depth");
+            w.Write(options.Diameter, "Diameter");
+            w.Write(options.CellPitch, "CellPitch");
         }
     }
 }

@@ -26,28 +26,28 @@ namespace Lorvara.CellbeamSerialization.Surrogate
 
         public override object ReadData(Serialization.IO.ILorvaraReader r, object graph)
         {
-            var atc = graph as LorvaraCellBeamModelReportSharedSettings;
+            var settings = graph as LorvaraCellBeamModelReportSharedSettings;
             // Four fields in a fixed order, the same order WriteData writes them.
             ReadVersion(r);
 
-            atc.IsSharedSettings = r.ReadBoolean("IsSharedSettings");
-            atc.IncludeBeamElevationGraphic = r.ReadBoolean("IncludeBeamElevationGraphic");
-            atc.IncludeShearConnectorArrangement = r.ReadBoolean("IncludeShearConnectorArrangement");
+            settings.IsSharedSettings = r.ReadBoolean("IsSharedSettings");
+            settings.IncludeBeamElevationGraphic = r.ReadBoolean("IncludeBeamElevationGraphic");
+            settings.IncludeShearConnectorArrangement = r.ReadBoolean("IncludeShearConnectorArrangement");
             // The enum is written by value name or number through the writer; renaming or
             // renumbering members can break older files.
-            atc.ReportOption = (LorvaraCellBeamReportingOptions)r.ReadEnum(typeof(LorvaraCellBeamReportingOptions), "ReportOption");
+            settings.ReportOption = (LorvaraCellBeamReportingOptions)r.ReadEnum(typeof(LorvaraCellBeamReportingOptions), "ReportOption");
 
-            return atc;
+            return settings;
         }
 
         public override void WriteData(ILorvaraWriter w, object graph)
         {
-            var atc = graph as LorvaraCellBeamModelReportSharedSettings;
+            var settings = graph as LorvaraCellBeamModelReportSharedSettings;
 
-            w.Write(atc.IsSharedSettings, "IsSharedSettings");
-            w.Write(atc.IncludeBeamElevationGraphic, "IncludeBeamElevationGraphic");
-            w.Write(atc.IncludeShearConnectorArrangement, "IncludeShearConnectorArrangement");
-            w.Write(atc.ReportOption, "ReportOption");
+            w.Write(settings.IsSharedSettings, "IsSharedSettings");
+            w.Write(settings.IncludeBeamElevationGraphic, "IncludeBeamElevationGraphic");
+            w.Write(settings.IncludeShearConnectorArrangement, "IncludeShearConnectorArrangement");
+            w.Write(settings.ReportOption, "ReportOption");
 
         }
     }

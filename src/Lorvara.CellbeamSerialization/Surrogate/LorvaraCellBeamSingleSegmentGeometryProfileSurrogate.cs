@@ -143,9 +143,9 @@ namespace Lorvara.CellbeamSerialization.Surrogate
          // Each opening is appended to Openings in the order it was written.
          for (int i = 0; i < totalOpenings; i++)
          {
-            LorvaraCellBeamWebOpeningBase T = (LorvaraCellBeamWebOpeningBase)r.ReadObject("WebOpening");
+            LorvaraCellBeamWebOpeningBase opening = (LorvaraCellBeamWebOpeningBase)r.ReadObject("WebOpening");
 
-            ((LorvaraCellBeamGeometryProfileBaseController) prof).Openings.Add(T);
+            ((LorvaraCellBeamGeometryProfileBaseController) prof).Openings.Add(opening);
          }
 
          // Updates are switched on only after every opening has been added.
