@@ -440,13 +440,13 @@ namespace Lorvara.CellbeamXMLSerialization
 				if (opening.HasHorizStiff())
 				{
 					openingXml.stif_Type = LorvaraXmlStiffTypes.HORIZPLATE;
-					var opn2 = ((LorvaraCellBeamElongatedWebOpening)opening);
-					openingXml.HorizPlateStiff.TopPlate_Width = opn2.HorizStiff.TopPlate.Width;
-					openingXml.HorizPlateStiff.TopPlate_Thk = opn2.HorizStiff.TopPlate.Thk;
-					openingXml.HorizPlateStiff.BtmPlate_Width = opn2.HorizStiff.BtmPlate.Width;
-					openingXml.HorizPlateStiff.BtmPlate_Thk = opn2.HorizStiff.BtmPlate.Thk;
-					openingXml.HorizPlateStiff.TopAppliedSides = opn2.HorizStiff.TopAppliedSides;
-					openingXml.HorizPlateStiff.BtmAppliedSides = opn2.HorizStiff.BtmAppliedSides;
+					var elongatedOpening = ((LorvaraCellBeamElongatedWebOpening)opening);
+					openingXml.HorizPlateStiff.TopPlate_Width = elongatedOpening.HorizStiff.TopPlate.Width;
+					openingXml.HorizPlateStiff.TopPlate_Thk = elongatedOpening.HorizStiff.TopPlate.Thk;
+					openingXml.HorizPlateStiff.BtmPlate_Width = elongatedOpening.HorizStiff.BtmPlate.Width;
+					openingXml.HorizPlateStiff.BtmPlate_Thk = elongatedOpening.HorizStiff.BtmPlate.Thk;
+					openingXml.HorizPlateStiff.TopAppliedSides = elongatedOpening.HorizStiff.TopAppliedSides;
+					openingXml.HorizPlateStiff.BtmAppliedSides = elongatedOpening.HorizStiff.BtmAppliedSides;
 				}
 			}
 			else if (opening.Type == LorvaraWebOpeningType.CIRCULAR)
