@@ -1011,12 +1011,12 @@ namespace Lorvara.CellbeamCbxFileHandler
         }
 
         /// <summary>
-        /// For section types whose bits lie within mask 12, table indices 32 and 33 are remapped to
-        /// 35 and 36. All other indices pass through unchanged.
+        /// For section types whose bits lie within the UC mask, table indices 32 and 33 are remapped
+        /// to 35 and 36. All other indices pass through unchanged.
         /// </summary>
         private static int GetCBXTableIndex(int index, LorvaraCrossSectionType secType)
         {
-            if ((int)secType == (int)(((int)secType) & 12))
+            if ((int)secType == ((int)secType & (int)LorvaraCrossSectionType.UC))
             {
                 if (index == 32)
                     return 35;
@@ -1060,22 +1060,22 @@ namespace Lorvara.CellbeamCbxFileHandler
 
         /// <summary>
         /// The mask tests need every bit of the value to fall inside the mask. For example, a value
-        /// with bits inside 3 maps to UB. Because the checks run in order, a zero value always maps
+        /// with bits inside UB maps to UB. Because the checks run in order, a zero value always maps
         /// to UB.
         /// </summary>
         private static LorvaraCbxRolledBeamType GetSecType(LorvaraCrossSectionType value)
         {
-            if ((int) value == (int)(((int) value) & 3))
+            if ((int) value == ((int) value & (int)LorvaraCrossSectionType.UB))
             {
                 return LorvaraCbxRolledBeamType.UB;
             }
 
-            if ((int) value == (int)(((int) value) & 12))
+            if ((int) value == ((int) value & (int)LorvaraCrossSectionType.UC))
             {
                 return LorvaraCbxRolledBeamType.UC;
             }
 
-            if ((int) value == 256)
+            if (value == LorvaraCrossSectionType.ASTM)
             {
                 return LorvaraCbxRolledBeamType.ASTM;
             }
@@ -1090,7 +1090,7 @@ namespace Lorvara.CellbeamCbxFileHandler
                 return LorvaraCbxRolledBeamType.HE;
             }
 
-            if ((int) value == 128)
+            if (value == LorvaraCrossSectionType.HL)
             {
                 return LorvaraCbxRolledBeamType.HL;
             }
