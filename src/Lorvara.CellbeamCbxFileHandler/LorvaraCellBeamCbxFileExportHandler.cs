@@ -658,8 +658,8 @@ namespace Lorvara.CellbeamCbxFileHandler
 
             for (int i = 0; i < loadsArray.Count; i++)
             {
-                var load1 = loadsArray[i];
-                if (load1.LoadType == LorvaraLoadType.Torque)
+                var load = loadsArray[i];
+                if (load.LoadType == LorvaraLoadType.Torque)
                 {
                     continue;
                 }
@@ -667,23 +667,23 @@ namespace Lorvara.CellbeamCbxFileHandler
                 LorvaraCbxLoad cbxLoad;
                 // Only point and distributed loads are exported. Other load classes are skipped
                 // without any message.
-                if (load1 is LorvaraPointLoad)
+                if (load is LorvaraPointLoad)
                 {
                     var cbxPointLoad = new LorvaraCbxPointLoad();
                     // Point forces are converted from N to kN with 1 decimal, so 12345 N becomes
                     // 12.3 kN. Distributed values are converted from N/mm to kN/m with 2 decimals.
-                    cbxPointLoad.Value = (float)LorvaraUnitConverter.NTokN(((LorvaraPointLoad)load1).Value, 1);
-                    cbxPointLoad.Location = (float)LorvaraUnitConverter.MMToM(((LorvaraPointLoad)load1).Location, 2);
+                    cbxPointLoad.Value = (float)LorvaraUnitConverter.NTokN(((LorvaraPointLoad)load).Value, 1);
+                    cbxPointLoad.Location = (float)LorvaraUnitConverter.MMToM(((LorvaraPointLoad)load).Location, 2);
                     cbxLoad = cbxPointLoad;
                 }
-                else if (load1 is LorvaraDistributedLoad)
+                else if (load is LorvaraDistributedLoad)
                 {
-                    var cbxLoad1 = new LorvaraCbxDistributedLoad();
-                    cbxLoad1.Value1 = (float)LorvaraUnitConverter.NOverMMTokNOverM(((LorvaraDistributedLoad)load1).Value1, 2);
-                    cbxLoad1.Value2 = (float)LorvaraUnitConverter.NOverMMTokNOverM(((LorvaraDistributedLoad)load1).Value2, 2);
-                    cbxLoad1.Location1 = (float)LorvaraUnitConverter.MMToM(((LorvaraDistributedLoad)load1).Location1, 2);
-                    cbxLoad1.Location2 = (float)LorvaraUnitConverter.MMToM(((LorvaraDistributedLoad)load1).Location2, 2);
-                    cbxLoad = cbxLoad1;
+                    var cbxDistributedLoad = new LorvaraCbxDistributedLoad();
+                    cbxDistributedLoad.Value1 = (float)LorvaraUnitConverter.NOverMMTokNOverM(((LorvaraDistributedLoad)load).Value1, 2);
+                    cbxDistributedLoad.Value2 = (float)LorvaraUnitConverter.NOverMMTokNOverM(((LorvaraDistributedLoad)load).Value2, 2);
+                    cbxDistributedLoad.Location1 = (float)LorvaraUnitConverter.MMToM(((LorvaraDistributedLoad)load).Location1, 2);
+                    cbxDistributedLoad.Location2 = (float)LorvaraUnitConverter.MMToM(((LorvaraDistributedLoad)load).Location2, 2);
+                    cbxLoad = cbxDistributedLoad;
                 }
                 else
                 {
@@ -693,44 +693,44 @@ namespace Lorvara.CellbeamCbxFileHandler
                 // These checks are not exclusive. A source matching several families takes the
                 // last matching type in this sequence. A source matching none leaves LoadingType
                 // at its default.
-                if (load1.LoadSource.IsEqualOrSubTypeOf(LorvaraLoadSource.Dead))
+                if (load.LoadSource.IsEqualOrSubTypeOf(LorvaraLoadSource.Dead))
                 {
                     cbxLoad.LoadingType = LorvaraCbxLoadingType.Dead;
                 }
 
-                if (load1.LoadSource.IsEqualOrSubTypeOf(LorvaraLoadSource.SuperImposedDead))
+                if (load.LoadSource.IsEqualOrSubTypeOf(LorvaraLoadSource.SuperImposedDead))
                 {
                     cbxLoad.LoadingType = LorvaraCbxLoadingType.SuperDead;
                 }
 
-                if (load1.LoadSource.IsEqualOrSubTypeOf(LorvaraLoadSource.Construction))
+                if (load.LoadSource.IsEqualOrSubTypeOf(LorvaraLoadSource.Construction))
                 {
                     cbxLoad.LoadingType = LorvaraCbxLoadingType.Construction;
                 }
 
-                if (load1.LoadSource.IsEqualOrSubTypeOf(LorvaraLoadSource.Live))
+                if (load.LoadSource.IsEqualOrSubTypeOf(LorvaraLoadSource.Live))
                 {
                     cbxLoad.LoadingType = LorvaraCbxLoadingType.Live;
                 }
 
-                if (load1.LoadSource.IsEqualOrSubTypeOf(LorvaraLoadSource.NormalSnow))
+                if (load.LoadSource.IsEqualOrSubTypeOf(LorvaraLoadSource.NormalSnow))
                 {
                     cbxLoad.LoadingType = LorvaraCbxLoadingType.Snow;
                 }
 
                 // Any load from exceptional (drifted) snow stops the export.
-                if (load1.LoadSource.IsEqualOrSubTypeOf(LorvaraLoadSource.ExceptionalSnow))
+                if (load.LoadSource.IsEqualOrSubTypeOf(LorvaraLoadSource.ExceptionalSnow))
                 {
                     throw new LorvaraCellBeamCBXExportNotAvailableException(
                         "Drifted snow loads are not supported by cellbeam V7");
                 }
 
-                if (load1.LoadSource.IsEqualOrSubTypeOf(LorvaraLoadSource.WindUp))
+                if (load.LoadSource.IsEqualOrSubTypeOf(LorvaraLoadSource.WindUp))
                 {
                     cbxLoad.LoadingType = LorvaraCbxLoadingType.WindUp;
                 }
 
-                if (load1.LoadSource.IsEqualOrSubTypeOf(LorvaraLoadSource.WindDown))
+                if (load.LoadSource.IsEqualOrSubTypeOf(LorvaraLoadSource.WindDown))
                 {
                     cbxLoad.LoadingType = LorvaraCbxLoadingType.WindDown;
                 }
@@ -838,25 +838,25 @@ namespace Lorvara.CellbeamCbxFileHandler
 
             if (cbxFileData.BeamGeometry == LorvaraCbxBeamGeometry.CURVED)
             {
-                var profile1 = (LorvaraCellBeamCurvedGeometryProfileController)profile;
+                var curvedProfile = (LorvaraCellBeamCurvedGeometryProfileController)profile;
 
-                cbxFileData.CurvedOuterRadius = LorvaraUnitConverter.MMToM(profile1.Radius, 2);
-                cbxFileData.Offset = LorvaraUnitConverter.MMToM(profile1.SupportOffset, 2);
+                cbxFileData.CurvedOuterRadius = LorvaraUnitConverter.MMToM(curvedProfile.Radius, 2);
+                cbxFileData.Offset = LorvaraUnitConverter.MMToM(curvedProfile.SupportOffset, 2);
 
-                cbxFileData.OverallBotTeeLeftEndDepth = Math.Round(profile1.BotTeeLeftDepth, 1);
-                cbxFileData.OverallBotTeeRightEndDepth = Math.Round(profile1.BotTeeRightDepth, 1);
-                cbxFileData.OverallTopTeeLeftEndDepth = Math.Round(profile1.TopTeeLeftDepth, 1);
-                cbxFileData.OverallTopTeeRightEndDepth = Math.Round(profile1.TopTeeRightDepth, 1);
+                cbxFileData.OverallBotTeeLeftEndDepth = Math.Round(curvedProfile.BotTeeLeftDepth, 1);
+                cbxFileData.OverallBotTeeRightEndDepth = Math.Round(curvedProfile.BotTeeRightDepth, 1);
+                cbxFileData.OverallTopTeeLeftEndDepth = Math.Round(curvedProfile.TopTeeLeftDepth, 1);
+                cbxFileData.OverallTopTeeRightEndDepth = Math.Round(curvedProfile.TopTeeRightDepth, 1);
             }
 
             if (cbxFileData.BeamGeometry == LorvaraCbxBeamGeometry.PRISMATIC)
             {
-                var profile0 = (LorvaraCellBeamSinglePrismaticGeometryProfileController)profile;
+                var prismaticProfile = (LorvaraCellBeamSinglePrismaticGeometryProfileController)profile;
 
-                cbxFileData.OverallBotTeeLeftEndDepth = Math.Round(profile0.BotTeeLeftDepth, 1);
-                cbxFileData.OverallBotTeeRightEndDepth = Math.Round(profile0.BotTeeRightDepth, 1);
-                cbxFileData.OverallTopTeeLeftEndDepth = Math.Round(profile0.TopTeeLeftDepth, 1);
-                cbxFileData.OverallTopTeeRightEndDepth = Math.Round(profile0.TopTeeRightDepth, 1);
+                cbxFileData.OverallBotTeeLeftEndDepth = Math.Round(prismaticProfile.BotTeeLeftDepth, 1);
+                cbxFileData.OverallBotTeeRightEndDepth = Math.Round(prismaticProfile.BotTeeRightDepth, 1);
+                cbxFileData.OverallTopTeeLeftEndDepth = Math.Round(prismaticProfile.TopTeeLeftDepth, 1);
+                cbxFileData.OverallTopTeeRightEndDepth = Math.Round(prismaticProfile.TopTeeRightDepth, 1);
             }
 
             // Tapered profiles write the depths without rounding and also write the flange angles.
@@ -872,10 +872,10 @@ namespace Lorvara.CellbeamCbxFileHandler
                 cbxFileData.ThetaB = profile.CalcBottomFlangeAngle();
                 cbxFileData.ThetaT = profile.CalcTopFlangeAngle();
 
-                var profile1 = profile as LorvaraCellBeamDoubleTaperedGeometryProfileController;
+                var doubleTaperedProfile = profile as LorvaraCellBeamDoubleTaperedGeometryProfileController;
 
                 // A double taper can only be exported when its deep end is on the left.
-                if (profile1 != null && profile.ProfileGeometryType == LorvaraCellBeamProfileGeometryType.DoubleTapered && profile1.DoubleTaperedDeepEnd != LorvaraCellBeamDoubleTaperedDeepEnd.Left)
+                if (doubleTaperedProfile != null && profile.ProfileGeometryType == LorvaraCellBeamProfileGeometryType.DoubleTapered && doubleTaperedProfile.DoubleTaperedDeepEnd != LorvaraCellBeamDoubleTaperedDeepEnd.Left)
                 {
                     throw new LorvaraCellBeamCBXExportNotAvailableException("Double Taper with deep end at the mid span is not supported by cellbeam V7");
                 }
@@ -953,7 +953,7 @@ namespace Lorvara.CellbeamCbxFileHandler
 
             for (int i = 0; i < noOfCells; i++)
             {
-                var cells = new LorvaraCbxCellOpening();
+                var cell = new LorvaraCbxCellOpening();
                 profile.GetWebOpeningType(i, out var openingType);
 
                 // Partly elongated openings stop the export.
@@ -962,21 +962,21 @@ namespace Lorvara.CellbeamCbxFileHandler
                     throw new LorvaraCellBeamCBXExportNotAvailableException("Elongation (x3) is not supported by cellbeam V7");
                 }
 
-                cells.OpeningType = openingType == LorvaraWebOpeningType.Circular ?
+                cell.OpeningType = openingType == LorvaraWebOpeningType.Circular ?
                                         LorvaraCbxOpeningType.Closed : LorvaraCbxOpeningType.Open;
-                cells.DistanceFromLeftCell = (float)profile.FirstWebOpeningDistanceToLeftSupport;
-                cells.DistanceFromRightCell = (float)profile.LastWebOpeningDistanceToRightSupport;
-                cells.DistanceFromLeftSupport = (float)xloc[i + 1];
+                cell.DistanceFromLeftCell = (float)profile.FirstWebOpeningDistanceToLeftSupport;
+                cell.DistanceFromRightCell = (float)profile.LastWebOpeningDistanceToRightSupport;
+                cell.DistanceFromLeftSupport = (float)xloc[i + 1];
 
                 // The cell is added to the list before its remaining fields are set. Cells[i]
                 // below refers to this same object, so the later writes still reach the file.
-                cbxFileData.Cells.Add(cells);
+                cbxFileData.Cells.Add(cell);
 
-                cells.Diameter = (float)profile.Diameter;
-                cells.Spacing = (float)profile.Spacing;
-                cells.InfilStiff.t = (float)profile.InfilStiffThk;
+                cell.Diameter = (float)profile.Diameter;
+                cell.Spacing = (float)profile.Spacing;
+                cell.InfilStiff.t = (float)profile.InfilStiffThk;
 
-                cells.InfilStiff.infil_Type = LorvaraCbxInfillType.NONE;
+                cell.InfilStiff.infil_Type = LorvaraCbxInfillType.NONE;
 
                 if (profile.Openings[i].HasInfillStiff())
                 {
@@ -988,7 +988,7 @@ namespace Lorvara.CellbeamCbxFileHandler
 
                 if (profile.Openings[i].HasRingStiff())
                 {
-                    cells.stif_Type = LorvaraCbxStiffTypes.RING;
+                    cell.stif_Type = LorvaraCbxStiffTypes.RING;
                 }
 
                 if (profile.Openings[i].HasHorizStiff())
