@@ -801,16 +801,13 @@ namespace Lorvara.CellbeamCbxFileHandler
             }
             else
             {
-                var geo = profile.ProfileGeometryType;
-                throw new LorvaraCellBeamCBXExportNotAvailableException(geo + " is not supported by cellbeam V7");
+                throw new LorvaraCellBeamCBXExportNotAvailableException(profile.ProfileGeometryType + " is not supported by cellbeam V7");
             }
 
-            var sectionGrade = profile.TopSecGradeType.GradeName;
-            cbxFileData.BeamTopTeeSection_Grade_Name = sectionGrade;
+            cbxFileData.BeamTopTeeSection_Grade_Name = profile.TopSecGradeType.GradeName;
             cbxFileData.BeamTopTeeSection_py = profile.TopSecGradeType.Py;
 
-            sectionGrade = profile.BotSecGradeType.GradeName;
-            cbxFileData.BeamBotTeeSection_Grade_Name = sectionGrade;
+            cbxFileData.BeamBotTeeSection_Grade_Name = profile.BotSecGradeType.GradeName;
             cbxFileData.BeamBotTeeSection_py = profile.BotSecGradeType.Py;
 
             cbxFileData.BeamLength = LorvaraUnitConverter.MMToM(profile.Length, 2);
