@@ -829,8 +829,8 @@ namespace Lorvara.CellbeamCbxFileHandler
          beam.GeometryProfile = profile;
          // Relies on SetGeneralBeamData having already set the beam span.
          profile.Span = beam.Span;
-         profile.TopSecGradeType = (SteelGrade)GetGrade(cbxFileData.BeamTopTeeSection_Grade_Name);
-         profile.BotSecGradeType = (SteelGrade)GetGrade(cbxFileData.BeamBotTeeSection_Grade_Name);
+         profile.TopSecGradeType = GetGrade(cbxFileData.BeamTopTeeSection_Grade_Name);
+         profile.BotSecGradeType = GetGrade(cbxFileData.BeamBotTeeSection_Grade_Name);
          // Diameter, spacing and first opening position come from the first cell; a beam with no
          // cells keeps those of the new profile.
          if (cbxFileData.Cells.Count > 0)
@@ -983,7 +983,7 @@ namespace Lorvara.CellbeamCbxFileHandler
                doubletaperedprofile.DoubleTaperedDeepEnd = LorvaraCellBeamDoubleTaperedDeepEnd.Right;
                ((LorvaraCellBeamTaperedGometryProfileController)doubletaperedprofile).SetTaperedDepth(lDepth, rDepth);
             }
-            ((LorvaraCellBeamSingleSegmentGeometryProfileController)profile).SupportOffset = lOffset * 1000;// Converting m to mm
+            profile.SupportOffset = lOffset * 1000;// Converting m to mm
          }
 
          // Openings are addressed by index below, so the profile's own count must equal the file's
@@ -996,7 +996,7 @@ namespace Lorvara.CellbeamCbxFileHandler
          // The first cell's infill thickness is used for the whole profile.
          if (cbxFileData.Cells.Count > 0)
             profile.InfilStiffThk = (Double)cbxFileData.Cells[0].InfilStiff.t;
-         profile.InfilStiffGrade = (SteelGrade)Grading;
+         profile.InfilStiffGrade = Grading;
 
          // The minimum depends on the web thicknesses, so it must follow SetSecDim.
          Double minThk = LorvaraDefaultModelDataProvider.getInfil_Thk(m_Model.GetTopSecWebThk(), m_Model.GetBotSecWebThk());
@@ -1017,11 +1017,11 @@ namespace Lorvara.CellbeamCbxFileHandler
 
          Grading = GetGrade(cbxFileData.RingStiff.Grade);
          profile.RingStiffThk = (Double)cbxFileData.RingStiff.Thickness;
-         profile.RingStiffGrade = (SteelGrade)Grading;
+         profile.RingStiffGrade = Grading;
          profile.RingStiffWidth = (Double)cbxFileData.RingStiff.Width;
 
          Grading = GetGrade(cbxFileData.HorizStiff.Grade);
-         profile.HorizStiffGrade = (SteelGrade)Grading;
+         profile.HorizStiffGrade = Grading;
 
          var ops = profile.Openings;
          for (int i = 0; i < cbxFileData.Cells.Count; i++)
