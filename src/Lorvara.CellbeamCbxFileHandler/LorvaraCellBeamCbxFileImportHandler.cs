@@ -870,10 +870,10 @@ namespace Lorvara.CellbeamCbxFileHandler
             LorvaraCrossSectionType BotSecType = GetSecType(cbxFileData.BeamBotTeeSection_CrossSection_RolledBeamType);
             // CBX section indices are translated to table indices, because some UC sizes were
             // removed or renumbered.
-            Int32 Itablendx = GetTableIndexFromCBXIndex(cbxFileData.BeamTopTeeSection_CrossSection_index, TopSecType);
-            LorvaraCellBeamUCrossSecResourceData Top_cs = LorvaraCellBeamCrossSectionResourceManager.GetSection(TopSecType, Itablendx);
-            Int32 Bndx = GetTableIndexFromCBXIndex(cbxFileData.BeamBotTeeSection_CrossSection_index, BotSecType);
-            LorvaraCellBeamUCrossSecResourceData Bot_cs = LorvaraCellBeamCrossSectionResourceManager.GetSection(BotSecType, Bndx);
+            Int32 topTableIndex = GetTableIndexFromCBXIndex(cbxFileData.BeamTopTeeSection_CrossSection_index, TopSecType);
+            LorvaraCellBeamUCrossSecResourceData Top_cs = LorvaraCellBeamCrossSectionResourceManager.GetSection(TopSecType, topTableIndex);
+            Int32 botTableIndex = GetTableIndexFromCBXIndex(cbxFileData.BeamBotTeeSection_CrossSection_index, BotSecType);
+            LorvaraCellBeamUCrossSecResourceData Bot_cs = LorvaraCellBeamCrossSectionResourceManager.GetSection(BotSecType, botTableIndex);
 
             if (Top_cs == null || Bot_cs == null)
             {
@@ -901,8 +901,8 @@ namespace Lorvara.CellbeamCbxFileHandler
             }
             // Indices are re-read from the resolved sections, so a substituted section is used
             // with its own index.
-            Itablendx = Top_cs.TableIndex;
-            Bndx = Bot_cs.TableIndex;
+            topTableIndex = Top_cs.TableIndex;
+            botTableIndex = Bot_cs.TableIndex;
 
             //Add advanceuk only support
             if (Top_cs.SectionType.IsUB())
@@ -915,7 +915,7 @@ namespace Lorvara.CellbeamCbxFileHandler
             if (Bot_cs.SectionType.IsUC())
                BotSecType = Bot_cs.SectionType.IsUC() && Bot_cs.SectionType.IsAdvanceUKCOnly() ? LorvaraCrossSectionType.AdvanceUKC : LorvaraCrossSectionType.UKC;
 
-            profile.SetSecDim(TopSecType, Itablendx, BotSecType, Bndx);
+            profile.SetSecDim(TopSecType, topTableIndex, BotSecType, botTableIndex);
          }
 
          Double lTopDepth = 0, lBotDepth = 0, rTopDepth, rBotDepth;
