@@ -226,8 +226,7 @@ namespace Lorvara.CellbeamCbxFileHandler
       {
          if (cbxFileData.ConstructionType == LorvaraCbxConstructionType.ROOFBEAM)
          {
-            LorvaraNoSlab noslab = new LorvaraNoSlab();
-            m_Model.SlabDetails = noslab;
+            m_Model.SlabDetails = new LorvaraNoSlab();
             return;
          }
 
@@ -349,14 +348,12 @@ namespace Lorvara.CellbeamCbxFileHandler
 
          if (cbxFileData.FloorType == LorvaraCbxFloorType.SOLID)
          {
-            LorvaraConcreteSlabBase ssslab = new LorvaraConcreteSlabBase();
-            m_Model.SlabDetails = ssslab;
+            m_Model.SlabDetails = new LorvaraConcreteSlabBase();
          }
 
          if (cbxFileData.FloorType == LorvaraCbxFloorType.NOSLAB)
          {
-            LorvaraNoSlab nslab = new LorvaraNoSlab();
-            m_Model.SlabDetails = nslab;
+            m_Model.SlabDetails = new LorvaraNoSlab();
          }
 
          // The casts below rely on every floor type other than NOSLAB having assigned a

@@ -484,8 +484,7 @@ namespace Lorvara.CellbeamCbxFileHandler
         {
             message = "Reading slab data";
             string[] var_data = GetData(re.ReadLine(), 1);  
-            string renderingStyle = var_data[0];
-            cbxFileData.FloorType = (LorvaraCbxFloorType)Convert.ToInt16(renderingStyle);
+            cbxFileData.FloorType = (LorvaraCbxFloorType)Convert.ToInt16(var_data[0]);
             
             var_data = GetData(re.ReadLine(), 4);
             cbxFileData.ConcreteSlab_ConcreteType = (LorvaraCbxConcreteType)Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
