@@ -691,14 +691,14 @@ namespace Lorvara.CellbeamCbxFileHandler
         {
             message = "Reading cells data";
             string[] var_data = GetData(re.ReadLine(), 1);
-            int p = Convert.ToInt16(var_data[0]);
+            int cellCount = Convert.ToInt16(var_data[0]);
 
             // A single line of diameter, spacing and end distances is copied into every cell. It
-            // is read even when p is zero, so the line must still be present.
+            // is read even when cellCount is zero, so the line must still be present.
             var_data = GetData(re.ReadLine(), 4);
 
             cbxFileData.Cells = new List<LorvaraCbxCellOpening>();
-            for (int i = 0; i < p; i++)
+            for (int i = 0; i < cellCount; i++)
             {
                 LorvaraCbxCellOpening cell = new LorvaraCbxCellOpening();
                 cell.Diameter = Convert.ToSingle(var_data[0], CultureInfo.InvariantCulture);
@@ -731,9 +731,9 @@ namespace Lorvara.CellbeamCbxFileHandler
 
 
             // Second pass over the cells, read after the shared stiffener lines. It needs exactly
-            // p entries in Cells from the first loop. Cellbeam lines have three fields, and the
+            // cellCount entries in Cells from the first loop. Cellbeam lines have three fields, and the
             // first is not used; FENVAVIA lines have two.
-            for (int i = 0; i < p; i++)
+            for (int i = 0; i < cellCount; i++)
             {
                 var_data = cellbeam ? GetData(re.ReadLine(), 3) : GetData(re.ReadLine(), 2);
                 LorvaraCbxCellOpening cell = cbxFileData.Cells[i];
