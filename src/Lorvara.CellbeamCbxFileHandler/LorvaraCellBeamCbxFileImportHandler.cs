@@ -836,8 +836,8 @@ namespace Lorvara.CellbeamCbxFileHandler
             profile.Spacing = (Double)cbxFileData.Cells[0].Spacing;
             profile.FirstWebOpeningDistanceToLeftSupport = (Double)cbxFileData.Cells[0].DistanceFromLeftSupport;
          }
-         // The profile derives its own opening layout. Line 876 checks that its count still
-         // matches the file.
+         // The profile derives its own opening layout. A check further down makes sure its count
+         // still matches the file.
          profile.WebOpeningTotalNumber = cbxFileData.Cells.Count;
 
 
