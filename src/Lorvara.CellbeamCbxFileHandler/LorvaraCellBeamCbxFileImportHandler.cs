@@ -226,8 +226,7 @@ namespace Lorvara.CellbeamCbxFileHandler
       {
          if (cbxFileData.ConstructionType == LorvaraCbxConstructionType.ROOFBEAM)
          {
-            LorvaraNoSlab noslab = new LorvaraNoSlab();
-            m_Model.SlabDetails = noslab;
+            m_Model.SlabDetails = new LorvaraNoSlab();
             return;
          }
 
@@ -349,14 +348,12 @@ namespace Lorvara.CellbeamCbxFileHandler
 
          if (cbxFileData.FloorType == LorvaraCbxFloorType.SOLID)
          {
-            LorvaraConcreteSlabBase ssslab = new LorvaraConcreteSlabBase();
-            m_Model.SlabDetails = ssslab;
+            m_Model.SlabDetails = new LorvaraConcreteSlabBase();
          }
 
          if (cbxFileData.FloorType == LorvaraCbxFloorType.NOSLAB)
          {
-            LorvaraNoSlab nslab = new LorvaraNoSlab();
-            m_Model.SlabDetails = nslab;
+            m_Model.SlabDetails = new LorvaraNoSlab();
          }
 
          // The casts below rely on every floor type other than NOSLAB having assigned a
@@ -829,8 +826,8 @@ namespace Lorvara.CellbeamCbxFileHandler
          beam.GeometryProfile = profile;
          // Relies on SetGeneralBeamData having already set the beam span.
          profile.Span = beam.Span;
-         profile.TopSecGradeType = (SteelGrade)GetGrade(cbxFileData.BeamTopTeeSection_Grade_Name);
-         profile.BotSecGradeType = (SteelGrade)GetGrade(cbxFileData.BeamBotTeeSection_Grade_Name);
+         profile.TopSecGradeType = GetGrade(cbxFileData.BeamTopTeeSection_Grade_Name);
+         profile.BotSecGradeType = GetGrade(cbxFileData.BeamBotTeeSection_Grade_Name);
          // Diameter, spacing and first opening position come from the first cell; a beam with no
          // cells keeps those of the new profile.
          if (cbxFileData.Cells.Count > 0)
@@ -839,8 +836,8 @@ namespace Lorvara.CellbeamCbxFileHandler
             profile.Spacing = (Double)cbxFileData.Cells[0].Spacing;
             profile.FirstWebOpeningDistanceToLeftSupport = (Double)cbxFileData.Cells[0].DistanceFromLeftSupport;
          }
-         // The profile derives its own opening layout. Line 876 checks that its count still
-         // matches the file.
+         // The profile derives its own opening layout. A check further down makes sure its count
+         // still matches the file.
          profile.WebOpeningTotalNumber = cbxFileData.Cells.Count;
 
 
@@ -870,10 +867,10 @@ namespace Lorvara.CellbeamCbxFileHandler
             LorvaraCrossSectionType BotSecType = GetSecType(cbxFileData.BeamBotTeeSection_CrossSection_RolledBeamType);
             // CBX section indices are translated to table indices, because some UC sizes were
             // removed or renumbered.
-            Int32 Itablendx = GetTableIndexFromCBXIndex(cbxFileData.BeamTopTeeSection_CrossSection_index, TopSecType);
-            LorvaraCellBeamUCrossSecResourceData Top_cs = LorvaraCellBeamCrossSectionResourceManager.GetSection(TopSecType, Itablendx);
-            Int32 Bndx = GetTableIndexFromCBXIndex(cbxFileData.BeamBotTeeSection_CrossSection_index, BotSecType);
-            LorvaraCellBeamUCrossSecResourceData Bot_cs = LorvaraCellBeamCrossSectionResourceManager.GetSection(BotSecType, Bndx);
+            Int32 topTableIndex = GetTableIndexFromCBXIndex(cbxFileData.BeamTopTeeSection_CrossSection_index, TopSecType);
+            LorvaraCellBeamUCrossSecResourceData Top_cs = LorvaraCellBeamCrossSectionResourceManager.GetSection(TopSecType, topTableIndex);
+            Int32 botTableIndex = GetTableIndexFromCBXIndex(cbxFileData.BeamBotTeeSection_CrossSection_index, BotSecType);
+            LorvaraCellBeamUCrossSecResourceData Bot_cs = LorvaraCellBeamCrossSectionResourceManager.GetSection(BotSecType, botTableIndex);
 
             if (Top_cs == null || Bot_cs == null)
             {
@@ -901,8 +898,8 @@ namespace Lorvara.CellbeamCbxFileHandler
             }
             // Indices are re-read from the resolved sections, so a substituted section is used
             // with its own index.
-            Itablendx = Top_cs.TableIndex;
-            Bndx = Bot_cs.TableIndex;
+            topTableIndex = Top_cs.TableIndex;
+            botTableIndex = Bot_cs.TableIndex;
 
             //Add advanceuk only support
             if (Top_cs.SectionType.IsUB())
@@ -915,7 +912,7 @@ namespace Lorvara.CellbeamCbxFileHandler
             if (Bot_cs.SectionType.IsUC())
                BotSecType = Bot_cs.SectionType.IsUC() && Bot_cs.SectionType.IsAdvanceUKCOnly() ? LorvaraCrossSectionType.AdvanceUKC : LorvaraCrossSectionType.UKC;
 
-            profile.SetSecDim(TopSecType, Itablendx, BotSecType, Bndx);
+            profile.SetSecDim(TopSecType, topTableIndex, BotSecType, botTableIndex);
          }
 
          Double lTopDepth = 0, lBotDepth = 0, rTopDepth, rBotDepth;
@@ -983,7 +980,7 @@ namespace Lorvara.CellbeamCbxFileHandler
                doubletaperedprofile.DoubleTaperedDeepEnd = LorvaraCellBeamDoubleTaperedDeepEnd.Right;
                ((LorvaraCellBeamTaperedGometryProfileController)doubletaperedprofile).SetTaperedDepth(lDepth, rDepth);
             }
-            ((LorvaraCellBeamSingleSegmentGeometryProfileController)profile).SupportOffset = lOffset * 1000;// Converting m to mm
+            profile.SupportOffset = lOffset * 1000;// Converting m to mm
          }
 
          // Openings are addressed by index below, so the profile's own count must equal the file's
@@ -996,7 +993,7 @@ namespace Lorvara.CellbeamCbxFileHandler
          // The first cell's infill thickness is used for the whole profile.
          if (cbxFileData.Cells.Count > 0)
             profile.InfilStiffThk = (Double)cbxFileData.Cells[0].InfilStiff.t;
-         profile.InfilStiffGrade = (SteelGrade)Grading;
+         profile.InfilStiffGrade = Grading;
 
          // The minimum depends on the web thicknesses, so it must follow SetSecDim.
          Double minThk = LorvaraDefaultModelDataProvider.getInfil_Thk(m_Model.GetTopSecWebThk(), m_Model.GetBotSecWebThk());
@@ -1017,11 +1014,11 @@ namespace Lorvara.CellbeamCbxFileHandler
 
          Grading = GetGrade(cbxFileData.RingStiff.Grade);
          profile.RingStiffThk = (Double)cbxFileData.RingStiff.Thickness;
-         profile.RingStiffGrade = (SteelGrade)Grading;
+         profile.RingStiffGrade = Grading;
          profile.RingStiffWidth = (Double)cbxFileData.RingStiff.Width;
 
          Grading = GetGrade(cbxFileData.HorizStiff.Grade);
-         profile.HorizStiffGrade = (SteelGrade)Grading;
+         profile.HorizStiffGrade = Grading;
 
          var ops = profile.Openings;
          for (int i = 0; i < cbxFileData.Cells.Count; i++)
