@@ -1,5 +1,4 @@
 Imports System.IO
-Imports ZalvoNia.Loadings_And_Limits
 
 Partial Public Class FloorVibrationInterface
     Inherits System.Windows.Forms.Form
