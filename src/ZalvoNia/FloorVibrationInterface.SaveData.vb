@@ -74,19 +74,19 @@ Partial Public Class FloorVibrationInterface
                 Writer.WriteLine("SlabConstructionType = " & CInt(FVS.FVSSlabDetails.ConstructionType) & "   : 0-Solid  1-PrecastComposite")           '  8
                 ' Numbers are formatted with the current culture, so 0.15 may be written as 0,15
                 ' under a comma-decimal locale.
-                Writer.WriteLine("SlabPlankThickness = " & CDbl(FVS.FVSSlabDetails.PlankThickness))                                                           '   9
-                Writer.WriteLine("SlabPlankWeight = " & CDbl(FVS.FVSSlabDetails.PlankWeight))                                                                 '  10
-                Writer.WriteLine("SlabDepth = " & CDbl(FVS.FVSSlabDetails.SlabDepth))                                                                         '  11
+                Writer.WriteLine("SlabPlankThickness = " & FVS.FVSSlabDetails.PlankThickness)                                                                 '   9
+                Writer.WriteLine("SlabPlankWeight = " & FVS.FVSSlabDetails.PlankWeight)                                                                       '  10
+                Writer.WriteLine("SlabDepth = " & FVS.FVSSlabDetails.SlabDepth)                                                                               '  11
                 Writer.WriteLine("SlabCalculateDynamicInertia = " & FVS.FVSSlabDetails.CalculateDynamicInertia)                                               '  12
-                Writer.WriteLine("SlabDynamicIneria = " & CDbl(FVS.FVSSlabDetails.DynamicInertia))                                                            '  13
+                Writer.WriteLine("SlabDynamicIneria = " & FVS.FVSSlabDetails.DynamicInertia)                                                                  '  13
 
-                Writer.WriteLine("LoadingDetailsCeilingServicesFinishes = " & CDbl(FVS.FVSLoadings.CeilingServicesFinishes))                                 '  14
-                Writer.WriteLine("LoadingDetailsImposedLoadOccupation = " & CDbl(FVS.FVSLoadings.ImposedLoadOccupation))                                     '  15
-                Writer.WriteLine("LoadingDetailsImposedLoadsPartitions = " & CDbl(FVS.FVSLoadings.ImposedLoadsPartitions))                                   '  16
+                Writer.WriteLine("LoadingDetailsCeilingServicesFinishes = " & FVS.FVSLoadings.CeilingServicesFinishes)                                       '  14
+                Writer.WriteLine("LoadingDetailsImposedLoadOccupation = " & FVS.FVSLoadings.ImposedLoadOccupation)                                           '  15
+                Writer.WriteLine("LoadingDetailsImposedLoadsPartitions = " & FVS.FVSLoadings.ImposedLoadsPartitions)                                         '  16
 
                 Writer.WriteLine("DampingRatioSelection = " & RalderixComboBox7.SelectedIndex & _
                     "   : 0-Bare floors or low level furnish  1-Fully fitted out floors, normal use  2-Partitions interrupt mode of vibration")          '  17
-                Writer.WriteLine("DampingRatio = " & CDbl(FVS.FVSDesignCriteria.DampingRatio))                                                                '  18
+                Writer.WriteLine("DampingRatio = " & FVS.FVSDesignCriteria.DampingRatio)                                                                      '  18
 
                 Writer.WriteLine("FrequencyWeightingFactorSelection = " & RalderixComboBox8.SelectedIndex & _
                     "   : 0-Critical areas (e.g. operating theatres) 1-General areas (e.g. offices) 2-Circulation spaces & workshops")                    ' 19

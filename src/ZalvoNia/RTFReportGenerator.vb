@@ -229,9 +229,9 @@ Module RTFReportGenerator
         CheckNewPage(buf)
         buf = buf & "\pard\lang1033\f0 Depth: " & Convert.ToString(FVS(FVS.FVSCriticalBayIndexY).Depth) & " mm\par" & vbCrLf
         CheckNewPage(buf)
-        buf = buf & "\pard\lang1033\f0 Top section: " & Convert.ToString(FVS(FVS.FVSCriticalBayIndexY).SectionTop.SectionName) & "\par" & vbCrLf
+        buf = buf & "\pard\lang1033\f0 Top section: " & FVS(FVS.FVSCriticalBayIndexY).SectionTop.SectionName & "\par" & vbCrLf
         CheckNewPage(buf)
-        buf = buf & "\pard\lang1033\f0 Bottom section: " & Convert.ToString(FVS(FVS.FVSCriticalBayIndexY).SectionBot.SectionName) & "\par" & vbCrLf
+        buf = buf & "\pard\lang1033\f0 Bottom section: " & FVS(FVS.FVSCriticalBayIndexY).SectionBot.SectionName & "\par" & vbCrLf
         CheckNewPage(buf)
         buf = buf & "\pard\lang1033\f0 Deflection calculated or input? "
         If FVS(FVS.FVSCriticalBayIndexY).CalculateDeflection = True Then
@@ -254,9 +254,9 @@ Module RTFReportGenerator
         CheckNewPage(buf)
         buf = buf & "\pard\lang1033\f0 Depth: " & Convert.ToString(FVS.FVSColumn(FVS.FVSCriticalBayIndexX).Depth) & " mm\par" & vbCrLf
         CheckNewPage(buf)
-        buf = buf & "\pard\lang1033\f0 Top section: " & Convert.ToString(FVS.FVSColumn(FVS.FVSCriticalBayIndexX).SectionTop.SectionName) & "\par" & vbCrLf
+        buf = buf & "\pard\lang1033\f0 Top section: " & FVS.FVSColumn(FVS.FVSCriticalBayIndexX).SectionTop.SectionName & "\par" & vbCrLf
         CheckNewPage(buf)
-        buf = buf & "\pard\lang1033\f0 Bottom section: " & Convert.ToString(FVS.FVSColumn(FVS.FVSCriticalBayIndexX).SectionBot.SectionName) & "\par" & vbCrLf
+        buf = buf & "\pard\lang1033\f0 Bottom section: " & FVS.FVSColumn(FVS.FVSCriticalBayIndexX).SectionBot.SectionName & "\par" & vbCrLf
         CheckNewPage(buf)
         buf = buf & "\pard\lang1033\f0 Deflection calculated or input? "
         If FVS.FVSColumn(FVS.FVSCriticalBayIndexX).CalculateDeflection = True Then
@@ -489,9 +489,9 @@ Module RTFReportGenerator
                 CheckNewPage(buf)
                 buf = buf & "\pard\lang1033\f0 Depth: " & Convert.ToString(FVS(j).Depth) & " mm\par" & vbCrLf
                 CheckNewPage(buf)
-                buf = buf & "\pard\lang1033\f0 Top section: " & Convert.ToString(FVS(j).SectionTop.SectionName) & "\par" & vbCrLf
+                buf = buf & "\pard\lang1033\f0 Top section: " & FVS(j).SectionTop.SectionName & "\par" & vbCrLf
                 CheckNewPage(buf)
-                buf = buf & "\pard\lang1033\f0 Bottom section: " & Convert.ToString(FVS(j).SectionBot.SectionName) & "\par" & vbCrLf
+                buf = buf & "\pard\lang1033\f0 Bottom section: " & FVS(j).SectionBot.SectionName & "\par" & vbCrLf
                 CheckNewPage(buf)
                 buf = buf & "\pard\lang1033\f0 Deflection calculated or input? "
                 CheckNewPage(buf)
@@ -511,9 +511,9 @@ Module RTFReportGenerator
                     CheckNewPage(buf)
                     buf = buf & "\pard\lang1033\f0 Depth: " & Convert.ToString(FVS.FVSColumn(i).Depth) & " mm\par" & vbCrLf
                     CheckNewPage(buf)
-                    buf = buf & "\pard\lang1033\f0 Top section: " & Convert.ToString(FVS.FVSColumn(i).SectionTop.SectionName) & "\par" & vbCrLf
+                    buf = buf & "\pard\lang1033\f0 Top section: " & FVS.FVSColumn(i).SectionTop.SectionName & "\par" & vbCrLf
                     CheckNewPage(buf)
-                    buf = buf & "\pard\lang1033\f0 Bottom section: " & Convert.ToString(FVS.FVSColumn(i).SectionBot.SectionName) & "\par" & vbCrLf
+                    buf = buf & "\pard\lang1033\f0 Bottom section: " & FVS.FVSColumn(i).SectionBot.SectionName & "\par" & vbCrLf
                     CheckNewPage(buf)
                     buf = buf & "\pard\lang1033\f0 Deflection calculated or input? "
                     If FVS.FVSColumn(i).CalculateDeflection = True Then

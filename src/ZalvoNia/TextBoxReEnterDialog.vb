@@ -128,8 +128,8 @@ Friend Class TextBoxReEnterDialog
 
         ValueChecked = Convert.ToDouble(sender.Text)
         ' The limits are parsed on every keystroke, so Minimum and Maximum must hold numeric text.
-        MinimumChecked = Convert.ToDouble(CType(txtbox.Minimum, String))
-        MaximumChecked = Convert.ToDouble(CType(txtbox.Maximum, String))
+        MinimumChecked = Convert.ToDouble(txtbox.Minimum)
+        MaximumChecked = Convert.ToDouble(txtbox.Maximum)
 
 
         If txtbox.MinimumComparison = ">" Then
