@@ -549,8 +549,8 @@ Public Class FVSMain
         Dim BeamDensity As Double, ASupDeck As Double, ACU As Double, APerpendicularL As Double
         Dim TotalDL As Double, TotalSL As Double
         Dim Lea As Double
-        Dim BeamInventoryJoist As Boolean
-        Dim BayLspan As Double, ApperpBeamsarea1 As Double, JoistInventoryDepth As Double, supportingBeamCompositeInertia As Double
+        Dim AdjacentRowDiffers As Boolean
+        Dim BayLspan As Double, BayInertia As Double, AdjacentSpan As Double, supportingBeamCompositeInertia As Double
         Dim E As Double, Bb As Double, BoneSB As Double, BoneSP As Double, BoneS As Double, BoneP As Double
         Dim DeflCF As Double, DeflCP As Double
         Dim Wb As Double, AffectBeamS As Double, N1 As Double
@@ -1384,185 +1384,185 @@ Public Class FVSMain
 
         For i = 0 To lNumberOfBaysX - 1
             For j = 0 To lNumberOfBaysY - 1
-                BeamInventoryJoist = False
+                AdjacentRowDiffers = False
                 Lea = 1.0
                 ' Lea stays 1.0 unless secondary beams are continuous over supports and an
                 ' adjacent row differs from this one in span or in secondary composite inertia.
                 If lBeamsArrangement.SecondaryBeamContinuousOverSupport Then
                     BayLspan = lRows(j).Span
-                    ApperpBeamsarea1 = lBays(OneInd(i, j)).SecondaryBeamCompositeInertia
+                    BayInertia = lBays(OneInd(i, j)).SecondaryBeamCompositeInertia
                     If lBays(OneInd(i, j)).BayType = BayTypes.Internal Then
                         If (Not (lRows(j - 1).Span = lRows(j).Span And lRows(j).Span = lRows(j + 1).Span)) Then
-                            BeamInventoryJoist = True
+                            AdjacentRowDiffers = True
                         ElseIf (Not (lBays(OneInd(i, j - 1)).SecondaryBeamCompositeInertia = lBays(OneInd(i, j)).SecondaryBeamCompositeInertia And lBays(OneInd(i, j)).SecondaryBeamCompositeInertia = lBays(OneInd(i, j + 1)).SecondaryBeamCompositeInertia)) Then
-                            BeamInventoryJoist = True
+                            AdjacentRowDiffers = True
                         End If
-                        If BeamInventoryJoist Then
+                        If AdjacentRowDiffers Then
                             ' With rows on both sides, the shorter adjacent span and that row's
                             ' inertia are used. When the spans are equal, the row above (j+1) is
                             ' taken.
                             If lRows(j - 1).Span < lRows(j + 1).Span Then
-                                JoistInventoryDepth = lRows(j - 1).Span
+                                AdjacentSpan = lRows(j - 1).Span
                                 supportingBeamCompositeInertia = lBays(OneInd(i, j - 1)).SecondaryBeamCompositeInertia
                             Else
-                                JoistInventoryDepth = lRows(j + 1).Span
+                                AdjacentSpan = lRows(j + 1).Span
                                 supportingBeamCompositeInertia = lBays(OneInd(i, j + 1)).SecondaryBeamCompositeInertia
                             End If
                         End If
                     ElseIf lBays(OneInd(i, j)).BayType = BayTypes.LeftBay Then
                         If (Not (lRows(j - 1).Span = lRows(j).Span And lRows(j).Span = lRows(j + 1).Span)) Then
-                            BeamInventoryJoist = True
+                            AdjacentRowDiffers = True
                         ElseIf (Not (lBays(OneInd(i, j - 1)).SecondaryBeamCompositeInertia = lBays(OneInd(i, j)).SecondaryBeamCompositeInertia And lBays(OneInd(i, j)).SecondaryBeamCompositeInertia = lBays(OneInd(i, j + 1)).SecondaryBeamCompositeInertia)) Then
-                            BeamInventoryJoist = True
+                            AdjacentRowDiffers = True
                         End If
-                        If BeamInventoryJoist Then
+                        If AdjacentRowDiffers Then
                             If lRows(j - 1).Span < lRows(j + 1).Span Then
-                                JoistInventoryDepth = lRows(j - 1).Span
+                                AdjacentSpan = lRows(j - 1).Span
                                 supportingBeamCompositeInertia = lBays(OneInd(i, j - 1)).SecondaryBeamCompositeInertia
                             Else
-                                JoistInventoryDepth = lRows(j + 1).Span
+                                AdjacentSpan = lRows(j + 1).Span
                                 supportingBeamCompositeInertia = lBays(OneInd(i, j + 1)).SecondaryBeamCompositeInertia
                             End If
                         End If
                     ElseIf lBays(OneInd(i, j)).BayType = BayTypes.LowerInternal Then
                         If (Not (lRows(j).Span = lRows(j + 1).Span)) Then
-                            BeamInventoryJoist = True
+                            AdjacentRowDiffers = True
                         ElseIf (Not (lBays(OneInd(i, j)).SecondaryBeamCompositeInertia = lBays(OneInd(i, j + 1)).SecondaryBeamCompositeInertia)) Then
-                            BeamInventoryJoist = True
+                            AdjacentRowDiffers = True
                         End If
-                        If BeamInventoryJoist Then
-                            JoistInventoryDepth = lRows(j + 1).Span
+                        If AdjacentRowDiffers Then
+                            AdjacentSpan = lRows(j + 1).Span
                             supportingBeamCompositeInertia = lBays(OneInd(i, j + 1)).SecondaryBeamCompositeInertia
                         End If
                     ElseIf lBays(OneInd(i, j)).BayType = BayTypes.LowerLeft Then
                         If (Not (lRows(j).Span = lRows(j + 1).Span)) Then
-                            BeamInventoryJoist = True
+                            AdjacentRowDiffers = True
                         ElseIf (Not (lBays(OneInd(i, j)).SecondaryBeamCompositeInertia = lBays(OneInd(i, j + 1)).SecondaryBeamCompositeInertia)) Then
-                            BeamInventoryJoist = True
+                            AdjacentRowDiffers = True
                         End If
-                        If BeamInventoryJoist Then
-                            JoistInventoryDepth = lRows(j + 1).Span
+                        If AdjacentRowDiffers Then
+                            AdjacentSpan = lRows(j + 1).Span
                             supportingBeamCompositeInertia = lBays(OneInd(i, j + 1)).SecondaryBeamCompositeInertia
                         End If
                     ElseIf lBays(OneInd(i, j)).BayType = BayTypes.LowerRight Then
                         If (Not (lRows(j).Span = lRows(j + 1).Span)) Then
-                            BeamInventoryJoist = True
+                            AdjacentRowDiffers = True
                         ElseIf (Not (lBays(OneInd(i, j)).SecondaryBeamCompositeInertia = lBays(OneInd(i, j + 1)).SecondaryBeamCompositeInertia)) Then
-                            BeamInventoryJoist = True
+                            AdjacentRowDiffers = True
                         End If
-                        If BeamInventoryJoist Then
-                            JoistInventoryDepth = lRows(j + 1).Span
+                        If AdjacentRowDiffers Then
+                            AdjacentSpan = lRows(j + 1).Span
                             supportingBeamCompositeInertia = lBays(OneInd(i, j + 1)).SecondaryBeamCompositeInertia
                         End If
                     ElseIf lBays(OneInd(i, j)).BayType = BayTypes.OneColumnInternal Then
                         If (Not (lRows(j - 1).Span = lRows(j).Span And lRows(j).Span = lRows(j + 1).Span)) Then
-                            BeamInventoryJoist = True
+                            AdjacentRowDiffers = True
                         ElseIf (Not (lBays(OneInd(i, j - 1)).SecondaryBeamCompositeInertia = lBays(OneInd(i, j)).SecondaryBeamCompositeInertia And lBays(OneInd(i, j)).SecondaryBeamCompositeInertia = lBays(OneInd(i, j + 1)).SecondaryBeamCompositeInertia)) Then
-                            BeamInventoryJoist = True
+                            AdjacentRowDiffers = True
                         End If
-                        If BeamInventoryJoist Then
+                        If AdjacentRowDiffers Then
                             If lRows(j - 1).Span < lRows(j + 1).Span Then
-                                JoistInventoryDepth = lRows(j - 1).Span
+                                AdjacentSpan = lRows(j - 1).Span
                                 supportingBeamCompositeInertia = lBays(OneInd(i, j - 1)).SecondaryBeamCompositeInertia
                             Else
-                                JoistInventoryDepth = lRows(j + 1).Span
+                                AdjacentSpan = lRows(j + 1).Span
                                 supportingBeamCompositeInertia = lBays(OneInd(i, j + 1)).SecondaryBeamCompositeInertia
                             End If
                         End If
                     ElseIf lBays(OneInd(i, j)).BayType = BayTypes.OneColumnLower Then
                         If (Not (lRows(j).Span = lRows(j + 1).Span)) Then
-                            BeamInventoryJoist = True
+                            AdjacentRowDiffers = True
                         ElseIf (Not (lBays(OneInd(i, j)).SecondaryBeamCompositeInertia = lBays(OneInd(i, j + 1)).SecondaryBeamCompositeInertia)) Then
-                            BeamInventoryJoist = True
+                            AdjacentRowDiffers = True
                         End If
-                        If BeamInventoryJoist Then
-                            JoistInventoryDepth = lRows(j + 1).Span
+                        If AdjacentRowDiffers Then
+                            AdjacentSpan = lRows(j + 1).Span
                             supportingBeamCompositeInertia = lBays(OneInd(i, j + 1)).SecondaryBeamCompositeInertia
                         End If
                     ElseIf lBays(OneInd(i, j)).BayType = BayTypes.OneColumnUpper Then
                         If (Not (lRows(j - 1).Span = lRows(j).Span)) Then
-                            BeamInventoryJoist = True
+                            AdjacentRowDiffers = True
                         ElseIf (Not (lBays(OneInd(i, j - 1)).SecondaryBeamCompositeInertia = lBays(OneInd(i, j)).SecondaryBeamCompositeInertia)) Then
-                            BeamInventoryJoist = True
+                            AdjacentRowDiffers = True
                         End If
-                        If BeamInventoryJoist Then
-                            JoistInventoryDepth = lRows(j - 1).Span
+                        If AdjacentRowDiffers Then
+                            AdjacentSpan = lRows(j - 1).Span
                             supportingBeamCompositeInertia = lBays(OneInd(i, j - 1)).SecondaryBeamCompositeInertia
                         End If
                     ElseIf lBays(OneInd(i, j)).BayType = BayTypes.OneRowInternal Then
-                        JoistInventoryDepth = 0.0
+                        AdjacentSpan = 0.0
                         supportingBeamCompositeInertia = 0.0
                     ElseIf lBays(OneInd(i, j)).BayType = BayTypes.OneRowLeft Then
-                        JoistInventoryDepth = 0.0
+                        AdjacentSpan = 0.0
                         supportingBeamCompositeInertia = 0.0
                     ElseIf lBays(OneInd(i, j)).BayType = BayTypes.OneRowRight Then
-                        JoistInventoryDepth = 0.0
+                        AdjacentSpan = 0.0
                         supportingBeamCompositeInertia = 0
                     ElseIf (lBays(OneInd(i, j)).BayType = BayTypes.OnlyOne) Then
-                        JoistInventoryDepth = 0.0
+                        AdjacentSpan = 0.0
                         supportingBeamCompositeInertia = 0
                     ElseIf lBays(OneInd(i, j)).BayType = BayTypes.Right Then
                         If (Not (lRows(j - 1).Span = lRows(j).Span And lRows(j).Span = lRows(j + 1).Span)) Then
-                            BeamInventoryJoist = True
+                            AdjacentRowDiffers = True
                         ElseIf (Not (lBays(OneInd(i, j - 1)).SecondaryBeamCompositeInertia = lBays(OneInd(i, j)).SecondaryBeamCompositeInertia And lBays(OneInd(i, j)).SecondaryBeamCompositeInertia = lBays(OneInd(i, j + 1)).SecondaryBeamCompositeInertia)) Then
-                            BeamInventoryJoist = True
+                            AdjacentRowDiffers = True
                         End If
-                        If BeamInventoryJoist Then
+                        If AdjacentRowDiffers Then
                             If lRows(j - 1).Span < lRows(j + 1).Span Then
-                                JoistInventoryDepth = lRows(j - 1).Span
+                                AdjacentSpan = lRows(j - 1).Span
                                 supportingBeamCompositeInertia = lBays(OneInd(i, j - 1)).SecondaryBeamCompositeInertia
                             Else
-                                JoistInventoryDepth = lRows(j + 1).Span
+                                AdjacentSpan = lRows(j + 1).Span
                                 supportingBeamCompositeInertia = lBays(OneInd(i, j + 1)).SecondaryBeamCompositeInertia
                             End If
                         End If
 
                     ElseIf lBays(OneInd(i, j)).BayType = BayTypes.UpperInternal Then
                         If (Not (lRows(j - 1).Span = lRows(j).Span)) Then
-                            BeamInventoryJoist = True
+                            AdjacentRowDiffers = True
                         ElseIf (Not (lBays(OneInd(i, j - 1)).SecondaryBeamCompositeInertia = lBays(OneInd(i, j)).SecondaryBeamCompositeInertia)) Then
-                            BeamInventoryJoist = True
+                            AdjacentRowDiffers = True
                         End If
-                        If BeamInventoryJoist Then
-                            JoistInventoryDepth = lRows(j - 1).Span
+                        If AdjacentRowDiffers Then
+                            AdjacentSpan = lRows(j - 1).Span
                             supportingBeamCompositeInertia = lBays(OneInd(i, j - 1)).SecondaryBeamCompositeInertia
 
                         End If
                     ElseIf lBays(OneInd(i, j)).BayType = BayTypes.UpperLeft Then
                         If (Not (lRows(j - 1).Span = lRows(j).Span)) Then
-                            BeamInventoryJoist = True
+                            AdjacentRowDiffers = True
                         ElseIf (Not (lBays(OneInd(i, j - 1)).SecondaryBeamCompositeInertia = lBays(OneInd(i, j)).SecondaryBeamCompositeInertia)) Then
-                            BeamInventoryJoist = True
+                            AdjacentRowDiffers = True
                         End If
-                        If BeamInventoryJoist Then
-                            JoistInventoryDepth = lRows(j - 1).Span
+                        If AdjacentRowDiffers Then
+                            AdjacentSpan = lRows(j - 1).Span
                             supportingBeamCompositeInertia = lBays(OneInd(i, j - 1)).SecondaryBeamCompositeInertia
 
                         End If
                     ElseIf lBays(OneInd(i, j)).BayType = BayTypes.UpperRight Then
                         If (Not (lRows(j - 1).Span = lRows(j).Span)) Then
-                            BeamInventoryJoist = True
+                            AdjacentRowDiffers = True
                         ElseIf (Not (lBays(OneInd(i, j - 1)).SecondaryBeamCompositeInertia = lBays(OneInd(i, j)).SecondaryBeamCompositeInertia)) Then
-                            BeamInventoryJoist = True
+                            AdjacentRowDiffers = True
                         End If
-                        If BeamInventoryJoist Then
-                            JoistInventoryDepth = lRows(j - 1).Span
+                        If AdjacentRowDiffers Then
+                            AdjacentSpan = lRows(j - 1).Span
                             supportingBeamCompositeInertia = lBays(OneInd(i, j - 1)).SecondaryBeamCompositeInertia
 
                         End If
                     End If
-                    If BeamInventoryJoist Then ' supporting Beam
+                    If AdjacentRowDiffers Then ' supporting Beam
                         If lBays(OneInd(i, j)).NAdjacentBays = 1 Then
                             ' With k = I·Ladj/(Isup·L), Lea = (0.4 + k(1 + 0.6·Ladj²/L²))/(1 + k),
                             ' capped at 1. Equal span and inertia give k = 1 and Lea = 1.0. Half
                             ' the span with equal inertia gives k = 0.5 and Lea = 0.65.
-                            Lea = (0.4 + ApperpBeamsarea1 * JoistInventoryDepth / (supportingBeamCompositeInertia * BayLspan) * (1.0 + 0.6 * JoistInventoryDepth ^ 2 / BayLspan ^ 2)) / (1.0 + ApperpBeamsarea1 * JoistInventoryDepth / (supportingBeamCompositeInertia * BayLspan))
+                            Lea = (0.4 + BayInertia * AdjacentSpan / (supportingBeamCompositeInertia * BayLspan) * (1.0 + 0.6 * AdjacentSpan ^ 2 / BayLspan ^ 2)) / (1.0 + BayInertia * AdjacentSpan / (supportingBeamCompositeInertia * BayLspan))
                             If Lea > 1.0 Then Lea = 1.0
                         ElseIf lBays(OneInd(i, j)).NAdjacentBays = 2 Then
                             ' With two neighbouring rows, Lea = (0.6 + 2k(1 + 1.2·Ladj²/L²))/(3 +
                             ' 2k), capped at 1. Equal span and inertia give 1.0; half the span
                             ' gives 0.475.
-                            Lea = (0.6 + 2 * (ApperpBeamsarea1 * JoistInventoryDepth / (supportingBeamCompositeInertia * BayLspan)) * (1.0 + 1.2 * JoistInventoryDepth ^ 2 / BayLspan ^ 2)) / (3.0 + 2.0 * ApperpBeamsarea1 * JoistInventoryDepth / (supportingBeamCompositeInertia * BayLspan))
+                            Lea = (0.6 + 2 * (BayInertia * AdjacentSpan / (supportingBeamCompositeInertia * BayLspan)) * (1.0 + 1.2 * AdjacentSpan ^ 2 / BayLspan ^ 2)) / (3.0 + 2.0 * BayInertia * AdjacentSpan / (supportingBeamCompositeInertia * BayLspan))
                             If Lea > 1.0 Then Lea = 1.0
 
                         End If
