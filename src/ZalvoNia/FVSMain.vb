@@ -546,33 +546,33 @@ Public Class FVSMain
         Dim ks1 As Double, y As Double, YCTI As Double
         Dim AreaBay As Double, A1 As Double, A2 As Double, ALOne As Double, ALTwo As Double
         Dim lTotalMass As Double, App As Double, AppPrim As Double, Ler As Double, LeaPrim As Double, As_ As Double, AApWeightBeam As Double
-        Dim BeamDensity As Double, ASupDeck As Double, ACU As Double, APerpendicularL As Double
+        Dim ConcreteDensity As Double, ASupDeck As Double, ACU As Double, SlabMass As Double
         Dim TotalDL As Double, TotalSL As Double
         Dim Lea As Double
         Dim AdjacentRowDiffers As Boolean
         Dim BayLspan As Double, BayInertia As Double, AdjacentSpan As Double, supportingBeamCompositeInertia As Double
         Dim E As Double, Bb As Double, BoneSB As Double, BoneSP As Double, BoneS As Double, BoneP As Double
         Dim DeflCF As Double, DeflCP As Double
-        Dim Wb As Double, AffectBeamS As Double, N1 As Double
+        Dim Wb As Double, PrimarySpan As Double, N1 As Double
         Dim na As Double, nay As Double, nb As Double, nbx As Double
         Dim Leap As Double, Leaf As Double, Ksup As Double, BayWidth As Double, Mv As Double
         Dim WeightingRatio As Double
-        Dim E_steel As Double = 746.0
+        Dim WalkerWeight As Double = 746.0
         Dim ResponseAcceleration As Double
         Dim Psi As Double
         Dim ResponseFactor As Double
-        Dim RowOffset As Double = 0 ' initialse span offset to start of span
+        Dim TotalRowSpans As Double = 0
         Dim TotalSpans As Double = 0
-        Dim MaxIndex As Double
+        Dim MaxResponseFactor As Double
 
         For i = 0 To lNumberOfBaysX - 1
             TotalSpans = TotalSpans + lColumns(i).Span
         Next i
 
         For j = 0 To lNumberOfBaysY - 1
-            ' After this loop RowOffset is the total floor length in Y. It is used only as a cap
+            ' After this loop TotalRowSpans is the total floor length in Y. It is used only as a cap
             ' on the effective floor length.
-            RowOffset = RowOffset + lRows(j).Span
+            TotalRowSpans = TotalRowSpans + lRows(j).Span
         Next j
 
         ' The enum value plus one is the number of equal strips across a column span. For example,
@@ -1336,9 +1336,9 @@ Public Class FVSMain
 
         If (lSlabDetails.ConcreteType = ConcreteTypes.Normal) Then
             ' The BS value applies to DesignCodes.BS; every other code takes the second value.
-            BeamDensity = CDbl(IIf(DesignCode = DesignCodes.BS, 2350.0, 2450.0))
+            ConcreteDensity = CDbl(IIf(DesignCode = DesignCodes.BS, 2350.0, 2450.0))
         Else
-            BeamDensity = CDbl(IIf(DesignCode = DesignCodes.BS, 1800.0, 1950.0))
+            ConcreteDensity = CDbl(IIf(DesignCode = DesignCodes.BS, 1800.0, 1950.0))
         End If
 
         If lSlabDetails.SlabType = SlabTypes.Composite_Metal Then
@@ -1346,26 +1346,26 @@ Public Class FVSMain
             ' the concrete counted is the full depth less the deck voids.
             ASupDeck = lSlabDetails.DeckProfile.WT / 9.81
 
-            ACU = (hs - lSlabDetails.DeckProfile.VoidArea) * BeamDensity
-            APerpendicularL = ASupDeck + ACU
+            ACU = (hs - lSlabDetails.DeckProfile.VoidArea) * ConcreteDensity
+            SlabMass = ASupDeck + ACU
 
 
         Else
             If lSlabDetails.ConstructionType = ConstructionTypes.Solid Then
 
-                APerpendicularL = hs * BeamDensity
+                SlabMass = hs * ConcreteDensity
             Else
                 ' precast units 
                 Dim ASupPlank As Double = lSlabDetails.PlankWeight * 1000.0 / 9.81
 
-                ACU = (hs - lSlabDetails.PlankThickness * 0.001) * BeamDensity
+                ACU = (hs - lSlabDetails.PlankThickness * 0.001) * ConcreteDensity
 
-                APerpendicularL = ASupPlank + ACU
+                SlabMass = ASupPlank + ACU
             End If
         End If
 
 
-        lSlabDetails.TotalSlabMass = APerpendicularL
+        lSlabDetails.TotalSlabMass = SlabMass
 
         ' ×1000/9.81 turns a load per area into a mass per area. For example, 0.5 gives about
         ' 51.0.
@@ -1378,7 +1378,7 @@ Public Class FVSMain
                 ' Only a tenth of the imposed occupancy and partition loads is added as mass.
                 ' Ceilings, services and finishes count in full, and the slab mass is the same for
                 ' every bay.
-                lBays(OneInd(i, j)).DistributedFloorMass = lBays(OneInd(i, j)).DistributedBeamMass + APerpendicularL + TotalSL + (0.1 * TotalDL)
+                lBays(OneInd(i, j)).DistributedFloorMass = lBays(OneInd(i, j)).DistributedBeamMass + SlabMass + TotalSL + (0.1 * TotalDL)
             Next j
         Next i
 
@@ -1720,7 +1720,7 @@ Public Class FVSMain
                     End If
                 End If
 
-                AffectBeamS = lBays(OneInd(i, j)).L_prim
+                PrimarySpan = lBays(OneInd(i, j)).L_prim
 
                 N1 = lBays(OneInd(i, j)).FundamentalFrequency
                 L3 = lBays(OneInd(i, j)).L_sec
@@ -1742,14 +1742,14 @@ Public Class FVSMain
 
                 End If
 
-                AffectBeamS = lBays(OneInd(i, j)).L_prim
+                PrimarySpan = lBays(OneInd(i, j)).L_prim
 
                 If lBeamsArrangement.BeamType = BeamTypes.FENVAVIA Then ' FENVAVIA
                     ' Effective floor length along the secondary beams, as
                     ' 1.09·(E·I/(m·span·f²))^¼. FENVAVIA divides by the primary span. The cellular
                     ' branch divides by b and multiplies by 1.1^(nay-1), for example 1.21 for
                     ' three rows.
-                    Leap = 1.09 * Math.Pow(E * BoneS / (Wb * AffectBeamS * N1 ^ 2), 0.25)
+                    Leap = 1.09 * Math.Pow(E * BoneS / (Wb * PrimarySpan * N1 ^ 2), 0.25)
                     If Leap > nay * L3 Then Leap = nay * L3
                     Leaf = 2.25 * Math.Pow(E * Iss / (Wb * N1 ^ 2), 0.25)
                 Else ' Cellular
@@ -1774,17 +1774,17 @@ Public Class FVSMain
 
 
                 ' Neither effective dimension may exceed the counted bays' extent or the whole
-                ' floor. RowOffset holds the sum of all row spans and caps Leap; TotalSpans holds
+                ' floor. TotalRowSpans holds the sum of all row spans and caps Leap; TotalSpans holds
                 ' the sum of all column spans and caps Leaf.
                 If Leap > nay * L3 Then
                     Leap = nay * L3
                 End If
-                If Leaf > nbx * AffectBeamS Then
-                    Leaf = nbx * AffectBeamS
+                If Leaf > nbx * PrimarySpan Then
+                    Leaf = nbx * PrimarySpan
                 End If
 
-                If Leap > RowOffset Then
-                    Leap = RowOffset
+                If Leap > TotalRowSpans Then
+                    Leap = TotalRowSpans
                 End If
 
                 If Leaf > TotalSpans Then
@@ -1854,9 +1854,9 @@ Public Class FVSMain
                     ' DampingRatio is a percentage, so Psi/100 turns 3 into 0.03. With weighting
                     ' 1, modal mass 20000 and damping 3, the result is 0.1·746/(2·√2·20000·0.03) ≈
                     ' 0.044.
-                    ResponseAcceleration = 0.1 * E_steel * WeightingRatio / (2 * Math.Sqrt(2) * Mv * (Psi / 100))
+                    ResponseAcceleration = 0.1 * WalkerWeight * WeightingRatio / (2 * Math.Sqrt(2) * Mv * (Psi / 100))
                 ElseIf lBays(OneInd(i, j)).FundamentalFrequency > 10.0 Then
-                    ResponseAcceleration = 1162.3892818282234 * E_steel * WeightingRatio / (Mv * lBays(OneInd(i, j)).FundamentalFrequency ^ 0.3 * 700 * Math.Sqrt(2))
+                    ResponseAcceleration = 1162.3892818282234 * WalkerWeight * WeightingRatio / (Mv * lBays(OneInd(i, j)).FundamentalFrequency ^ 0.3 * 700 * Math.Sqrt(2))
                 End If
 
                 ' For example, an acceleration of 0.044 gives a response factor of 8.8.
@@ -1868,12 +1868,12 @@ Public Class FVSMain
                 If i = 0 And j = 0 Then
                     lFVSCriticalBayIndexX = 0
                     lFVSCriticalBayIndexY = 0
-                    MaxIndex = ResponseFactor
+                    MaxResponseFactor = ResponseFactor
                 Else
-                    If ResponseFactor > MaxIndex Then
+                    If ResponseFactor > MaxResponseFactor Then
                         lFVSCriticalBayIndexX = i
                         lFVSCriticalBayIndexY = j
-                        MaxIndex = ResponseFactor
+                        MaxResponseFactor = ResponseFactor
                     End If
                 End If
 
