@@ -44,7 +44,7 @@ Partial Public Class FloorVibrationInterface
         OpenFileDialog1.InitialDirectory = My.Computer.FileSystem.GetFileInfo(OpenFileDialog1.FileName).DirectoryName
 
         Dim stringArray, arrayA As String()
-        Dim provision As Long
+        Dim FoundIndex As Long
         Dim versionMajor, versionMinor, versionBuild, versionRevision As String
         Dim LineNumber As Long
         Dim i As Long
@@ -1906,21 +1906,21 @@ Partial Public Class FloorVibrationInterface
             stringArray(1) = Trim(stringArray(1))
             ' The index here is not negative, because the same name passed the PD.IndexByName test
             ' when the file was checked.
-            provision = PD.IndexByName(stringArray(1))
+            FoundIndex = PD.IndexByName(stringArray(1))
             With FVS.FVSSlabDetails.DeckProfile
                 ' The deck profile values are copied field by field from PD at that index, so
                 ' DeckProfile keeps no link to the PD entry.
-                .ap = PD.ap(provision)
-                .hp = PD.hp(provision)
-                .Ixp = PD.Ixp(provision)
-                .Name = PD.ProfileName(provision)
-                .st = PD.st(provision)
-                .tn = PD.tn(provision)
-                .VoidArea = PD.VoidArea(provision)
-                .wcr = PD.wcr(provision)
-                .wt = PD.wt(provision)
-                .wtr = PD.wtr(provision)
-                .yp = PD.yp(provision)
+                .ap = PD.ap(FoundIndex)
+                .hp = PD.hp(FoundIndex)
+                .Ixp = PD.Ixp(FoundIndex)
+                .Name = PD.ProfileName(FoundIndex)
+                .st = PD.st(FoundIndex)
+                .tn = PD.tn(FoundIndex)
+                .VoidArea = PD.VoidArea(FoundIndex)
+                .wcr = PD.wcr(FoundIndex)
+                .wt = PD.wt(FoundIndex)
+                .wtr = PD.wtr(FoundIndex)
+                .yp = PD.yp(FoundIndex)
             End With
             '------------------------------------------------------------------------------------------------------------------------
             'SlabConcreteType = Value
@@ -2064,28 +2064,28 @@ Partial Public Class FloorVibrationInterface
                 FileLine = FileStr.ReadLine()
                 stringArray = Split(FileLine, "=")
                 stringArray(1) = Trim(stringArray(1))
-                provision = CLng(SM.IndexByName(stringArray(1)))
+                FoundIndex = CLng(SM.IndexByName(stringArray(1)))
                 ' The section family is chosen by the name's first two letters, compared without
-                ' regard to case. Names starting with "UB" look up SM(provision); any other name
-                ' looks up SM.UC(provision). Both use the same index from SM.IndexByName.
+                ' regard to case. Names starting with "UB" look up SM(FoundIndex); any other name
+                ' looks up SM.UC(FoundIndex). Both use the same index from SM.IndexByName.
                 ' SectionType follows the same rule, so every name that does not start with UB is
                 ' recorded as UC.
                 If StrComp(Microsoft.VisualBasic.Mid(stringArray(1), 1, 2), "UB", CompareMethod.Text) = 0 Then
-                    FVS.FVSColumn(i - 1).SectionTop.Advanced = SM(CInt(provision)).AdvancedSection
-                    FVS.FVSColumn(i - 1).SectionTop.b = SM(CInt(provision)).Width
-                    FVS.FVSColumn(i - 1).SectionTop.h = SM(CInt(provision)).Depth
-                    FVS.FVSColumn(i - 1).SectionTop.root = SM(CInt(provision)).RootRadius
-                    FVS.FVSColumn(i - 1).SectionTop.tflange = SM(CInt(provision)).FlangeThickness
-                    FVS.FVSColumn(i - 1).SectionTop.tweb = SM(CInt(provision)).WebThickness
+                    FVS.FVSColumn(i - 1).SectionTop.Advanced = SM(CInt(FoundIndex)).AdvancedSection
+                    FVS.FVSColumn(i - 1).SectionTop.b = SM(CInt(FoundIndex)).Width
+                    FVS.FVSColumn(i - 1).SectionTop.h = SM(CInt(FoundIndex)).Depth
+                    FVS.FVSColumn(i - 1).SectionTop.root = SM(CInt(FoundIndex)).RootRadius
+                    FVS.FVSColumn(i - 1).SectionTop.tflange = SM(CInt(FoundIndex)).FlangeThickness
+                    FVS.FVSColumn(i - 1).SectionTop.tweb = SM(CInt(FoundIndex)).WebThickness
                     FVS.FVSColumn(i - 1).SectionTop.SectionName = stringArray(1)
                     FVS.FVSColumn(i - 1).SectionTop.SectionType = "UB"
                 Else
-                    FVS.FVSColumn(i - 1).SectionTop.Advanced = SM.UC(CInt(provision)).AdvancedSection
-                    FVS.FVSColumn(i - 1).SectionTop.b = SM.UC(CInt(provision)).Width
-                    FVS.FVSColumn(i - 1).SectionTop.h = SM.UC(CInt(provision)).Depth
-                    FVS.FVSColumn(i - 1).SectionTop.root = SM.UC(CInt(provision)).RootRadius
-                    FVS.FVSColumn(i - 1).SectionTop.tflange = SM.UC(CInt(provision)).FlangeThickness
-                    FVS.FVSColumn(i - 1).SectionTop.tweb = SM.UC(CInt(provision)).WebThickness
+                    FVS.FVSColumn(i - 1).SectionTop.Advanced = SM.UC(CInt(FoundIndex)).AdvancedSection
+                    FVS.FVSColumn(i - 1).SectionTop.b = SM.UC(CInt(FoundIndex)).Width
+                    FVS.FVSColumn(i - 1).SectionTop.h = SM.UC(CInt(FoundIndex)).Depth
+                    FVS.FVSColumn(i - 1).SectionTop.root = SM.UC(CInt(FoundIndex)).RootRadius
+                    FVS.FVSColumn(i - 1).SectionTop.tflange = SM.UC(CInt(FoundIndex)).FlangeThickness
+                    FVS.FVSColumn(i - 1).SectionTop.tweb = SM.UC(CInt(FoundIndex)).WebThickness
                     FVS.FVSColumn(i - 1).SectionTop.SectionName = stringArray(1)
                     FVS.FVSColumn(i - 1).SectionTop.SectionType = "UC"
                 End If
@@ -2093,24 +2093,24 @@ Partial Public Class FloorVibrationInterface
                 FileLine = FileStr.ReadLine()
                 stringArray = Split(FileLine, "=")
                 stringArray(1) = Trim(stringArray(1))
-                provision = CLng(SM.IndexByName(stringArray(1)))
+                FoundIndex = CLng(SM.IndexByName(stringArray(1)))
                 ' Same UB or UC choice as for the top section.
                 If StrComp(Microsoft.VisualBasic.Mid(stringArray(1), 1, 2), "UB", CompareMethod.Text) = 0 Then
-                    FVS.FVSColumn(i - 1).SectionBot.Advanced = SM(CInt(provision)).AdvancedSection
-                    FVS.FVSColumn(i - 1).SectionBot.b = SM(CInt(provision)).Width
-                    FVS.FVSColumn(i - 1).SectionBot.h = SM(CInt(provision)).Depth
-                    FVS.FVSColumn(i - 1).SectionBot.root = SM(CInt(provision)).RootRadius
-                    FVS.FVSColumn(i - 1).SectionBot.tflange = SM(CInt(provision)).FlangeThickness
-                    FVS.FVSColumn(i - 1).SectionBot.tweb = SM(CInt(provision)).WebThickness
+                    FVS.FVSColumn(i - 1).SectionBot.Advanced = SM(CInt(FoundIndex)).AdvancedSection
+                    FVS.FVSColumn(i - 1).SectionBot.b = SM(CInt(FoundIndex)).Width
+                    FVS.FVSColumn(i - 1).SectionBot.h = SM(CInt(FoundIndex)).Depth
+                    FVS.FVSColumn(i - 1).SectionBot.root = SM(CInt(FoundIndex)).RootRadius
+                    FVS.FVSColumn(i - 1).SectionBot.tflange = SM(CInt(FoundIndex)).FlangeThickness
+                    FVS.FVSColumn(i - 1).SectionBot.tweb = SM(CInt(FoundIndex)).WebThickness
                     FVS.FVSColumn(i - 1).SectionBot.SectionName = stringArray(1)
                     FVS.FVSColumn(i - 1).SectionBot.SectionType = "UB"
                 Else
-                    FVS.FVSColumn(i - 1).SectionBot.Advanced = SM.UC(CInt(provision)).AdvancedSection
-                    FVS.FVSColumn(i - 1).SectionBot.b = SM.UC(CInt(provision)).Width
-                    FVS.FVSColumn(i - 1).SectionBot.h = SM.UC(CInt(provision)).Depth
-                    FVS.FVSColumn(i - 1).SectionBot.root = SM.UC(CInt(provision)).RootRadius
-                    FVS.FVSColumn(i - 1).SectionBot.tflange = SM.UC(CInt(provision)).FlangeThickness
-                    FVS.FVSColumn(i - 1).SectionBot.tweb = SM.UC(CInt(provision)).WebThickness
+                    FVS.FVSColumn(i - 1).SectionBot.Advanced = SM.UC(CInt(FoundIndex)).AdvancedSection
+                    FVS.FVSColumn(i - 1).SectionBot.b = SM.UC(CInt(FoundIndex)).Width
+                    FVS.FVSColumn(i - 1).SectionBot.h = SM.UC(CInt(FoundIndex)).Depth
+                    FVS.FVSColumn(i - 1).SectionBot.root = SM.UC(CInt(FoundIndex)).RootRadius
+                    FVS.FVSColumn(i - 1).SectionBot.tflange = SM.UC(CInt(FoundIndex)).FlangeThickness
+                    FVS.FVSColumn(i - 1).SectionBot.tweb = SM.UC(CInt(FoundIndex)).WebThickness
                     FVS.FVSColumn(i - 1).SectionBot.SectionName = stringArray(1)
                     FVS.FVSColumn(i - 1).SectionBot.SectionType = "UC"
                 End If
@@ -2161,24 +2161,24 @@ Partial Public Class FloorVibrationInterface
                 FileLine = FileStr.ReadLine()
                 stringArray = Split(FileLine, "=")
                 stringArray(1) = Trim(stringArray(1))
-                provision = CLng(SM.IndexByName(stringArray(1)))
+                FoundIndex = CLng(SM.IndexByName(stringArray(1)))
                 ' Same UB or UC choice as for the column sections.
                 If StrComp(Microsoft.VisualBasic.Mid(stringArray(1), 1, 2), "UB", CompareMethod.Text) = 0 Then
-                    FVS.FVSRow(i - 1).SectionTop.Advanced = SM(CInt(provision)).AdvancedSection
-                    FVS.FVSRow(i - 1).SectionTop.b = SM(CInt(provision)).Width
-                    FVS.FVSRow(i - 1).SectionTop.h = SM(CInt(provision)).Depth
-                    FVS.FVSRow(i - 1).SectionTop.root = SM(CInt(provision)).RootRadius
-                    FVS.FVSRow(i - 1).SectionTop.tflange = SM(CInt(provision)).FlangeThickness
-                    FVS.FVSRow(i - 1).SectionTop.tweb = SM(CInt(provision)).WebThickness
+                    FVS.FVSRow(i - 1).SectionTop.Advanced = SM(CInt(FoundIndex)).AdvancedSection
+                    FVS.FVSRow(i - 1).SectionTop.b = SM(CInt(FoundIndex)).Width
+                    FVS.FVSRow(i - 1).SectionTop.h = SM(CInt(FoundIndex)).Depth
+                    FVS.FVSRow(i - 1).SectionTop.root = SM(CInt(FoundIndex)).RootRadius
+                    FVS.FVSRow(i - 1).SectionTop.tflange = SM(CInt(FoundIndex)).FlangeThickness
+                    FVS.FVSRow(i - 1).SectionTop.tweb = SM(CInt(FoundIndex)).WebThickness
                     FVS.FVSRow(i - 1).SectionTop.SectionName = stringArray(1)
                     FVS.FVSRow(i - 1).SectionTop.SectionType = "UB"
                 Else
-                    FVS.FVSRow(i - 1).SectionTop.Advanced = SM.UC(CInt(provision)).AdvancedSection
-                    FVS.FVSRow(i - 1).SectionTop.b = SM.UC(CInt(provision)).Width
-                    FVS.FVSRow(i - 1).SectionTop.h = SM.UC(CInt(provision)).Depth
-                    FVS.FVSRow(i - 1).SectionTop.root = SM.UC(CInt(provision)).RootRadius
-                    FVS.FVSRow(i - 1).SectionTop.tflange = SM.UC(CInt(provision)).FlangeThickness
-                    FVS.FVSRow(i - 1).SectionTop.tweb = SM.UC(CInt(provision)).WebThickness
+                    FVS.FVSRow(i - 1).SectionTop.Advanced = SM.UC(CInt(FoundIndex)).AdvancedSection
+                    FVS.FVSRow(i - 1).SectionTop.b = SM.UC(CInt(FoundIndex)).Width
+                    FVS.FVSRow(i - 1).SectionTop.h = SM.UC(CInt(FoundIndex)).Depth
+                    FVS.FVSRow(i - 1).SectionTop.root = SM.UC(CInt(FoundIndex)).RootRadius
+                    FVS.FVSRow(i - 1).SectionTop.tflange = SM.UC(CInt(FoundIndex)).FlangeThickness
+                    FVS.FVSRow(i - 1).SectionTop.tweb = SM.UC(CInt(FoundIndex)).WebThickness
                     FVS.FVSRow(i - 1).SectionTop.SectionName = stringArray(1)
                     FVS.FVSRow(i - 1).SectionTop.SectionType = "UC"
                 End If
@@ -2187,24 +2187,24 @@ Partial Public Class FloorVibrationInterface
                 FileLine = FileStr.ReadLine()
                 stringArray = Split(FileLine, "=")
                 stringArray(1) = Trim(stringArray(1))
-                provision = CLng(SM.IndexByName(stringArray(1)))
+                FoundIndex = CLng(SM.IndexByName(stringArray(1)))
                 ' Same UB or UC choice as for the row top section.
                 If StrComp(Microsoft.VisualBasic.Mid(stringArray(1), 1, 2), "UB", CompareMethod.Text) = 0 Then
-                    FVS.FVSRow(i - 1).SectionBot.Advanced = SM(CInt(provision)).AdvancedSection
-                    FVS.FVSRow(i - 1).SectionBot.b = SM(CInt(provision)).Width
-                    FVS.FVSRow(i - 1).SectionBot.h = SM(CInt(provision)).Depth
-                    FVS.FVSRow(i - 1).SectionBot.root = SM(CInt(provision)).RootRadius
-                    FVS.FVSRow(i - 1).SectionBot.tflange = SM(CInt(provision)).FlangeThickness
-                    FVS.FVSRow(i - 1).SectionBot.tweb = SM(CInt(provision)).WebThickness
+                    FVS.FVSRow(i - 1).SectionBot.Advanced = SM(CInt(FoundIndex)).AdvancedSection
+                    FVS.FVSRow(i - 1).SectionBot.b = SM(CInt(FoundIndex)).Width
+                    FVS.FVSRow(i - 1).SectionBot.h = SM(CInt(FoundIndex)).Depth
+                    FVS.FVSRow(i - 1).SectionBot.root = SM(CInt(FoundIndex)).RootRadius
+                    FVS.FVSRow(i - 1).SectionBot.tflange = SM(CInt(FoundIndex)).FlangeThickness
+                    FVS.FVSRow(i - 1).SectionBot.tweb = SM(CInt(FoundIndex)).WebThickness
                     FVS.FVSRow(i - 1).SectionBot.SectionName = stringArray(1)
                     FVS.FVSRow(i - 1).SectionBot.SectionType = "UB"
                 Else
-                    FVS.FVSRow(i - 1).SectionBot.Advanced = SM.UC(CInt(provision)).AdvancedSection
-                    FVS.FVSRow(i - 1).SectionBot.b = SM.UC(CInt(provision)).Width
-                    FVS.FVSRow(i - 1).SectionBot.h = SM.UC(CInt(provision)).Depth
-                    FVS.FVSRow(i - 1).SectionBot.root = SM.UC(CInt(provision)).RootRadius
-                    FVS.FVSRow(i - 1).SectionBot.tflange = SM.UC(CInt(provision)).FlangeThickness
-                    FVS.FVSRow(i - 1).SectionBot.tweb = SM.UC(CInt(provision)).WebThickness
+                    FVS.FVSRow(i - 1).SectionBot.Advanced = SM.UC(CInt(FoundIndex)).AdvancedSection
+                    FVS.FVSRow(i - 1).SectionBot.b = SM.UC(CInt(FoundIndex)).Width
+                    FVS.FVSRow(i - 1).SectionBot.h = SM.UC(CInt(FoundIndex)).Depth
+                    FVS.FVSRow(i - 1).SectionBot.root = SM.UC(CInt(FoundIndex)).RootRadius
+                    FVS.FVSRow(i - 1).SectionBot.tflange = SM.UC(CInt(FoundIndex)).FlangeThickness
+                    FVS.FVSRow(i - 1).SectionBot.tweb = SM.UC(CInt(FoundIndex)).WebThickness
                     FVS.FVSRow(i - 1).SectionBot.SectionName = stringArray(1)
                     FVS.FVSRow(i - 1).SectionBot.SectionType = "UC"
                 End If
