@@ -37,7 +37,7 @@ Partial Public Class FloorVibrationInterface
 		Dim StopFlag As Boolean
 		Dim LoadingsStopFlag As Boolean
 		Dim i As Long
-		Dim JJ As Long
+		Dim LineNumber As Long
 		Dim Index As Long
 		Dim A As Double
 		Dim B As Double
@@ -428,7 +428,7 @@ Partial Public Class FloorVibrationInterface
                 MsgBox("File format not compatible with this software." & vbNewLine & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Exit Sub
             End If
-            JJ = 21
+            LineNumber = 21
             For i = 1 To (CLng(Line) * 3 + 1)
 
                 If objReader.Peek() < 0 Then
@@ -437,7 +437,7 @@ Partial Public Class FloorVibrationInterface
                     Exit Sub
                 End If
                 Line = Trim(objReader.ReadLine)
-                JJ = JJ + 1
+                LineNumber = LineNumber + 1
             Next i
 
             'Line 22
@@ -461,7 +461,7 @@ Partial Public Class FloorVibrationInterface
                     Exit Sub
                 End If
                 Line = Trim(objReader.ReadLine)
-                JJ = JJ + 1
+                LineNumber = LineNumber + 1
             Next i
 
             'Line 23
@@ -474,7 +474,7 @@ Partial Public Class FloorVibrationInterface
             ' load, both in kN/m2. Once LoadingsStopFlag is set, later load values are neither
             ' checked nor reported.
             Line = Trim(objReader.ReadLine)
-            JJ = JJ + 1
+            LineNumber = LineNumber + 1
 
             If LoadingsStopFlag = False Then
                 LinePart = Split(Line, ",", , CompareMethod.Binary)
@@ -489,7 +489,7 @@ Partial Public Class FloorVibrationInterface
                     Exit Sub
                 End If
                 If (CDbl(LinePart(0)) < Loadings.RalderixTextbox2.Minimum Or CDbl(LinePart(0)) > Loadings.RalderixTextbox2.Maximum) Then
-                    MsgBox("Line " & JJ & ": Imposed load occupation value: " & LinePart(0) & "kN/m2  is out of range (" & Loadings.RalderixTextbox2.Minimum & "-" & Loadings.RalderixTextbox2.Maximum & "kN/m2)." & vbNewLine & "Current loadings will be retained.", MsgBoxStyle.Information, "Dalrezo Cell-Vibe")
+                    MsgBox("Line " & LineNumber & ": Imposed load occupation value: " & LinePart(0) & "kN/m2  is out of range (" & Loadings.RalderixTextbox2.Minimum & "-" & Loadings.RalderixTextbox2.Maximum & "kN/m2)." & vbNewLine & "Current loadings will be retained.", MsgBoxStyle.Information, "Dalrezo Cell-Vibe")
                     LoadingsStopFlag = True
                 Else
                     A = CDbl(LinePart(0))
@@ -498,7 +498,7 @@ Partial Public Class FloorVibrationInterface
                 ' The partition load is checked only if the occupation load was accepted.
                 If LoadingsStopFlag = False Then
                     If (CDbl(LinePart(1)) < Loadings.RalderixTextbox3.Minimum Or CDbl(LinePart(1)) > Loadings.RalderixTextbox3.Maximum) Then
-                        MsgBox("Line " & JJ & ": Imposed loads, partitions value: " & LinePart(1) & "kN/m2  is out of range (" & Loadings.RalderixTextbox3.Minimum & "-" & Loadings.RalderixTextbox3.Maximum & "kN/m2)." & vbNewLine & "Current loadings will be retained.", MsgBoxStyle.Information, "Dalrezo Cell-Vibe")
+                        MsgBox("Line " & LineNumber & ": Imposed loads, partitions value: " & LinePart(1) & "kN/m2  is out of range (" & Loadings.RalderixTextbox3.Minimum & "-" & Loadings.RalderixTextbox3.Maximum & "kN/m2)." & vbNewLine & "Current loadings will be retained.", MsgBoxStyle.Information, "Dalrezo Cell-Vibe")
                         LoadingsStopFlag = True
                     Else
                         B = CDbl(LinePart(1))
@@ -513,7 +513,7 @@ Partial Public Class FloorVibrationInterface
                 Exit Sub
             End If
             Line = Trim(objReader.ReadLine)
-            JJ = JJ + 1
+            LineNumber = LineNumber + 1
             If objReader.Peek() < 0 Then
                 objReader.Close()
                 MsgBox("Unexpected end of file." & vbNewLine & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
@@ -522,7 +522,7 @@ Partial Public Class FloorVibrationInterface
             ' Of these two lines, the first is skipped. The second gives the ceilings, services
             ' and finishes load in field 1; its field 0 is not read.
             Line = Trim(objReader.ReadLine)
-            JJ = JJ + 1
+            LineNumber = LineNumber + 1
 
             If LoadingsStopFlag = False Then
                 LinePart = Split(Line, ",", , CompareMethod.Binary)
@@ -537,7 +537,7 @@ Partial Public Class FloorVibrationInterface
                     Exit Sub
                 End If
                 If CDbl(LinePart(1)) < Loadings.RalderixTextbox1.Minimum Or CDbl(LinePart(1)) > Loadings.RalderixTextbox1.Maximum Then
-                    MsgBox("Line " & JJ & ": Ceilings, services and finishes value: " & LinePart(1) & "kN/m2  is out of range (" & Loadings.RalderixTextbox1.Minimum & "-" & Loadings.RalderixTextbox1.Maximum & "kN/m2)." & vbNewLine & "Current loadings will be retained.", MsgBoxStyle.Information, "Dalrezo Cell-Vibe")
+                    MsgBox("Line " & LineNumber & ": Ceilings, services and finishes value: " & LinePart(1) & "kN/m2  is out of range (" & Loadings.RalderixTextbox1.Minimum & "-" & Loadings.RalderixTextbox1.Maximum & "kN/m2)." & vbNewLine & "Current loadings will be retained.", MsgBoxStyle.Information, "Dalrezo Cell-Vibe")
                     LoadingsStopFlag = True
                 Else
                     C = CDbl(LinePart(1))
@@ -554,7 +554,7 @@ Partial Public Class FloorVibrationInterface
                 End If
                 ' Ten fixed lines are skipped; the tenth holds the two counts used next.
                 Line = Trim(objReader.ReadLine)
-                JJ = JJ + 1
+                LineNumber = LineNumber + 1
 
             Next i
 
@@ -582,7 +582,7 @@ Partial Public Class FloorVibrationInterface
                     Exit Sub
                 End If
                 Line = Trim(objReader.ReadLine)
-                JJ = JJ + 1
+                LineNumber = LineNumber + 1
             Next i
 
             'Lower beams
@@ -601,7 +601,7 @@ Partial Public Class FloorVibrationInterface
                     Exit Sub
                 End If
                 Line = Trim(objReader.ReadLine)
-                JJ = JJ + 1
+                LineNumber = LineNumber + 1
 
             Next i
 
@@ -628,7 +628,7 @@ Partial Public Class FloorVibrationInterface
                     Exit Sub
                 End If
                 Line = Trim(objReader.ReadLine)
-                JJ = JJ + 1
+                LineNumber = LineNumber + 1
 
             Next i
 
@@ -669,7 +669,7 @@ Partial Public Class FloorVibrationInterface
             ' The bottom section line follows directly under the same rules; an unknown size
             ' clears SectionName2.
             Line = Trim(objReader.ReadLine)
-            JJ = JJ + 1
+            LineNumber = LineNumber + 1
 
             Line = Replace(Line, """", "", 1, -1, CompareMethod.Text)
             LinePart = Split(Line, ",", , CompareMethod.Binary)
@@ -701,7 +701,7 @@ Partial Public Class FloorVibrationInterface
             ' In the span details, fields 0 and 1 are the section overall depth in mm at each end.
             ' They must be equal, or the import aborts.
             Line = Trim(objReader.ReadLine)
-            JJ = JJ + 1
+            LineNumber = LineNumber + 1
 
             LinePart = Split(Line, ",", , CompareMethod.Binary)
             If LinePart.GetUpperBound(0) < 1 Then
@@ -720,7 +720,7 @@ Partial Public Class FloorVibrationInterface
                 Exit Sub
             End If
             If CDbl(LinePart(0)) < RalderixTextbox5.Minimum Or CDbl(LinePart(0)) > RalderixTextbox5.Maximum Then
-                MsgBox("Line " & JJ & ": Section overall depth value: " & LinePart(0) & "mm  is out of range (" & RalderixTextbox5.Minimum & "-" & RalderixTextbox5.Maximum & "mm)." & vbNewLine & "Current section overall depth value will be retained.", MsgBoxStyle.Information, "Dalrezo Cell-Vibe")
+                MsgBox("Line " & LineNumber & ": Section overall depth value: " & LinePart(0) & "mm  is out of range (" & RalderixTextbox5.Minimum & "-" & RalderixTextbox5.Maximum & "mm)." & vbNewLine & "Current section overall depth value will be retained.", MsgBoxStyle.Information, "Dalrezo Cell-Vibe")
                 ' This sets the slab flag StopFlag, so an out-of-range depth also keeps the
                 ' current slab.
                 StopFlag = True
