@@ -77,7 +77,7 @@ Partial Public Class FloorVibrationInterface
             ' quietly. Assignments made before the failing conversion keep their new values, so
             ' Span and Depth can be stored while Deflection is not.
             Try
-                Dim CalcualatedSelectedItem As String = RalderixComboBox5.SelectedItem.ToString
+                Dim TopSelectedItem As String = RalderixComboBox5.SelectedItem.ToString
                 Dim BottomSelectedItem As String = RalderixComboBox6.SelectedItem.ToString
 
                 If mEditingX = False Then
@@ -90,7 +90,7 @@ Partial Public Class FloorVibrationInterface
                             .SectionBot.SectionName = RalderixComboBox4.SelectedItem AndAlso
                             .SectionTop.SectionName = RalderixComboBox3.SelectedItem AndAlso
                             .SectionBot.SectionType = BottomSelectedItem AndAlso
-                            .SectionTop.SectionType = CalcualatedSelectedItem Then
+                            .SectionTop.SectionType = TopSelectedItem Then
                             Exit Sub
                         End If
 
@@ -151,7 +151,7 @@ Partial Public Class FloorVibrationInterface
                             .SectionBot.SectionName = RalderixComboBox4.SelectedItem AndAlso
                             .SectionTop.SectionName = RalderixComboBox3.SelectedItem AndAlso
                             .SectionBot.SectionType = BottomSelectedItem AndAlso
-                            .SectionTop.SectionType = CalcualatedSelectedItem Then
+                            .SectionTop.SectionType = TopSelectedItem Then
                             Exit Sub
                         End If
 
