@@ -9,7 +9,7 @@ Module RTFReportGenerator
     Private TypeOfReport As Integer
     Public Function GenerateReport(ReportType As Integer, FVSP As FVSMain, Project As ProjectDetails,
                                         ByVal FloorPlanRtf As String, ByVal NewPageMarker As String, ByVal FileName As String) As String
-        Dim NumberOfBays As Long
+        Dim NumberOfCategories As Long
         Dim FileInDoc As String
         Dim CatFont = New Font("Times New Roman", 11, FontStyle.Italic)
         Dim k As Integer
@@ -73,9 +73,9 @@ Module RTFReportGenerator
         FileInDoc = FileInDoc & "\pard\nowidctlpar\qj\ulnone\b0 Critical response factor: " & Convert.ToString(Math.Round(FVS.FVSResponseFactor, 2)) & "\par" & vbCrLf
         FileInDoc = FileInDoc & "\pard\nowidctlpar\par" & vbCrLf
 
-        ' NumberOfBays here only counts how many categories were listed, so "None" is written when
-        ' no limit is passed.
-        NumberOfBays = 0
+        ' NumberOfCategories counts how many categories were listed, so "None" is written when no
+        ' limit is passed.
+        NumberOfCategories = 0
         FileInDoc = FileInDoc & "BS6472 multiplying factors passed:\par" & vbCrLf
         ' AppendFloorPlan has already written the page 2 header, so the tracker resumes at page 2
         ' with LineNo starting at 15. From here on every line written must also be counted, or
@@ -87,70 +87,70 @@ Module RTFReportGenerator
         If FVS.FVSResponseFactor < 1 Then
             FileInDoc = FileInDoc & "Critical areas \endash  Day (1)\par" & vbCrLf
             FileInDoc = FileInDoc & "Critical areas \endash  Night (1)\par" & vbCrLf
-            NumberOfBays = NumberOfBays + 2
+            NumberOfCategories = NumberOfCategories + 2
             LineNo = LineNo + 2
         End If
         If FVS.FVSResponseFactor < 2 Then
             FileInDoc = FileInDoc & "Residential \endash  Day (2)\par" & vbCrLf
-            NumberOfBays = NumberOfBays + 1
+            NumberOfCategories = NumberOfCategories + 1
             LineNo = LineNo + 1
         End If
 
         If FVS.FVSResponseFactor < 1.4 Then
             FileInDoc = FileInDoc & "Residential \endash  Night (1.4)\par" & vbCrLf
-            NumberOfBays = NumberOfBays + 1
+            NumberOfCategories = NumberOfCategories + 1
             LineNo = LineNo + 1
         End If
         If FVS.FVSResponseFactor < 4 Then
             FileInDoc = FileInDoc & "Office \endash  Day (4)\par" & vbCrLf
             FileInDoc = FileInDoc & "Office \endash  Night (4)\par" & vbCrLf
-            NumberOfBays = NumberOfBays + 2
+            NumberOfCategories = NumberOfCategories + 2
             LineNo = LineNo + 2
         End If
         If FVS.FVSResponseFactor < 8 Then
             FileInDoc = FileInDoc & "Workshops \endash  Day (8)\par" & vbCrLf
             FileInDoc = FileInDoc & "Workshops \endash  Night (8)\par" & vbCrLf
-            NumberOfBays = NumberOfBays + 2
+            NumberOfCategories = NumberOfCategories + 2
             LineNo = LineNo + 2
         End If
-        If NumberOfBays = 0 Then
+        If NumberOfCategories = 0 Then
             FileInDoc = FileInDoc & "None\par" & vbCrLf
             LineNo = LineNo + 1
         End If
         ' Reset so that the LORVARA list decides on "None" by itself.
-        NumberOfBays = 0
+        NumberOfCategories = 0
         FileInDoc = FileInDoc & "\par" & vbCrLf
         FileInDoc = FileInDoc & "LORVARA recommended multiplying factors passed:\par" & vbCrLf
         ' Counts the blank line and the heading just written.
         LineNo = LineNo + 2
         If FVS.FVSResponseFactor < 8 Then
             FileInDoc = FileInDoc & "Office (8)\par" & vbCrLf
-            NumberOfBays = NumberOfBays + 1
+            NumberOfCategories = NumberOfCategories + 1
             LineNo = LineNo + 1
         End If
         If FVS.FVSResponseFactor < 4 Then
             FileInDoc = FileInDoc & "Shopping hall (4)\par" & vbCrLf
             FileInDoc = FileInDoc & "Dealing floor (4)\par" & vbCrLf
-            NumberOfBays = NumberOfBays + 2
+            NumberOfCategories = NumberOfCategories + 2
             LineNo = LineNo + 2
         End If
         If FVS.FVSResponseFactor < 32 Then
             FileInDoc = FileInDoc & "Stairs - Light use (32)\par" & vbCrLf
-            NumberOfBays = NumberOfBays + 1
+            NumberOfCategories = NumberOfCategories + 1
             LineNo = LineNo + 1
         End If
         If FVS.FVSResponseFactor < 24 Then
             FileInDoc = FileInDoc & "Stairs - Heavy use (24)\par" & vbCrLf
-            NumberOfBays = NumberOfBays + 1
+            NumberOfCategories = NumberOfCategories + 1
             LineNo = LineNo + 1
         End If
         If FVS.FVSResponseFactor < 65 Then
             FileInDoc = FileInDoc & "Car park (65)\par" & vbCrLf
-            NumberOfBays = NumberOfBays + 1
+            NumberOfCategories = NumberOfCategories + 1
             LineNo = LineNo + 1
         End If
 
-        If NumberOfBays = 0 Then
+        If NumberOfCategories = 0 Then
             FileInDoc = FileInDoc & "None\par" & vbCrLf
             LineNo = LineNo + 1
         End If
