@@ -293,7 +293,7 @@ Partial Public Class FloorVibrationInterface
         'Beam Type (Composite / Non Composite)
         If di.BeamType = FVS.FVSBeamArrangements.BeamType Then
         'Secondary Beam Type (counts / Doesn't Count)
-            If di.SecondaryBeamsArrangemet <> 0 Then
+            If di.SecondaryBeamsArrangemet <> FVSMain.SecondaryBeamArrangements.No_secondary_beams Then
                 ' This check runs before any global value is written, so this rejection leaves the
                 ' settings unchanged.
                 If pos.BeamDirection = BeamDirection.Y Then

@@ -385,7 +385,7 @@ Partial Public Class FloorVibrationInterface
             Case StartMode.FENVAVIA
                 RalderixComboBox1.RemoveItem("Cellbeam")
                 FVS.FVSBeamArrangements.BeamType = FVSMain.BeamTypes.FENVAVIA
-                FVS.FVSBeamArrangements.SecondaryBeamArrangement = 0
+                FVS.FVSBeamArrangements.SecondaryBeamArrangement = FVSMain.SecondaryBeamArrangements.No_secondary_beams
                 FVS.FVSBeamArrangements.Composite = False
 
         End Select
@@ -463,7 +463,7 @@ Partial Public Class FloorVibrationInterface
             RalderixCheckBox1.Checked = False
             CBPCladding.Checked = False
             CBPCladding.Enabled = False
-            FVS.FVSBeamArrangements.SecondaryBeamArrangement = 0
+            FVS.FVSBeamArrangements.SecondaryBeamArrangement = FVSMain.SecondaryBeamArrangements.No_secondary_beams
             FVS.FVSBeamArrangements.Composite = False
             FVS.FVSBeamArrangements.PrimaryEdgeBeamsSupportingCladding = False
         End If

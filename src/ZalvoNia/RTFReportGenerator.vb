@@ -246,7 +246,7 @@ Module RTFReportGenerator
 
         ' Arrangement 0 means no intermediate secondary beams, and then the primary beam block is
         ' left out.
-        If FVS.FVSBeamArrangements.SecondaryBeamArrangement = 0 Then Return
+        If FVS.FVSBeamArrangements.SecondaryBeamArrangement = FVSMain.SecondaryBeamArrangements.No_secondary_beams Then Return
         CheckNewPage(buf)
         buf = buf & "\pard\lang1033\f0 For primary beams - \par" & vbCrLf
         CheckNewPage(buf)
@@ -284,7 +284,7 @@ Module RTFReportGenerator
         buf = buf & "\par" & vbCrLf
         CheckNewPage(buf)
         buf = buf & "\pard\lang1033\f0 Secondary Beam arrangement: "
-        If (FVS.FVSBeamArrangements.SecondaryBeamArrangement = 0) Then
+        If (FVS.FVSBeamArrangements.SecondaryBeamArrangement = FVSMain.SecondaryBeamArrangements.No_secondary_beams) Then
             buf = buf & "No intermediate secondary beams"
         ElseIf (FVS.FVSBeamArrangements.SecondaryBeamArrangement = FVSMain.SecondaryBeamArrangements.One_secondary_beam) Then
             buf = buf & "One intermediate secondary beam"
