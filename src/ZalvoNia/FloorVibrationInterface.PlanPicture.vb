@@ -349,8 +349,7 @@ Partial Public Class FloorVibrationInterface
     ''' Shows every beam detail control.
     ''' </summary>
     Private Sub SetBeamDetailsVisiblity()
-        Dim visible As Boolean = True
-        Call SetBeamDetailsVisiblity(visible)
+        Call SetBeamDetailsVisiblity(True)
     End Sub
 
     Private Sub SetBeamDetailsVisiblity(ByRef visible As Boolean)

@@ -321,7 +321,6 @@ Public Class Form_Outputs
 
     Private Sub SaveFullReport()
         If FloorPlanRtf() Then
-            Dim mFilename As String
             SaveFileDialog1.FileName = "FullReport.rtf"
 
             If SaveFileDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
@@ -330,8 +329,7 @@ Public Class Form_Outputs
                 ' The report is regenerated after the dialog so the saved file gets \page
                 ' separators rather than the form feed used for printing.
                 RTB.Rtf = RTFReportGenerator.GenerateReport(1, FVS, Project, FloorPlanRtfString, "\page ", FileName)
-                mFilename = SaveFileDialog1.FileName
-                RTB.SaveFile(mFilename)
+                RTB.SaveFile(SaveFileDialog1.FileName)
                 MsgBox("Report has been saved successfully", MsgBoxStyle.Information, "Dalrezo Cell-Vibe")
             End If
         End If
@@ -340,14 +338,12 @@ Public Class Form_Outputs
 
     Private Sub SaveSummaryReport()
         If FloorPlanRtf() Then
-            Dim mFilename As String
             SaveFileDialog1.FileName = "SummaryReport.rtf"
 
             If SaveFileDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 SaveFileDialog1.InitialDirectory = My.Computer.FileSystem.GetFileInfo(SaveFileDialog1.FileName).DirectoryName
                 RTB.Rtf = RTFReportGenerator.GenerateReport(0, FVS, Project, FloorPlanRtfString, "\page ", FileName)
-                mFilename = SaveFileDialog1.FileName
-                RTB.SaveFile(mFilename)
+                RTB.SaveFile(SaveFileDialog1.FileName)
                 MsgBox("Report has been saved successfully", MsgBoxStyle.Information, "Dalrezo Cell-Vibe")
             End If
         End If
