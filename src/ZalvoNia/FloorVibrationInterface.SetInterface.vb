@@ -110,7 +110,7 @@ Partial Public Class FloorVibrationInterface
 
         Dim Wup As New WebUpdate
         Dim Wval As Boolean
-        Dim lversion_info_available As Boolean
+        Dim NewVersionAvailable As Boolean
         Dim lLastCheck_date As String
         Dim lLastCheck_serial_Date As Date
         Dim timeinterval As Date
@@ -122,7 +122,7 @@ Partial Public Class FloorVibrationInterface
         Dim versionaval As Boolean
 
         Wval = False
-        lversion_info_available = False
+        NewVersionAvailable = False
         lLastCheck_date = ""
         timeinterval = Now
 
@@ -182,16 +182,16 @@ Partial Public Class FloorVibrationInterface
                            "Please check your internet connection and automatic update settings.", MsgBoxStyle.Information, "Dalrezo Cell-Vibe")
                     versionaval = False
                 ElseIf My.Application.Info.Version.Major < CLng(vMajor) Then
-                    lversion_info_available = True
+                    NewVersionAvailable = True
                 ElseIf My.Application.Info.Version.Major = CLng(vMajor) And My.Application.Info.Version.Minor < CLng(vMinor) Then
-                    lversion_info_available = True
+                    NewVersionAvailable = True
                 ElseIf My.Application.Info.Version.Major = CLng(vMajor) And My.Application.Info.Version.Minor = CLng(vMinor) And My.Application.Info.Version.Build < CLng(vBuild) Then
-                    lversion_info_available = True
+                    NewVersionAvailable = True
                 ElseIf My.Application.Info.Version.Major = CLng(vMajor) And My.Application.Info.Version.Minor = CLng(vMinor) And My.Application.Info.Version.Build = CLng(vBuild) And My.Application.Info.Version.Revision < CLng(vRevision) Then
-                    lversion_info_available = True
+                    NewVersionAvailable = True
                 End If
 
-                If lversion_info_available Then
+                If NewVersionAvailable Then
                     ' "#" in the remote comments marks a line break.
                     vComments = Replace(vComments, "#", vbNewLine, 1, -1, CompareMethod.Text)
 
