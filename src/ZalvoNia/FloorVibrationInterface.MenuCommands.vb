@@ -108,15 +108,15 @@ Partial Public Class FloorVibrationInterface
                 '.cbxx files could be either BS of EC
                 If (Path.GetExtension(FullFileName).ToLower() = ".cbxx") Then
                     'Check if beam details are embedded in .CBXX file first - if so, used these
-                    Dim reportfilename As String = ""
-                    ' When reportfilename comes back empty, no import runs, so ImportSuccessful
+                    Dim FileToImport As String = ""
+                    ' When FileToImport comes back empty, no import runs, so ImportSuccessful
                     ' stays False and the event log records the import as aborted.
-                    LoadFrom_Cbxx_USFX(FullFileName, IsEurocodeSection, reportfilename)
-                    If reportfilename <> "" Then
-                        ' The overwrite question is asked only once a report file is known, so the
+                    LoadFrom_Cbxx_USFX(FullFileName, IsEurocodeSection, FileToImport)
+                    If FileToImport <> "" Then
+                        ' The overwrite question is asked only once a file to import is known, so the
                         ' user is never prompted for a file that will not be imported.
                         OverwriteSlabLoadingDifsWithVal = OverwriteSlabLoadingDetails()
-                        ImportCBX(reportfilename, OverwriteSlabLoadingDifsWithVal, ImportSuccessful)
+                        ImportCBX(FileToImport, OverwriteSlabLoadingDifsWithVal, ImportSuccessful)
                         ' Only .cbxx and .usfx files carry the section flag; the design code
                         ' follows it here, while every other extension is imported as BS.
                         FVS.DesignCode = IIf(IsEurocodeSection = True, FVSMain.DesignCodes.EC, FVSMain.DesignCodes.BS)
@@ -131,11 +131,11 @@ Partial Public Class FloorVibrationInterface
                 If (Path.GetExtension(FullFileName).ToLower() = ".usfx") Then
 
                     'Check if beam details are embedded in .USFX file first - if so, used these
-                    Dim reportfilename As String = ""
-                    LoadFrom_Cbxx_USFX(FullFileName, IsEurocodeSection, reportfilename)
-                    If reportfilename <> "" Then
+                    Dim FileToImport As String = ""
+                    LoadFrom_Cbxx_USFX(FullFileName, IsEurocodeSection, FileToImport)
+                    If FileToImport <> "" Then
                         OverwriteSlabLoadingDifsWithVal = OverwriteSlabLoadingDetails()
-                        ImportFENVAVIA(reportfilename, OverwriteSlabLoadingDifsWithVal, ImportSuccessful)
+                        ImportFENVAVIA(FileToImport, OverwriteSlabLoadingDifsWithVal, ImportSuccessful)
                         ' The section flag comes from the .usfx file read above.
                         FVS.DesignCode = IIf(IsEurocodeSection = True, FVSMain.DesignCodes.EC, FVSMain.DesignCodes.BS)
                     End If
