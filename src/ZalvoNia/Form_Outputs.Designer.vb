@@ -120,7 +120,7 @@ Partial Class Form_Outputs
         Me.ExitToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.HelpToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ContentsToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.DfgdfToolStripMenuItem = New System.Windows.Forms.ToolStripSeparator()
+        Me.ToolStripSeparator5 = New System.Windows.Forms.ToolStripSeparator()
         Me.AboutToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStrip1 = New System.Windows.Forms.ToolStrip()
         Me.ToolStripDropDownButton3 = New System.Windows.Forms.ToolStripDropDownButton()
@@ -129,7 +129,7 @@ Partial Class Form_Outputs
         Me.ToolStripDropDownButton1 = New System.Windows.Forms.ToolStripDropDownButton()
         Me.FullReportToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
         Me.SummaryReportToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripButton1 = New System.Windows.Forms.ToolStripSeparator()
+        Me.ToolStripSeparator6 = New System.Windows.Forms.ToolStripSeparator()
         Me.ToolStripDropDownButton2 = New System.Windows.Forms.ToolStripDropDownButton()
         Me.FullReportToolStripMenuItem2 = New System.Windows.Forms.ToolStripMenuItem()
         Me.SummaryReportToolStripMenuItem2 = New System.Windows.Forms.ToolStripMenuItem()
@@ -1184,7 +1184,7 @@ Partial Class Form_Outputs
         '
         'HelpToolStripMenuItem
         '
-        Me.HelpToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ContentsToolStripMenuItem, Me.DfgdfToolStripMenuItem, Me.AboutToolStripMenuItem})
+        Me.HelpToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ContentsToolStripMenuItem, Me.ToolStripSeparator5, Me.AboutToolStripMenuItem})
         Me.HelpToolStripMenuItem.Name = "HelpToolStripMenuItem"
         Me.HelpToolStripMenuItem.Size = New System.Drawing.Size(40, 20)
         Me.HelpToolStripMenuItem.Text = "&Help"
@@ -1195,10 +1195,10 @@ Partial Class Form_Outputs
         Me.ContentsToolStripMenuItem.Size = New System.Drawing.Size(129, 22)
         Me.ContentsToolStripMenuItem.Text = "Contents"
         '
-        'DfgdfToolStripMenuItem
+        'ToolStripSeparator5
         '
-        Me.DfgdfToolStripMenuItem.Name = "DfgdfToolStripMenuItem"
-        Me.DfgdfToolStripMenuItem.Size = New System.Drawing.Size(126, 6)
+        Me.ToolStripSeparator5.Name = "ToolStripSeparator5"
+        Me.ToolStripSeparator5.Size = New System.Drawing.Size(126, 6)
         '
         'AboutToolStripMenuItem
         '
@@ -1208,7 +1208,7 @@ Partial Class Form_Outputs
         '
         'ToolStrip1
         '
-        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripDropDownButton3, Me.ToolStripDropDownButton1, Me.ToolStripButton1, Me.ToolStripDropDownButton2, Me.ToolStripSeparator1, Me.HelpToolStripButton, Me.ToolStripSeparator4, Me.ToolStripButtonClose})
+        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripDropDownButton3, Me.ToolStripDropDownButton1, Me.ToolStripSeparator6, Me.ToolStripDropDownButton2, Me.ToolStripSeparator1, Me.HelpToolStripButton, Me.ToolStripSeparator4, Me.ToolStripButtonClose})
         Me.ToolStrip1.Location = New System.Drawing.Point(0, 24)
         Me.ToolStrip1.Name = "ToolStrip1"
         Me.ToolStrip1.Size = New System.Drawing.Size(1016, 36)
@@ -1259,10 +1259,10 @@ Partial Class Form_Outputs
         Me.SummaryReportToolStripMenuItem1.Size = New System.Drawing.Size(165, 22)
         Me.SummaryReportToolStripMenuItem1.Text = "Summary Report"
         '
-        'ToolStripButton1
+        'ToolStripSeparator6
         '
-        Me.ToolStripButton1.Name = "ToolStripButton1"
-        Me.ToolStripButton1.Size = New System.Drawing.Size(6, 36)
+        Me.ToolStripSeparator6.Name = "ToolStripSeparator6"
+        Me.ToolStripSeparator6.Size = New System.Drawing.Size(6, 36)
         '
         'ToolStripDropDownButton2
         '
@@ -1612,10 +1612,10 @@ Partial Class Form_Outputs
     Friend WithEvents FileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ExitToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents HelpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents DfgdfToolStripMenuItem As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents AboutToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
-    Friend WithEvents ToolStripButton1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents HelpToolStripButton As System.Windows.Forms.ToolStripButton
     Friend WithEvents RTB As System.Windows.Forms.RichTextBox
     Friend WithEvents SaveReportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
