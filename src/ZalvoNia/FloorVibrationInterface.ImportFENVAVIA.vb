@@ -33,7 +33,7 @@ Partial Public Class FloorVibrationInterface
         Dim AbortFlag, AbortFlag2 As Boolean
         Dim LineCount, Index, LineNo As Long
         Dim ImposedOccupation As Double = -1.0, ImposedPartitions As Double = -1.0, CeilingsLoad As Double = -1.0
-        Dim SectionName, SEname As String
+        Dim SectionName, BottomSectionName As String
         Dim SectionDepth As Double = -1.0
 
         ' SuccessFlag is cleared first so every early Return reports failure to the caller.
@@ -604,11 +604,11 @@ Partial Public Class FloorVibrationInterface
                 Return
             End If
             StrArr(1) = LCase(Trim(StrArr(1)))
-            SEname = StrArr(0) & " " & StrArr(1)
-            ' A blank SEname tells the write-back below to keep the current bottom section.
-            If SM.IndexByName(SEname) < 0 Then
-                MsgBox("This software has no data for section: " & SEname & "." & ControlChars.CrLf & "Current bottom section will be retained.", MsgBoxStyle.Information, "Dalrezo Cell-Vibe")
-                SEname = ""
+            BottomSectionName = StrArr(0) & " " & StrArr(1)
+            ' A blank BottomSectionName tells the write-back below to keep the current bottom section.
+            If SM.IndexByName(BottomSectionName) < 0 Then
+                MsgBox("This software has no data for section: " & BottomSectionName & "." & ControlChars.CrLf & "Current bottom section will be retained.", MsgBoxStyle.Information, "Dalrezo Cell-Vibe")
+                BottomSectionName = ""
             End If
 
             If ledc.Peek < 0 Then
@@ -690,16 +690,16 @@ Partial Public Class FloorVibrationInterface
                     FVS(mEditingBay).SectionTop.SectionType = "UC"
                 End If
             End If
-            If SEname <> "" Then
-                Index = CLng(SM.IndexByName(SEname))
-                If StrComp(Mid(SEname, 1, 2), "UB", CompareMethod.Text) = 0 Then
+            If BottomSectionName <> "" Then
+                Index = CLng(SM.IndexByName(BottomSectionName))
+                If StrComp(Mid(BottomSectionName, 1, 2), "UB", CompareMethod.Text) = 0 Then
                     FVS(mEditingBay).SectionBot.Advanced = SM(CInt(Index)).AdvancedSection
                     FVS(mEditingBay).SectionBot.b = SM(CInt(Index)).Width
                     FVS(mEditingBay).SectionBot.h = SM(CInt(Index)).Depth
                     FVS(mEditingBay).SectionBot.root = SM(CInt(Index)).RootRadius
                     FVS(mEditingBay).SectionBot.tflange = SM(CInt(Index)).FlangeThickness
                     FVS(mEditingBay).SectionBot.tweb = SM(CInt(Index)).WebThickness
-                    FVS(mEditingBay).SectionBot.SectionName = SEname
+                    FVS(mEditingBay).SectionBot.SectionName = BottomSectionName
                     FVS(mEditingBay).SectionBot.SectionType = "UB"
                 Else
                     FVS(mEditingBay).SectionBot.Advanced = SM.UC(CInt(Index)).AdvancedSection
@@ -708,7 +708,7 @@ Partial Public Class FloorVibrationInterface
                     FVS(mEditingBay).SectionBot.root = SM.UC(CInt(Index)).RootRadius
                     FVS(mEditingBay).SectionBot.tflange = SM.UC(CInt(Index)).FlangeThickness
                     FVS(mEditingBay).SectionBot.tweb = SM.UC(CInt(Index)).WebThickness
-                    FVS(mEditingBay).SectionBot.SectionName = SEname
+                    FVS(mEditingBay).SectionBot.SectionName = BottomSectionName
                     FVS(mEditingBay).SectionBot.SectionType = "UC"
                 End If
             End If
@@ -741,16 +741,16 @@ Partial Public Class FloorVibrationInterface
                     FVS.FVSColumn(mEditingBay).SectionTop.SectionType = "UC"
                 End If
             End If
-            If SEname <> "" Then
-                Index = CLng(SM.IndexByName(SEname))
-                If StrComp(Mid(SEname, 1, 2), "UB", CompareMethod.Text) = 0 Then
+            If BottomSectionName <> "" Then
+                Index = CLng(SM.IndexByName(BottomSectionName))
+                If StrComp(Mid(BottomSectionName, 1, 2), "UB", CompareMethod.Text) = 0 Then
                     FVS.FVSColumn(mEditingBay).SectionBot.Advanced = SM(CInt(Index)).AdvancedSection
                     FVS.FVSColumn(mEditingBay).SectionBot.b = SM(CInt(Index)).Width
                     FVS.FVSColumn(mEditingBay).SectionBot.h = SM(CInt(Index)).Depth
                     FVS.FVSColumn(mEditingBay).SectionBot.root = SM(CInt(Index)).RootRadius
                     FVS.FVSColumn(mEditingBay).SectionBot.tflange = SM(CInt(Index)).FlangeThickness
                     FVS.FVSColumn(mEditingBay).SectionBot.tweb = SM(CInt(Index)).WebThickness
-                    FVS.FVSColumn(mEditingBay).SectionBot.SectionName = SEname
+                    FVS.FVSColumn(mEditingBay).SectionBot.SectionName = BottomSectionName
                     FVS.FVSColumn(mEditingBay).SectionBot.SectionType = "UB"
                 Else
                     FVS.FVSColumn(mEditingBay).SectionBot.Advanced = SM.UC(CInt(Index)).AdvancedSection
@@ -759,7 +759,7 @@ Partial Public Class FloorVibrationInterface
                     FVS.FVSColumn(mEditingBay).SectionBot.root = SM.UC(CInt(Index)).RootRadius
                     FVS.FVSColumn(mEditingBay).SectionBot.tflange = SM.UC(CInt(Index)).FlangeThickness
                     FVS.FVSColumn(mEditingBay).SectionBot.tweb = SM.UC(CInt(Index)).WebThickness
-                    FVS.FVSColumn(mEditingBay).SectionBot.SectionName = SEname
+                    FVS.FVSColumn(mEditingBay).SectionBot.SectionName = BottomSectionName
                     FVS.FVSColumn(mEditingBay).SectionBot.SectionType = "UC"
                 End If
             End If
