@@ -50,83 +50,83 @@ Partial Public Class FloorVibrationInterface
         Dim UserCulture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
         Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.InvariantCulture
         Try
-        Using ledc As New StreamReader(FileName)
+        Using FileReader As New StreamReader(FileName)
 
             ' Each ReadLine is preceded by Peek, so a short file aborts with a message instead of
             ' reading past the end.
-            If ledc.Peek < 0 Then
-                ledc.Close()
+            If FileReader.Peek < 0 Then
+                FileReader.Close()
                 MsgBox("Unexpected end of file." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
 
-            StrLine = ledc.ReadLine
+            StrLine = FileReader.ReadLine
             nStart = InStr(StrLine, "!$", CompareMethod.Text)
             nEnd = InStrRev(StrLine, "!$", -1, CompareMethod.Text)
             If nStart = 0 Or nEnd = 0 Or nEnd = nStart Then
-                ledc.Close()
+                FileReader.Close()
                 MsgBox("File format not compatible with this software." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
             If StrComp(Mid(StrLine, nStart + 2, nEnd - nStart - 2), "U0.1.9", CompareMethod.Text) <> 0 Then
-                ledc.Close()
+                FileReader.Close()
                 MsgBox("File format not compatible with this software." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
 
-            If ledc.Peek < 0 Then
-                ledc.Close()
+            If FileReader.Peek < 0 Then
+                FileReader.Close()
                 MsgBox("Unexpected end of file." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
-            StrLine = ledc.ReadLine
-            If ledc.Peek < 0 Then
-                ledc.Close()
+            StrLine = FileReader.ReadLine
+            If FileReader.Peek < 0 Then
+                FileReader.Close()
                 MsgBox("Unexpected end of file." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
-            StrLine = ledc.ReadLine
-            If ledc.Peek < 0 Then
-                ledc.Close()
+            StrLine = FileReader.ReadLine
+            If FileReader.Peek < 0 Then
+                FileReader.Close()
                 MsgBox("Unexpected end of file." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
-            StrLine = ledc.ReadLine
-            If ledc.Peek < 0 Then
-                ledc.Close()
+            StrLine = FileReader.ReadLine
+            If FileReader.Peek < 0 Then
+                FileReader.Close()
                 MsgBox("Unexpected end of file." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
-            StrLine = ledc.ReadLine
-            If ledc.Peek < 0 Then
-                ledc.Close()
+            StrLine = FileReader.ReadLine
+            If FileReader.Peek < 0 Then
+                FileReader.Close()
                 MsgBox("Unexpected end of file." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
-            StrLine = ledc.ReadLine
-            If ledc.Peek < 0 Then
-                ledc.Close()
+            StrLine = FileReader.ReadLine
+            If FileReader.Peek < 0 Then
+                FileReader.Close()
                 MsgBox("Unexpected end of file." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
-            StrLine = ledc.ReadLine
-            If ledc.Peek < 0 Then
-                ledc.Close()
+            StrLine = FileReader.ReadLine
+            If FileReader.Peek < 0 Then
+                FileReader.Close()
                 MsgBox("Unexpected end of file." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
-            StrLine = ledc.ReadLine
-            If ledc.Peek < 0 Then
-                ledc.Close()
+            StrLine = FileReader.ReadLine
+            If FileReader.Peek < 0 Then
+                FileReader.Close()
                 MsgBox("Unexpected end of file." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
 
             ' Span
-            StrLine = ledc.ReadLine
+            StrLine = FileReader.ReadLine
             StrArr = Split(StrLine, ",")
             If Not IsNumeric(StrArr(0)) Then
-                ledc.Close()
+                FileReader.Close()
                 MsgBox("File format not compatible with this software." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
@@ -139,40 +139,40 @@ Partial Public Class FloorVibrationInterface
                 BeamSpan = TempSpan
             End If
 
-            If ledc.Peek < 0 Then
-                ledc.Close()
+            If FileReader.Peek < 0 Then
+                FileReader.Close()
                 MsgBox("Unexpected end of file." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
-            StrLine = ledc.ReadLine
-            If ledc.Peek < 0 Then
-                ledc.Close()
+            StrLine = FileReader.ReadLine
+            If FileReader.Peek < 0 Then
+                FileReader.Close()
                 MsgBox("Unexpected end of file." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
 
             ' Steel deck details
-            StrLine = ledc.ReadLine
+            StrLine = FileReader.ReadLine
             StrArr = Split(StrLine, ",")
             If StrArr.GetUpperBound(0) < 2 Then
-                ledc.Close()
+                FileReader.Close()
                 MsgBox("File format not compatible with this software." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
             If Not IsNumeric(StrArr(0)) Then
-                ledc.Close()
+                FileReader.Close()
                 MsgBox("File format not compatible with this software." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
             If CLng(StrArr(0)) = 0 Then
                 If Not IsNumeric(StrArr(1)) Then
-                    ledc.Close()
+                    FileReader.Close()
                     MsgBox("File format not compatible with this software." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                     Return
                 End If
                 If CLng(StrArr(1)) = 0 Then
                     If Not IsNumeric(StrArr(2)) Then
-                        ledc.Close()
+                        FileReader.Close()
                         MsgBox("File format not compatible with this software." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                         Return
                     End If
@@ -199,21 +199,21 @@ Partial Public Class FloorVibrationInterface
                 AbortFlag = True
             End If
 
-            If ledc.Peek < 0 Then
-                ledc.Close()
+            If FileReader.Peek < 0 Then
+                FileReader.Close()
                 MsgBox("Unexpected end of file." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
-            StrLine = ledc.ReadLine
+            StrLine = FileReader.ReadLine
             If Not AbortFlag Then
                 StrArr = Split(StrLine, ",")
                 If StrArr.GetUpperBound(0) < 2 Then
-                    ledc.Close()
+                    FileReader.Close()
                     MsgBox("File format not compatible with this software." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                     Return
                 End If
                 If Not IsNumeric(StrArr(2)) Then
-                    ledc.Close()
+                    FileReader.Close()
                     MsgBox("File format not compatible with this software." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                     Return
                 End If
@@ -226,60 +226,60 @@ Partial Public Class FloorVibrationInterface
                 DeckName = CStr(DeckProfiles(CInt(DeckNo)) & "/" & StrArr(2))
             End If
 
-            If ledc.Peek < 0 Then
-                ledc.Close()
+            If FileReader.Peek < 0 Then
+                FileReader.Close()
                 MsgBox("Unexpected end of file." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
-            StrLine = ledc.ReadLine
-            If ledc.Peek < 0 Then
-                ledc.Close()
+            StrLine = FileReader.ReadLine
+            If FileReader.Peek < 0 Then
+                FileReader.Close()
                 MsgBox("Unexpected end of file." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
-            StrLine = ledc.ReadLine
-            If ledc.Peek < 0 Then
-                ledc.Close()
+            StrLine = FileReader.ReadLine
+            If FileReader.Peek < 0 Then
+                FileReader.Close()
                 MsgBox("Unexpected end of file." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
-            StrLine = ledc.ReadLine
-            If ledc.Peek < 0 Then
-                ledc.Close()
+            StrLine = FileReader.ReadLine
+            If FileReader.Peek < 0 Then
+                FileReader.Close()
                 MsgBox("Unexpected end of file." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
 
             ' Plank thickness and weight
-            StrLine = ledc.ReadLine
+            StrLine = FileReader.ReadLine
             StrArr = Split(StrLine, ",")
             If StrArr.GetUpperBound(0) < 1 Then
-                ledc.Close()
+                FileReader.Close()
                 MsgBox("File format not compatible with this software." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
             PlankThickness = StrArr(0)
             PlankWeight = StrArr(1)
 
-            If ledc.Peek < 0 Then
-                ledc.Close()
+            If FileReader.Peek < 0 Then
+                FileReader.Close()
                 MsgBox("Unexpected end of file." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
-            StrLine = ledc.ReadLine
-            If ledc.Peek < 0 Then
-                ledc.Close()
+            StrLine = FileReader.ReadLine
+            If FileReader.Peek < 0 Then
+                FileReader.Close()
                 MsgBox("Unexpected end of file." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
 
             ' Floor type
-            StrLine = Trim(ledc.ReadLine)
+            StrLine = Trim(FileReader.ReadLine)
             ' The floor type is checked only while AbortFlag is False. A rejected deck line or a
             ' non-overwrite import therefore keeps the current slab whatever the floor type.
             If Not AbortFlag Then
                 If Not IsNumeric(StrLine) Then
-                    ledc.Close()
+                    FileReader.Close()
                     MsgBox("File format not compatible with this software." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                     Return
                 End If
@@ -302,7 +302,7 @@ Partial Public Class FloorVibrationInterface
                     End If
                     If FloorType = 1 Then
                         If Not IsNumeric(PlankThickness) Or Not IsNumeric(PlankWeight) Then
-                            ledc.Close()
+                            FileReader.Close()
                             MsgBox("File format not compatible with this software." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                             Return
                         End If
@@ -320,23 +320,23 @@ Partial Public Class FloorVibrationInterface
                 End If
             End If
 
-            If ledc.Peek < 0 Then
-                ledc.Close()
+            If FileReader.Peek < 0 Then
+                FileReader.Close()
                 MsgBox("Unexpected end of file." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
 
             ' Concrete type and slab depth
-            StrLine = Trim(ledc.ReadLine)
+            StrLine = Trim(FileReader.ReadLine)
             If Not AbortFlag Then
                 StrArr = Split(StrLine, ",")
                 If StrArr.GetUpperBound(0) < 3 Then
-                    ledc.Close()
+                    FileReader.Close()
                     MsgBox("File format not compatible with this software." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                     Return
                 End If
                 If Not IsNumeric(StrArr(0)) Or Not IsNumeric(StrArr(3)) Then
-                    ledc.Close()
+                    FileReader.Close()
                     MsgBox("File format not compatible with this software." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                     Return
                 End If
@@ -348,7 +348,7 @@ Partial Public Class FloorVibrationInterface
                     ConType = CLng(StrArr(0))
                 End If
                 If Not IsNumeric(StrArr(3)) Then
-                    ledc.Close()
+                    FileReader.Close()
                     MsgBox("File format not compatible with this software." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                     Return
                 End If
@@ -369,32 +369,32 @@ Partial Public Class FloorVibrationInterface
                 End If
             End If
 
-            If ledc.Peek < 0 Then
-                ledc.Close()
+            If FileReader.Peek < 0 Then
+                FileReader.Close()
                 MsgBox("Unexpected end of file." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
-            StrLine = Trim(ledc.ReadLine)
-            If ledc.Peek < 0 Then
-                ledc.Close()
+            StrLine = Trim(FileReader.ReadLine)
+            If FileReader.Peek < 0 Then
+                FileReader.Close()
                 MsgBox("Unexpected end of file." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
-            StrLine = Trim(ledc.ReadLine)
-            If ledc.Peek < 0 Then
-                ledc.Close()
+            StrLine = Trim(FileReader.ReadLine)
+            If FileReader.Peek < 0 Then
+                FileReader.Close()
                 MsgBox("Unexpected end of file." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
-            StrLine = Trim(ledc.ReadLine)
-            If ledc.Peek < 0 Then
-                ledc.Close()
+            StrLine = Trim(FileReader.ReadLine)
+            If FileReader.Peek < 0 Then
+                FileReader.Close()
                 MsgBox("Unexpected end of file." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
-            StrLine = Trim(ledc.ReadLine)
+            StrLine = Trim(FileReader.ReadLine)
             If Not IsNumeric(StrLine) Then
-                ledc.Close()
+                FileReader.Close()
                 MsgBox("File format not compatible with this software." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
@@ -402,23 +402,23 @@ Partial Public Class FloorVibrationInterface
             ' Loadings
             LineNo = 23
             For LineCount = 1 To CLng(StrLine) + 1
-                If ledc.Peek < 0 Then
-                    ledc.Close()
+                If FileReader.Peek < 0 Then
+                    FileReader.Close()
                     MsgBox("Unexpected end of file." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                     Return
                 End If
-                StrLine = Trim(ledc.ReadLine)
+                StrLine = Trim(FileReader.ReadLine)
                 LineNo += 1
             Next
             If Not AbortFlag2 Then
                 StrArr = Split(StrLine, ",")
                 If StrArr.GetUpperBound(0) < 1 Then
-                    ledc.Close()
+                    FileReader.Close()
                     MsgBox("File format not compatible with this software." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                     Return
                 End If
                 If Not IsNumeric(StrArr(0)) Or Not IsNumeric(StrArr(1)) Then
-                    ledc.Close()
+                    FileReader.Close()
                     MsgBox("File format not compatible with this software." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                     Return
                 End If
@@ -442,33 +442,33 @@ Partial Public Class FloorVibrationInterface
                 End If
             End If
 
-            If ledc.Peek < 0 Then
-                ledc.Close()
+            If FileReader.Peek < 0 Then
+                FileReader.Close()
                 MsgBox("Unexpected end of file." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
             ' Two lines follow the loadings line, and the second holds ceilings, services and
             ' finishes.
-            StrLine = Trim(ledc.ReadLine)
-            If ledc.Peek < 0 Then
-                ledc.Close()
+            StrLine = Trim(FileReader.ReadLine)
+            If FileReader.Peek < 0 Then
+                FileReader.Close()
                 MsgBox("Unexpected end of file." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
 
             ' Ceilings, services and finishes
-            StrLine = Trim(ledc.ReadLine)
+            StrLine = Trim(FileReader.ReadLine)
             LineNo += 1
             If Not AbortFlag2 Then
                 StrArr = Split(StrLine, ",")
                 If StrArr.GetUpperBound(0) < 1 Then
-                    ledc.Close()
+                    FileReader.Close()
                     MsgBox("File format not compatible with this software." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                     Return
                 End If
                 ' The ceilings value is field 1 of its line; field 0 is not read.
                 If Not IsNumeric(StrArr(1)) Then
-                    ledc.Close()
+                    FileReader.Close()
                     MsgBox("File format not compatible with this software." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                     Return
                 End If
@@ -484,75 +484,75 @@ Partial Public Class FloorVibrationInterface
             ' The tenth line read here holds two counts in its first two fields, and the next loop
             ' skips their sum plus 4 lines.
             For LineCount = 1 To 10
-                If ledc.Peek < 0 Then
-                    ledc.Close()
+                If FileReader.Peek < 0 Then
+                    FileReader.Close()
                     MsgBox("Unexpected end of file." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                     Return
                 End If
-                StrLine = Trim(ledc.ReadLine)
+                StrLine = Trim(FileReader.ReadLine)
                 LineNo += 1
             Next
 
             StrArr = Split(StrLine, ",")
             If StrArr.GetUpperBound(0) < 1 Then
-                ledc.Close()
+                FileReader.Close()
                 MsgBox("File format not compatible with this software." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
             If Not IsNumeric(StrArr(0)) Or Not IsNumeric(StrArr(1)) Then
-                ledc.Close()
+                FileReader.Close()
                 MsgBox("File format not compatible with this software." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
             ' The block length comes from the two counts, so counts of 2 and 3 skip 9 lines. The
             ' last line read must be a single number n for the next block.
             For LineCount = 1 To CLng(StrArr(0)) + CLng(StrArr(1)) + 4
-                If ledc.Peek < 0 Then
-                    ledc.Close()
+                If FileReader.Peek < 0 Then
+                    FileReader.Close()
                     MsgBox("Unexpected end of file." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                     Return
                 End If
-                StrLine = Trim(ledc.ReadLine)
+                StrLine = Trim(FileReader.ReadLine)
                 LineNo += 1
             Next
 
             If Not IsNumeric(StrLine) Then
-                ledc.Close()
+                FileReader.Close()
                 MsgBox("File format not compatible with this software." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
             ' This skips 5 + 2n lines, so n = 4 skips 13. The last line read must have at least
             ' six fields, with the sixth being a further count.
             For LineCount = 1 To 5 + CLng(StrLine) * 2
-                If ledc.Peek < 0 Then
-                    ledc.Close()
+                If FileReader.Peek < 0 Then
+                    FileReader.Close()
                     MsgBox("Unexpected end of file." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                     Return
                 End If
-                StrLine = Trim(ledc.ReadLine)
+                StrLine = Trim(FileReader.ReadLine)
                 LineNo += 1
             Next
 
             StrArr = Split(StrLine, ",")
             If StrArr.GetUpperBound(0) < 5 Then
-                ledc.Close()
+                FileReader.Close()
                 MsgBox("File format not compatible with this software." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
             If Not IsNumeric(StrArr(5)) Then
-                ledc.Close()
+                FileReader.Close()
                 MsgBox("File format not compatible with this software." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
             ' This skips that count plus 3 lines, leaving the top section line in StrLine.
             ' Changing any of these skip counts shifts every field read after it.
             For LineCount = 1 To CLng(StrArr(5)) + 3
-                If ledc.Peek < 0 Then
-                    ledc.Close()
+                If FileReader.Peek < 0 Then
+                    FileReader.Close()
                     MsgBox("Unexpected end of file." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                     Return
                 End If
-                StrLine = Trim(ledc.ReadLine)
+                StrLine = Trim(FileReader.ReadLine)
                 LineNo += 1
             Next
 
@@ -560,7 +560,7 @@ Partial Public Class FloorVibrationInterface
             StrLine = Replace(StrLine, """", "", 1, -1, CompareMethod.Text)
             StrArr = Split(StrLine, ",")
             If StrArr.GetUpperBound(0) < 1 Then
-                ledc.Close()
+                FileReader.Close()
                 MsgBox("File format not compatible with this software." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
@@ -569,7 +569,7 @@ Partial Public Class FloorVibrationInterface
             ' import, while an unknown size only keeps the current section.
             StrArr(0) = UCase(Trim(StrArr(0)))
             If Not (StrArr(0) = "UB" Or StrArr(0) = "UC") Then
-                ledc.Close()
+                FileReader.Close()
                 MsgBox("This software can only read UB or UC sections." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
@@ -581,25 +581,25 @@ Partial Public Class FloorVibrationInterface
                 SectionName = ""
             End If
 
-            If ledc.Peek < 0 Then
-                ledc.Close()
+            If FileReader.Peek < 0 Then
+                FileReader.Close()
                 MsgBox("Unexpected end of file." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
 
             ' Bottom section
-            StrLine = Trim(ledc.ReadLine)
+            StrLine = Trim(FileReader.ReadLine)
             LineNo += 1
             StrLine = Replace(StrLine, """", "", 1, -1, CompareMethod.Text)
             StrArr = Split(StrLine, ",")
             If StrArr.GetUpperBound(0) < 1 Then
-                ledc.Close()
+                FileReader.Close()
                 MsgBox("File format not compatible with this software." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
             StrArr(0) = UCase(Trim(StrArr(0)))
             If Not (StrArr(0) = "UB" Or StrArr(0) = "UC") Then
-                ledc.Close()
+                FileReader.Close()
                 MsgBox("This software can only read UB or UC sections." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
@@ -611,29 +611,29 @@ Partial Public Class FloorVibrationInterface
                 BottomSectionName = ""
             End If
 
-            If ledc.Peek < 0 Then
-                ledc.Close()
+            If FileReader.Peek < 0 Then
+                FileReader.Close()
                 MsgBox("Unexpected end of file." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
 
             ' Section overall depth
-            StrLine = Trim(ledc.ReadLine)
+            StrLine = Trim(FileReader.ReadLine)
             LineNo += 1
             StrArr = Split(StrLine, ",")
             If StrArr.GetUpperBound(0) < 1 Then
-                ledc.Close()
+                FileReader.Close()
                 MsgBox("File format not compatible with this software." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
             If Not IsNumeric(StrArr(0)) Or Not IsNumeric(StrArr(1)) Then
-                ledc.Close()
+                FileReader.Close()
                 MsgBox("File format not compatible with this software." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
             ' Unequal depths on this line are treated as a tapered beam and abort the import.
             If CDbl(StrArr(0)) <> CDbl(StrArr(1)) Then
-                ledc.Close()
+                FileReader.Close()
                 MsgBox("This software cannot analyse tapered beams." & ControlChars.CrLf & "Import will be aborted.", MsgBoxStyle.Critical, "Dalrezo Cell-Vibe")
                 Return
             End If
@@ -648,7 +648,7 @@ Partial Public Class FloorVibrationInterface
             End If
             ' Nothing is written to FVS before this point. Every early Return above therefore
             ' leaves the bay or column untouched and SuccessFlag False.
-            ledc.Close()
+            FileReader.Close()
         End Using
         Finally
             Threading.Thread.CurrentThread.CurrentCulture = UserCulture
