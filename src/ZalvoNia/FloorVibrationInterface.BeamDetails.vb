@@ -77,7 +77,7 @@ Partial Public Class FloorVibrationInterface
             ' quietly. Assignments made before the failing conversion keep their new values, so
             ' Span and Depth can be stored while Deflection is not.
             Try
-                Dim CalcualatedSelectedItem As String = RalderixComboBox5.SelectedItem.ToString
+                Dim TopSelectedItem As String = RalderixComboBox5.SelectedItem.ToString
                 Dim BottomSelectedItem As String = RalderixComboBox6.SelectedItem.ToString
 
                 If mEditingX = False Then
@@ -90,7 +90,7 @@ Partial Public Class FloorVibrationInterface
                             .SectionBot.SectionName = RalderixComboBox4.SelectedItem AndAlso
                             .SectionTop.SectionName = RalderixComboBox3.SelectedItem AndAlso
                             .SectionBot.SectionType = BottomSelectedItem AndAlso
-                            .SectionTop.SectionType = CalcualatedSelectedItem Then
+                            .SectionTop.SectionType = TopSelectedItem Then
                             Exit Sub
                         End If
 
@@ -151,7 +151,7 @@ Partial Public Class FloorVibrationInterface
                             .SectionBot.SectionName = RalderixComboBox4.SelectedItem AndAlso
                             .SectionTop.SectionName = RalderixComboBox3.SelectedItem AndAlso
                             .SectionBot.SectionType = BottomSelectedItem AndAlso
-                            .SectionTop.SectionType = CalcualatedSelectedItem Then
+                            .SectionTop.SectionType = TopSelectedItem Then
                             Exit Sub
                         End If
 
@@ -293,7 +293,7 @@ Partial Public Class FloorVibrationInterface
         'Beam Type (Composite / Non Composite)
         If di.BeamType = FVS.FVSBeamArrangements.BeamType Then
         'Secondary Beam Type (counts / Doesn't Count)
-            If di.SecondaryBeamsArrangemet <> 0 Then
+            If di.SecondaryBeamsArrangemet <> FVSMain.SecondaryBeamArrangements.No_secondary_beams Then
                 ' This check runs before any global value is written, so this rejection leaves the
                 ' settings unchanged.
                 If pos.BeamDirection = BeamDirection.Y Then

@@ -9,7 +9,7 @@ Module RTFReportGenerator
     Private TypeOfReport As Integer
     Public Function GenerateReport(ReportType As Integer, FVSP As FVSMain, Project As ProjectDetails,
                                         ByVal FloorPlanRtf As String, ByVal NewPageMarker As String, ByVal FileName As String) As String
-        Dim NumberOfBays As Long
+        Dim NumberOfCategories As Long
         Dim FileInDoc As String
         Dim CatFont = New Font("Times New Roman", 11, FontStyle.Italic)
         Dim k As Integer
@@ -73,9 +73,9 @@ Module RTFReportGenerator
         FileInDoc = FileInDoc & "\pard\nowidctlpar\qj\ulnone\b0 Critical response factor: " & Convert.ToString(Math.Round(FVS.FVSResponseFactor, 2)) & "\par" & vbCrLf
         FileInDoc = FileInDoc & "\pard\nowidctlpar\par" & vbCrLf
 
-        ' NumberOfBays here only counts how many categories were listed, so "None" is written when
-        ' no limit is passed.
-        NumberOfBays = 0
+        ' NumberOfCategories counts how many categories were listed, so "None" is written when no
+        ' limit is passed.
+        NumberOfCategories = 0
         FileInDoc = FileInDoc & "BS6472 multiplying factors passed:\par" & vbCrLf
         ' AppendFloorPlan has already written the page 2 header, so the tracker resumes at page 2
         ' with LineNo starting at 15. From here on every line written must also be counted, or
@@ -87,70 +87,70 @@ Module RTFReportGenerator
         If FVS.FVSResponseFactor < 1 Then
             FileInDoc = FileInDoc & "Critical areas \endash  Day (1)\par" & vbCrLf
             FileInDoc = FileInDoc & "Critical areas \endash  Night (1)\par" & vbCrLf
-            NumberOfBays = NumberOfBays + 2
+            NumberOfCategories = NumberOfCategories + 2
             LineNo = LineNo + 2
         End If
         If FVS.FVSResponseFactor < 2 Then
             FileInDoc = FileInDoc & "Residential \endash  Day (2)\par" & vbCrLf
-            NumberOfBays = NumberOfBays + 1
+            NumberOfCategories = NumberOfCategories + 1
             LineNo = LineNo + 1
         End If
 
         If FVS.FVSResponseFactor < 1.4 Then
             FileInDoc = FileInDoc & "Residential \endash  Night (1.4)\par" & vbCrLf
-            NumberOfBays = NumberOfBays + 1
+            NumberOfCategories = NumberOfCategories + 1
             LineNo = LineNo + 1
         End If
         If FVS.FVSResponseFactor < 4 Then
             FileInDoc = FileInDoc & "Office \endash  Day (4)\par" & vbCrLf
             FileInDoc = FileInDoc & "Office \endash  Night (4)\par" & vbCrLf
-            NumberOfBays = NumberOfBays + 2
+            NumberOfCategories = NumberOfCategories + 2
             LineNo = LineNo + 2
         End If
         If FVS.FVSResponseFactor < 8 Then
             FileInDoc = FileInDoc & "Workshops \endash  Day (8)\par" & vbCrLf
             FileInDoc = FileInDoc & "Workshops \endash  Night (8)\par" & vbCrLf
-            NumberOfBays = NumberOfBays + 2
+            NumberOfCategories = NumberOfCategories + 2
             LineNo = LineNo + 2
         End If
-        If NumberOfBays = 0 Then
+        If NumberOfCategories = 0 Then
             FileInDoc = FileInDoc & "None\par" & vbCrLf
             LineNo = LineNo + 1
         End If
         ' Reset so that the LORVARA list decides on "None" by itself.
-        NumberOfBays = 0
+        NumberOfCategories = 0
         FileInDoc = FileInDoc & "\par" & vbCrLf
         FileInDoc = FileInDoc & "LORVARA recommended multiplying factors passed:\par" & vbCrLf
         ' Counts the blank line and the heading just written.
         LineNo = LineNo + 2
         If FVS.FVSResponseFactor < 8 Then
             FileInDoc = FileInDoc & "Office (8)\par" & vbCrLf
-            NumberOfBays = NumberOfBays + 1
+            NumberOfCategories = NumberOfCategories + 1
             LineNo = LineNo + 1
         End If
         If FVS.FVSResponseFactor < 4 Then
             FileInDoc = FileInDoc & "Shopping hall (4)\par" & vbCrLf
             FileInDoc = FileInDoc & "Dealing floor (4)\par" & vbCrLf
-            NumberOfBays = NumberOfBays + 2
+            NumberOfCategories = NumberOfCategories + 2
             LineNo = LineNo + 2
         End If
         If FVS.FVSResponseFactor < 32 Then
             FileInDoc = FileInDoc & "Stairs - Light use (32)\par" & vbCrLf
-            NumberOfBays = NumberOfBays + 1
+            NumberOfCategories = NumberOfCategories + 1
             LineNo = LineNo + 1
         End If
         If FVS.FVSResponseFactor < 24 Then
             FileInDoc = FileInDoc & "Stairs - Heavy use (24)\par" & vbCrLf
-            NumberOfBays = NumberOfBays + 1
+            NumberOfCategories = NumberOfCategories + 1
             LineNo = LineNo + 1
         End If
         If FVS.FVSResponseFactor < 65 Then
             FileInDoc = FileInDoc & "Car park (65)\par" & vbCrLf
-            NumberOfBays = NumberOfBays + 1
+            NumberOfCategories = NumberOfCategories + 1
             LineNo = LineNo + 1
         End If
 
-        If NumberOfBays = 0 Then
+        If NumberOfCategories = 0 Then
             FileInDoc = FileInDoc & "None\par" & vbCrLf
             LineNo = LineNo + 1
         End If
@@ -229,9 +229,9 @@ Module RTFReportGenerator
         CheckNewPage(buf)
         buf = buf & "\pard\lang1033\f0 Depth: " & Convert.ToString(FVS(FVS.FVSCriticalBayIndexY).Depth) & " mm\par" & vbCrLf
         CheckNewPage(buf)
-        buf = buf & "\pard\lang1033\f0 Top section: " & Convert.ToString(FVS(FVS.FVSCriticalBayIndexY).SectionTop.SectionName) & "\par" & vbCrLf
+        buf = buf & "\pard\lang1033\f0 Top section: " & FVS(FVS.FVSCriticalBayIndexY).SectionTop.SectionName & "\par" & vbCrLf
         CheckNewPage(buf)
-        buf = buf & "\pard\lang1033\f0 Bottom section: " & Convert.ToString(FVS(FVS.FVSCriticalBayIndexY).SectionBot.SectionName) & "\par" & vbCrLf
+        buf = buf & "\pard\lang1033\f0 Bottom section: " & FVS(FVS.FVSCriticalBayIndexY).SectionBot.SectionName & "\par" & vbCrLf
         CheckNewPage(buf)
         buf = buf & "\pard\lang1033\f0 Deflection calculated or input? "
         If FVS(FVS.FVSCriticalBayIndexY).CalculateDeflection = True Then
@@ -246,7 +246,7 @@ Module RTFReportGenerator
 
         ' Arrangement 0 means no intermediate secondary beams, and then the primary beam block is
         ' left out.
-        If FVS.FVSBeamArrangements.SecondaryBeamArrangement = 0 Then Return
+        If FVS.FVSBeamArrangements.SecondaryBeamArrangement = FVSMain.SecondaryBeamArrangements.No_secondary_beams Then Return
         CheckNewPage(buf)
         buf = buf & "\pard\lang1033\f0 For primary beams - \par" & vbCrLf
         CheckNewPage(buf)
@@ -254,9 +254,9 @@ Module RTFReportGenerator
         CheckNewPage(buf)
         buf = buf & "\pard\lang1033\f0 Depth: " & Convert.ToString(FVS.FVSColumn(FVS.FVSCriticalBayIndexX).Depth) & " mm\par" & vbCrLf
         CheckNewPage(buf)
-        buf = buf & "\pard\lang1033\f0 Top section: " & Convert.ToString(FVS.FVSColumn(FVS.FVSCriticalBayIndexX).SectionTop.SectionName) & "\par" & vbCrLf
+        buf = buf & "\pard\lang1033\f0 Top section: " & FVS.FVSColumn(FVS.FVSCriticalBayIndexX).SectionTop.SectionName & "\par" & vbCrLf
         CheckNewPage(buf)
-        buf = buf & "\pard\lang1033\f0 Bottom section: " & Convert.ToString(FVS.FVSColumn(FVS.FVSCriticalBayIndexX).SectionBot.SectionName) & "\par" & vbCrLf
+        buf = buf & "\pard\lang1033\f0 Bottom section: " & FVS.FVSColumn(FVS.FVSCriticalBayIndexX).SectionBot.SectionName & "\par" & vbCrLf
         CheckNewPage(buf)
         buf = buf & "\pard\lang1033\f0 Deflection calculated or input? "
         If FVS.FVSColumn(FVS.FVSCriticalBayIndexX).CalculateDeflection = True Then
@@ -284,7 +284,7 @@ Module RTFReportGenerator
         buf = buf & "\par" & vbCrLf
         CheckNewPage(buf)
         buf = buf & "\pard\lang1033\f0 Secondary Beam arrangement: "
-        If (FVS.FVSBeamArrangements.SecondaryBeamArrangement = 0) Then
+        If (FVS.FVSBeamArrangements.SecondaryBeamArrangement = FVSMain.SecondaryBeamArrangements.No_secondary_beams) Then
             buf = buf & "No intermediate secondary beams"
         ElseIf (FVS.FVSBeamArrangements.SecondaryBeamArrangement = FVSMain.SecondaryBeamArrangements.One_secondary_beam) Then
             buf = buf & "One intermediate secondary beam"
@@ -489,9 +489,9 @@ Module RTFReportGenerator
                 CheckNewPage(buf)
                 buf = buf & "\pard\lang1033\f0 Depth: " & Convert.ToString(FVS(j).Depth) & " mm\par" & vbCrLf
                 CheckNewPage(buf)
-                buf = buf & "\pard\lang1033\f0 Top section: " & Convert.ToString(FVS(j).SectionTop.SectionName) & "\par" & vbCrLf
+                buf = buf & "\pard\lang1033\f0 Top section: " & FVS(j).SectionTop.SectionName & "\par" & vbCrLf
                 CheckNewPage(buf)
-                buf = buf & "\pard\lang1033\f0 Bottom section: " & Convert.ToString(FVS(j).SectionBot.SectionName) & "\par" & vbCrLf
+                buf = buf & "\pard\lang1033\f0 Bottom section: " & FVS(j).SectionBot.SectionName & "\par" & vbCrLf
                 CheckNewPage(buf)
                 buf = buf & "\pard\lang1033\f0 Deflection calculated or input? "
                 CheckNewPage(buf)
@@ -511,9 +511,9 @@ Module RTFReportGenerator
                     CheckNewPage(buf)
                     buf = buf & "\pard\lang1033\f0 Depth: " & Convert.ToString(FVS.FVSColumn(i).Depth) & " mm\par" & vbCrLf
                     CheckNewPage(buf)
-                    buf = buf & "\pard\lang1033\f0 Top section: " & Convert.ToString(FVS.FVSColumn(i).SectionTop.SectionName) & "\par" & vbCrLf
+                    buf = buf & "\pard\lang1033\f0 Top section: " & FVS.FVSColumn(i).SectionTop.SectionName & "\par" & vbCrLf
                     CheckNewPage(buf)
-                    buf = buf & "\pard\lang1033\f0 Bottom section: " & Convert.ToString(FVS.FVSColumn(i).SectionBot.SectionName) & "\par" & vbCrLf
+                    buf = buf & "\pard\lang1033\f0 Bottom section: " & FVS.FVSColumn(i).SectionBot.SectionName & "\par" & vbCrLf
                     CheckNewPage(buf)
                     buf = buf & "\pard\lang1033\f0 Deflection calculated or input? "
                     If FVS.FVSColumn(i).CalculateDeflection = True Then
