@@ -223,7 +223,7 @@ namespace Lorvara.BeamModelCommands.ModelCommands.BeamGeneralInfo
             // The template is looked up with the new geometry but with the current composite and
             // cantilever state.
             LorvaraCellBeamProfileGeometryType newGeometry = (LorvaraCellBeamProfileGeometryType)parameter;
-            LorvaraCellBeamSingleBeamModelTemplate oldTemplate =
+            LorvaraCellBeamSingleBeamModelTemplate newTemplate =
                 LorvaraCellBeamSingleBeamModelFactory.GetTemplate(
                     constructionType
                     , model.IsCompositeDesign()
@@ -232,7 +232,7 @@ namespace Lorvara.BeamModelCommands.ModelCommands.BeamGeneralInfo
 
             //profile template
             LorvaraCellBeamGeometryProfileResourceData profileTemplate = Templates.GetTemplateProfile(
-                    oldTemplate,
+                    newTemplate,
                     model.ModelBeamType,
                     model.DesignCode,
                     model.ECAnnexType
@@ -241,7 +241,7 @@ namespace Lorvara.BeamModelCommands.ModelCommands.BeamGeneralInfo
             //profile
             LorvaraCellBeamSingleSegmentGeometryProfileController profile =
                 LorvaraCellBeamGeometryProfileFactory.CreateNew(
-                    oldTemplate,
+                    newTemplate,
                     model.ModelBeamType,
                     model.DesignCode,
                     model.ECAnnexType,

@@ -22,10 +22,10 @@ namespace Lorvara.BeamModelCommands.ModelCommands.Profile
             // Position 0 is the opening index as int, position 1 the new diameter as double.
             object[] parameters = (object[])parameter;
             int idx = (int)parameters[0];
-            double distanceFromLeft = (double)parameters[1];
+            double diameter = (double)parameters[1];
 
             var profile = model.GetProfile();
-            profile.Openings[idx].Diameter = distanceFromLeft;
+            profile.Openings[idx].Diameter = diameter;
 
             return new LorvaraCellBeamCommandResults(LorvaraCellBeamModelDataGroups.ProfileData,
                 LorvaraCellBeamModelDataGroups.RestraintsData);
