@@ -112,14 +112,14 @@ namespace Lorvara.BeamConfigurations
                 ((LorvaraHollowCorePUConcreteSlab)to).EndShearRes = pcUnit.EndShearRes;
                 ((LorvaraHollowCorePUConcreteSlab)to).ConcreteInfillWidth = pcUnit.ConcreteInfillWidth;
 
-				((LorvaraConcreteSlabBase)to).PCUBarCentres = LorvaraDefaultModelDataProvider.GetDefaultHollowcoreBarCentres(pcUnit.CellPitch);
+				to.PCUBarCentres = LorvaraDefaultModelDataProvider.GetDefaultHollowcoreBarCentres(pcUnit.CellPitch);
             }
 			
         }
 
         public static void ResetBarCentres(LorvaraPUConcreteSlab to, double cellPitch)
         {
-            ((LorvaraConcreteSlabBase)to).PCUBarCentres = LorvaraDefaultModelDataProvider.GetDefaultHollowcoreBarCentres(cellPitch);
+            to.PCUBarCentres = LorvaraDefaultModelDataProvider.GetDefaultHollowcoreBarCentres(cellPitch);
         }
 		
 		/// <summary>

@@ -151,7 +151,7 @@ namespace Lorvara.BeamModelCommands.ModelCommands {
             // Only cell or plate beams and transverse beams are supported; any other type throws
             // NotSupportedException.
             if (model.IsCellOrPlate() || model.ModelBeamType == Core.Enums.LorvaraCellBeamSingleBeamModelType.TransverseBeam) {
-                var automationOption = ((LorvaraCellBeamProfileAutomateOptionsBase)model.CellBeam.AutomateOptions);
+                var automationOption = model.CellBeam.AutomateOptions;
 
                 options.Clear();
                 options.AddRange(availableForDepth);

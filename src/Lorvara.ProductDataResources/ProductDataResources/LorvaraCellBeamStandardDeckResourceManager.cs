@@ -402,7 +402,7 @@ namespace Lorvara.ProductDataResources
                             var val11 = val[i].Replace("(", "").Replace(")", "").Split('|')[1];
 
                             m_Deck.PublicId = Convert.ToInt32(deck.Element("Id").Value);
-                            m_Deck.DeckId = Convert.ToInt32(DeckId);
+                            m_Deck.DeckId = DeckId;
                             m_Deck.CountryId = Convert.ToInt32(deck.Element("CountryId").Value);
                             // The country text must exactly match a LorvaraCountry member name,
                             // or Enum.Parse throws.
