@@ -30,7 +30,7 @@ namespace Lorvara.BeamModelCommands.ModelCommands.Profile
 
             // Only profile data is reported; no dependent settings are revised for a bottom grade
             // change.
-            model.GetProfile().BotSecGradeType = (SteelGrade)parameter;
+            model.GetProfile().BotSecGradeType = grade;
 
             return new LorvaraCellBeamCommandResults(LorvaraCellBeamModelDataGroups.ProfileData);
         }

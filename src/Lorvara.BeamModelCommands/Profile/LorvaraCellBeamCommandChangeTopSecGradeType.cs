@@ -29,7 +29,7 @@ namespace Lorvara.BeamModelCommands.ModelCommands.Profile
                         "S355 should be used for automation.", "Invalid input", this.Key);
             }
 
-            model.GetProfile().TopSecGradeType = (SteelGrade)parameter;
+            model.GetProfile().TopSecGradeType = grade;
 
             // Runs after the grade is stored so the restraint uses the new grade.
             this.ReviseTopFlangeRestraint(model);
