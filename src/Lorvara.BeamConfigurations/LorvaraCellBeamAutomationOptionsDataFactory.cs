@@ -55,9 +55,7 @@ namespace Lorvara.BeamConfigurations
             if (templateData == null)
                 return;
             
-            var from = templateData;
-            var to = autoOptions;
-            ResetAutoData(to, from);
+            ResetAutoData(autoOptions, templateData);
         }
 
         private static void ResetAutoData(

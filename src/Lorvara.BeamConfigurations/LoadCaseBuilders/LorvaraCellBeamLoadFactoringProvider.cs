@@ -106,11 +106,10 @@ namespace Lorvara.BeamConfigurations.LoadCaseBuilders
 
         private double CalckfactValue()
         {
-            var beamTotalLength = m_Model.CellBeam;
+            var beam = m_Model.CellBeam;
             // Example: length 12.0 and span 10.0 give 1.2. A zero span yields infinity, not an
             // exception, since this is double division.
-            var kfact = beamTotalLength.GeometryProfile.Length / beamTotalLength.GeometryProfile.Span;
-            return kfact;
+            return beam.GeometryProfile.Length / beam.GeometryProfile.Span;
         }
         /// <summary>
         /// Correction of dead load in Global-load case where factorized dead load doesn't form the bending moment max
