@@ -18,8 +18,7 @@ namespace Lorvara.BeamModelCommands.ModelCommands.Profile
         public override LorvaraCellBeamCommandResults Execute(LorvaraSingleBeamModel model, object parameter)
         {
             // The maximum is read from the current profile, so it follows its present geometry.
-            int maxNumber = model.GetProfile().GetMaxOpeningsPossible();
-            model.GetProfile().WebOpeningTotalNumber = maxNumber;
+            model.GetProfile().WebOpeningTotalNumber = model.GetProfile().GetMaxOpeningsPossible();
 
             return new LorvaraCellBeamCommandResults(LorvaraCellBeamModelDataGroups.ProfileData);
         }

@@ -15,8 +15,7 @@ namespace Lorvara.BeamModelCommands.ModelCommands.Studs {
             var arrangement = model.CellBeam.StudArrangement;
             // The parameter must be a boxed LorvaraCellBeamHiltiStudType; the height comes from
             // the arrangement's standard table for that type.
-            var newHeight = arrangement.GetStandardHiltiHeight((LorvaraCellBeamHiltiStudType)parameter);
-            arrangement.Height = newHeight;
+            arrangement.Height = arrangement.GetStandardHiltiHeight((LorvaraCellBeamHiltiStudType)parameter);
 
             LorvaraCellBeamModelDataGroups runTasksOn = LorvaraCellBeamModelDataGroups.StudData ;
             var lateInvocationTasks = new LorvaraCellBeamModelDataGroups [0];
