@@ -54,8 +54,7 @@ namespace Lorvara.ProductDataResources
         /// </summary>
         public static int GetDeckId(int publicId)
         {
-            var xx = GetPublicDeck(publicId);
-            return xx.DeckId;
+            return GetPublicDeck(publicId).DeckId;
         }
 
         /// <summary>
@@ -143,8 +142,7 @@ namespace Lorvara.ProductDataResources
                 var dcountry = decks[i].Country;
                 if (decks[i].Name == name && dcountry == country)
                 {
-                    var thk = decks[i].SheetThickness;
-                    thks.Add(thk);
+                    thks.Add(decks[i].SheetThickness);
                 }
             }
 
@@ -235,7 +233,6 @@ namespace Lorvara.ProductDataResources
                     // Each row is country,name,cellbeamId,fenvaviaId. A row with fewer than four
                     // fields throws, and that is reported as a failed file read.
                     string[] datas = line.Split(',');
-                    var count = datas.Length;
                     string val0 = datas[0];
                     string val1 = datas[1];
                     string val2 = datas[2];
@@ -279,7 +276,6 @@ namespace Lorvara.ProductDataResources
                 {
                     string line = sr.ReadLine();
                     string[] datas = line.Split(',');
-                    var count = datas.Length;
                     string val0 = datas[0];
                     string val1 = datas[1];
                     string val2 = datas[2];
@@ -340,7 +336,6 @@ namespace Lorvara.ProductDataResources
                 {
                     string line = sr.ReadLine();
                     string[] datas = line.Split(',');
-                    var count = datas.Length;
                     countrieslist.Add(datas[0]);
                     nameslist.Add(datas[1]);
                 }
@@ -467,7 +462,6 @@ namespace Lorvara.ProductDataResources
                     {
                         line = sr.ReadLine();
                         string[] datas = line.Split(',');
-                        var count = datas.Length;
                         string val0 = datas[0];
                         string val1 = datas[1];
                         string val2 = datas[2];

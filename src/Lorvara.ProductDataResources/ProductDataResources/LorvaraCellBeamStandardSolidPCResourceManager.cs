@@ -49,8 +49,7 @@ namespace Lorvara.ProductDataResources
             var resulArr = new double[m_SolidPCUnits.Count];
             for (int i = 0; i < m_SolidPCUnits.Count; i++)
             {
-                var unit = m_SolidPCUnits[i];
-                resulArr[i] = unit.UnitDepth;
+                resulArr[i] = m_SolidPCUnits[i].UnitDepth;
             }
 
             return resulArr;
@@ -69,7 +68,6 @@ namespace Lorvara.ProductDataResources
                     {
                         line = sr.ReadLine();
                         string[] datas = line.Split(',');
-                        var count = datas.Length;
                         string val0 = datas[0];
                         string val1 = datas[1];
                         string val2 = datas[2];

@@ -99,8 +99,6 @@ namespace Lorvara.CellbeamResources.ResourceManagers
                             // and extra columns are ignored.
                             String[] rowArray = allDataString.Split(',');
 
-                            var numberOfColumns = rowArray.Length;
-
                             String PublicId = rowArray[0];
                             String Manufacturer = rowArray[1];
                             String UnitName = rowArray[2];
