@@ -62,8 +62,8 @@ namespace Lorvara.BeamConfigurations
             {
                 return;
             }
-            LorvaraSlabType templateType = slab.SlabType;
-            if (templateSlab == null || templateType != templateSlab.SlabType)
+            LorvaraSlabType slabType = slab.SlabType;
+            if (templateSlab == null || slabType != templateSlab.SlabType)
             {
                 return;
             }
@@ -209,10 +209,10 @@ namespace Lorvara.BeamConfigurations
             }
             else
             {
-                var htValue = LorvaraDefaultModelDataProvider.GetSlabData(slabType, modelTemplate, beamModelType, designCode, ecAnnexType);
-                if (htValue.ConcreteType == ((LorvaraConcreteSlabBase)slab).ConcreteType)
+                var defaultSlabData = LorvaraDefaultModelDataProvider.GetSlabData(slabType, modelTemplate, beamModelType, designCode, ecAnnexType);
+                if (defaultSlabData.ConcreteType == ((LorvaraConcreteSlabBase)slab).ConcreteType)
                 {
-                    ResetConcreteTypeDetails((LorvaraConcreteSlabBase)slab, resetModularRatio, htValue);
+                    ResetConcreteTypeDetails((LorvaraConcreteSlabBase)slab, resetModularRatio, defaultSlabData);
                 }
                 else
                 {
