@@ -57,7 +57,7 @@ namespace Lorvara.BeamModelCommands.ModelCommands.Restraints
         private double GetLHSDis(LorvaraSingleBeamModel model, double xp)
         {
             double dis = xp;
-            double factor;
+            double meanFlangeAngle;
             if (model.IsCurved())
             {
                 dis = LorvaraCellBeamMath.GetDistanceAlongBeamFromLHS(model.GetBeamDepth(), model.GetCurvedRadius(),
@@ -68,9 +68,9 @@ namespace Lorvara.BeamModelCommands.ModelCommands.Restraints
             // mean flange angle in degrees. For example, at 10° a value of 3000 gives about 3046.
             if (model.IsTapered())
             {
-                factor = (model.GetProfile().CalcTopFlangeAngle() + model.GetProfile().CalcBottomFlangeAngle()) / 2;
+                meanFlangeAngle = (model.GetProfile().CalcTopFlangeAngle() + model.GetProfile().CalcBottomFlangeAngle()) / 2;
 
-                dis = xp / System.Math.Cos(factor * System.Math.PI / 180);
+                dis = xp / System.Math.Cos(meanFlangeAngle * System.Math.PI / 180);
             }
 
             return System.Math.Round(dis / 1000, 3) * 1000;
