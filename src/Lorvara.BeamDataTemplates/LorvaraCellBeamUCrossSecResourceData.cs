@@ -1,5 +1,6 @@
 using Lorvara.Core.Base;
 using Lorvara.Core.Enums;
+using Lorvara.Core.Utility;
 using System.Collections.Generic;
 
 namespace Lorvara.BeamDataTemplates
@@ -72,8 +73,7 @@ namespace Lorvara.BeamDataTemplates
                 double Area = (2 * WidthOfSection * ThicknessOfFlange +   // only for universal beans cross section
                     (DepthOfSection - 2 * ThicknessOfFlange) * ThicknessOfWeb +
                     0.8584073464102069 * Radius * Radius);
-                //SvcDensity
-                return 7850.0 * Area / 1000000;
+                return LorvaraConstants.STEELDENSITY * Area / 1000000;
             }
         }
 
