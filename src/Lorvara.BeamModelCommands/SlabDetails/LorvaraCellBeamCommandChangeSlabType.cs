@@ -128,7 +128,7 @@ namespace Lorvara.BeamModelCommands.ModelCommands.SlabDetails
                         origType != LorvaraSlabType.FullTrough)
                     {
                         //clear existing openings,
-                        //set to rectangular (in case there are sinusoidal --- offset 0 to DEF502001w)
+                        //set to rectangular (in case there are sinusoidal ones)
                         int existing = model.GetProfile().Openings.Count;
                         for (int i = 0; i < existing; i++)
                         {
