@@ -153,7 +153,7 @@ namespace Lorvara.ProductDataResources
         /// The beam type and design code must each match a flag set on the deck. Any other enum
         /// value matches no deck, and the result is then empty.
         /// </summary>
-        public static string[] GetStandardDeckNameList(LorvaraCountry country, LorvaraCellBeamSingleBeamModelType bodelBeamType,
+        public static string[] GetStandardDeckNameList(LorvaraCountry country, LorvaraCellBeamSingleBeamModelType modelBeamType,
             LorvaraDesignCodeType designCode)
         {
             var decks = GetDecks().OrderBy(x => x.CountryId).ToArray();
@@ -162,15 +162,15 @@ namespace Lorvara.ProductDataResources
             {
                 var dcountry = decks[i].Country;
                 var name = decks[i].Name;
-                var forbodelbeam = (bodelBeamType == LorvaraCellBeamSingleBeamModelType.CELLBEAM &&
+                var forModelBeam = (modelBeamType == LorvaraCellBeamSingleBeamModelType.CELLBEAM &&
                                     decks[i].AvailableForCellbeam)
-                                   || (bodelBeamType == LorvaraCellBeamSingleBeamModelType.USFLOORBEAM &&
+                                   || (modelBeamType == LorvaraCellBeamSingleBeamModelType.USFLOORBEAM &&
                                        decks[i].AvailableForFENVAVIA);
                 var fordesigncode = (designCode == LorvaraDesignCodeType.BS && decks[i].AvailableForBS) ||
                                     (designCode == LorvaraDesignCodeType.EC && decks[i].AvailableForEC);
                 // Each deck appears once per thickness, so each name is added only the first time
                 // it is seen.
-                if (!names.Contains(name) && dcountry == country && forbodelbeam && fordesigncode)
+                if (!names.Contains(name) && dcountry == country && forModelBeam && fordesigncode)
                 {
                     names.Add(name);
                 }
