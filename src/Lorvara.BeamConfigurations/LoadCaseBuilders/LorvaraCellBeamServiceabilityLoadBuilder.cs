@@ -19,12 +19,12 @@ namespace Lorvara.BeamConfigurations.LoadCaseBuilders
 
         protected override double CalcConcreteWeight(bool wetConcrete)
         {
-            var concetreWeight = base.CalcConcreteWeight(wetConcrete);
+            var concreteWeight = base.CalcConcreteWeight(wetConcrete);
             // Example: 3.0 becomes 1.5 with a propped deck. Deck and PCU weights below are halved
             // the same way.
             if (this.m_Model.UseDeckAsPropped())
-                concetreWeight = concetreWeight / 2;
-            return concetreWeight;
+                concreteWeight = concreteWeight / 2;
+            return concreteWeight;
         }
         protected override double GetDeckWeightLoad()
         {

@@ -33,9 +33,9 @@ namespace Lorvara.BeamModelCommands.ModelCommands.SlabDetails
 			// Takes the first listed deck, so an empty list for this country, beam type and code
 			// throws here.
 			var deckName = LorvaraCellBeamStandardDeckResourceManager.GetStandardDeckNameList(country, model.ModelBeamType, model.DesignCode)[0];
-			var deckREsourceData = LorvaraCellBeamStandardDeckResourceManager.GetStandardDeckByName(country, deckName);
+			var deckResourceData = LorvaraCellBeamStandardDeckResourceManager.GetStandardDeckByName(country, deckName);
 
-			LorvaraCellBeamSlabDataFactory.ResetDeckFromResourceData(model.GetDeckSlab().Deck, deckREsourceData);
+			LorvaraCellBeamSlabDataFactory.ResetDeckFromResourceData(model.GetDeckSlab().Deck, deckResourceData);
 			// Stud spacing depends on the trough spacing of the newly loaded deck, so it must run
 			// after the reset.
 			LorvaraCellBeamStudDataFactory.ResetStudSpacing(model.CellBeam.StudArrangement, model.GetSlabType(), model.Side1Perpendicular, model.Side2Perpendicular, model.FloorSide1Spacing, model.GetTroughSpacing());
