@@ -13,9 +13,9 @@ namespace Lorvara.BeamConfigurations
     {
         private LorvaraCellBeamDefaultTemplateManager Templates { get; }
 
-        public LorvaraCellBeamSingleBeamModelFactory(LorvaraCellBeamDefaultTemplateManager tmpManger)
+        public LorvaraCellBeamSingleBeamModelFactory(LorvaraCellBeamDefaultTemplateManager templateManager)
         {
-            Templates = tmpManger;
+            Templates = templateManager;
         }
 
         /// <summary>

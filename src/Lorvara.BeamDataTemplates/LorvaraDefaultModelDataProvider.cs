@@ -29,11 +29,11 @@ namespace Lorvara.BeamDataTemplates
         /// because every Deck slab default asks DefaultProductDataProvider for its deck. With a
         /// null provider, the first composite floor template would throw.
         /// </summary>
-        public static void BuildDefaultTemplateData(LorvaraBeamDefaultProductDataProviderBase defaultProductDataProvide)
+        public static void BuildDefaultTemplateData(LorvaraBeamDefaultProductDataProviderBase defaultProductDataProvider)
         {
             // Assigned first, because the template builders below read it through
             // GetDefaultStandardDeck and GetDefaultStandardPCUnit.
-            DefaultProductDataProvider = defaultProductDataProvide;
+            DefaultProductDataProvider = defaultProductDataProvider;
 
             // Clearing first means a second call replaces the templates instead of appending
             // duplicates. Lookups return the first match, so duplicates would hide later entries.

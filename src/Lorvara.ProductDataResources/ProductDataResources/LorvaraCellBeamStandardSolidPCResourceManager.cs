@@ -46,13 +46,13 @@ namespace Lorvara.ProductDataResources
         public static double[] GetStandardSolidPCDepthList()
         {
             if (m_SolidPCUnits.Count == 0) BuildPcUnits();
-            var resulArr = new double[m_SolidPCUnits.Count];
+            var resultArr = new double[m_SolidPCUnits.Count];
             for (int i = 0; i < m_SolidPCUnits.Count; i++)
             {
-                resulArr[i] = m_SolidPCUnits[i].UnitDepth;
+                resultArr[i] = m_SolidPCUnits[i].UnitDepth;
             }
 
-            return resulArr;
+            return resultArr;
         }
 
         private static void BuildPcUnits()
