@@ -32,97 +32,97 @@ namespace Lorvara.BeamModelCommands
             summary = "";
             // Starts as true and is cleared by any mismatch. True therefore means the two models
             // matched on every compared field.
-            bool different = true;
+            bool identical = true;
 
             if (x.Template != y.Template)
             {
                 summary += string.Format(difText, "Template") + "\n";
-                different = false;
+                identical = false;
             }
             //General Info. Data
             summary += "GENERAL INFO. DATA:\n";
             if (x.CompanyName != y.CompanyName)
             {
                 summary += string.Format(difText, "Company Name") + "\n";
-                different = false;
+                identical = false;
             }
             if (x.ClientName != y.ClientName)
             {
                 summary += string.Format(difText, "Client Name") + "\n";
-                different = false;
+                identical = false;
             }
             if (x.Reference != y.Reference)
             {
                 summary += string.Format(difText, "Reference") + "\n";
-                different = false;
+                identical = false;
             }
             if (x.ProjectReference != y.ProjectReference)
             {
                 summary += string.Format(difText, "Project Reference") + "\n";
-                different = false;
+                identical = false;
             }
             if (x.Revision != y.Revision)
             {
                 summary += string.Format(difText, "Revision") + "\n";
-                different = false;
+                identical = false;
             }
             if (x.JobNo != y.JobNo)
             {
                 summary += string.Format(difText, "Job No") + "\n";
-                different = false;
+                identical = false;
             }
             if (x.Description != y.Description)
             {
                 summary += string.Format(difText, "Description") + "\n";
-                different = false;
+                identical = false;
             }
             if (x.DesignCode != y.DesignCode)
             {
                 summary += string.Format(difText, "Design Code") + "\n";
-                different = false;
+                identical = false;
             }
             if (x.ECAnnexType != y.ECAnnexType)
             {
                 summary += string.Format(difText, "National  Annex") + "\n";
-                different = false;
+                identical = false;
             }
             //General Arrangement Data
             summary += "GENERAL ARRANGEMENT DATA:\n";
             if (x.ConstructionType != y.ConstructionType)
             {
                 summary += string.Format(difText, "Construction Type") + "\n";
-                different = false;
+                identical = false;
             }
             // Both models must have a non-null CellBeam here, or this access throws.
             if (x.CellBeam.EdgeElement != y.CellBeam.EdgeElement)
             {
                 summary += string.Format(difText, "Location") + "\n";
-                different = false;
+                identical = false;
             }
             if (x.CellBeam.Span != y.CellBeam.Span)
             {
                 summary += string.Format(difText, "Span") + "\n";
-                different = false;
+                identical = false;
             }
             if (x.FloorSide1Spacing != y.FloorSide1Spacing)
             {
                 summary += string.Format(difText, "Floor Spacing Side1") + "\n";
-                different = false;
+                identical = false;
             }
             if (x.FloorSide2Spacing != y.FloorSide2Spacing)
             {
                 summary += string.Format(difText, "Floor Spacing Side2") + "\n";
-                different = false;
+                identical = false;
             }
             if (x.Side1Perpendicular != y.Side1Perpendicular)
             {
                 summary += string.Format(difText, "Direction Side1") + "\n";
-                different = false;
+                identical = false;
             }
             if (x.Side2Perpendicular != y.Side2Perpendicular)
             {
                 summary += string.Format(difText, "Direction Side2") + "\n";
-                different = false;
+                identical = false;
             }
 
             // A count difference includes one list being null while the other is not. Two null
@@ -131,7 +131,7 @@ namespace Lorvara.BeamModelCommands
                 x.TransverseBeams != null && y.TransverseBeams != null && x.TransverseBeams.Count != y.TransverseBeams.Count)
             {
                 summary += string.Format(difText, "Transverse Beams Count") + "\n";
-                different = false;
+                identical = false;
             }
             //Compare Transverse Beams
             if (x.TransverseBeams != null && y.TransverseBeams != null && x.TransverseBeams.Count == y.TransverseBeams.Count)
@@ -145,7 +145,7 @@ namespace Lorvara.BeamModelCommands
                         x.TransverseBeams[temp].Mass != y.TransverseBeams[temp].Mass)
                     {
                         summary += string.Format(difText, "Transverse Beam" + (temp + 1)) + "\n";
-                        different = false;
+                        identical = false;
                     }
                 }
             }
@@ -156,7 +156,7 @@ namespace Lorvara.BeamModelCommands
             if (x.SlabDetails == null && y.SlabDetails != null || x.SlabDetails != null && y.SlabDetails == null)
             {
                 summary += string.Format(difText, "Slab Details") + "\n";
-                different = false;
+                identical = false;
             }
             if (x.SlabDetails != null && y.SlabDetails != null)
             {
@@ -165,7 +165,7 @@ namespace Lorvara.BeamModelCommands
                 if (x.SlabDetails.SlabType != y.SlabDetails.SlabType)
                 {
                     summary += string.Format(difText, "Slab Type") + "\n";
-                    different = false;
+                    identical = false;
                 }
                 else if (x.SlabDetails.SlabType == LorvaraSlabType.Tightfix || x.SlabDetails.SlabType == LorvaraSlabType.Standard)
                 {
@@ -178,58 +178,58 @@ namespace Lorvara.BeamModelCommands
                     if (cX.AlphaL != cY.AlphaL)
                     {
                         summary += string.Format(difText, "Modular Long Ratio") + "\n";
-                        different = false;
+                        identical = false;
                     }
                     if (cX.AlphaS != cY.AlphaS)
                     {
                         summary += string.Format(difText, "Modular Short Ratio") + "\n";
-                        different = false;
+                        identical = false;
                     }
                     if (cX.ConcreteDryDensity != cY.ConcreteDryDensity)
                     {
                         summary += string.Format(difText, "Dry Density") + "\n";
-                        different = false;
+                        identical = false;
                     }
                     if (cX.ConcreteGrade != cY.ConcreteGrade)
                     {
                         summary += string.Format(difText, "Grade") + "\n";
-                        different = false;
+                        identical = false;
                     }
                     if (cX.ConcreteType != cY.ConcreteType)
                     {
                         summary += string.Format(difText, "Concrete Type") + "\n";
-                        different = false;
+                        identical = false;
                     }
                     if (cX.ConcreteWetDensity != cY.ConcreteWetDensity)
                     {
                         summary += string.Format(difText, "wet Density") + "\n";
-                        different = false;
+                        identical = false;
                     }
                     if (cX.CubeStrength != cY.CubeStrength)
                     {
                         summary += string.Format(difText, "Cube Strength") + "\n";
-                        different = false;
+                        identical = false;
                     }
                     if (cX.CylinderStrength != cY.CylinderStrength)
                     {
                         summary += string.Format(difText, "Cylinder Strength") + "\n";
-                        different = false;
+                        identical = false;
                     }
                     if (cX.Depth != cY.Depth)
                     {
                         summary += string.Format(difText, "Depth") + "\n";
-                        different = false;
+                        identical = false;
                     }
                 }
             }
 
             // This replaces the whole summary, including the section headers, so the caller sees a
             // single message.
-            if (different)
+            if (identical)
             {
                 summary = "No differences found.";
             }
-            return different;
+            return identical;
         }
     }
 }
