@@ -62,8 +62,8 @@ namespace Lorvara.BeamConfigurations
             {
                 return;
             }
-            LorvaraSlabType templateType = slab.SlabType;
-            if (templateSlab == null || templateType != templateSlab.SlabType)
+            LorvaraSlabType slabType = slab.SlabType;
+            if (templateSlab == null || slabType != templateSlab.SlabType)
             {
                 return;
             }
@@ -112,14 +112,14 @@ namespace Lorvara.BeamConfigurations
                 ((LorvaraHollowCorePUConcreteSlab)to).EndShearRes = pcUnit.EndShearRes;
                 ((LorvaraHollowCorePUConcreteSlab)to).ConcreteInfillWidth = pcUnit.ConcreteInfillWidth;
 
-				((LorvaraConcreteSlabBase)to).PCUBarCentres = LorvaraDefaultModelDataProvider.GetDefaultHollowcoreBarCentres(pcUnit.CellPitch);
+				to.PCUBarCentres = LorvaraDefaultModelDataProvider.GetDefaultHollowcoreBarCentres(pcUnit.CellPitch);
             }
 			
         }
 
         public static void ResetBarCentres(LorvaraPUConcreteSlab to, double cellPitch)
         {
-            ((LorvaraConcreteSlabBase)to).PCUBarCentres = LorvaraDefaultModelDataProvider.GetDefaultHollowcoreBarCentres(cellPitch);
+            to.PCUBarCentres = LorvaraDefaultModelDataProvider.GetDefaultHollowcoreBarCentres(cellPitch);
         }
 		
 		/// <summary>
@@ -209,10 +209,10 @@ namespace Lorvara.BeamConfigurations
             }
             else
             {
-                var htValue = LorvaraDefaultModelDataProvider.GetSlabData(slabType, modelTemplate, beamModelType, designCode, ecAnnexType);
-                if (htValue.ConcreteType == ((LorvaraConcreteSlabBase)slab).ConcreteType)
+                var defaultSlabData = LorvaraDefaultModelDataProvider.GetSlabData(slabType, modelTemplate, beamModelType, designCode, ecAnnexType);
+                if (defaultSlabData.ConcreteType == ((LorvaraConcreteSlabBase)slab).ConcreteType)
                 {
-                    ResetConcreteTypeDetails((LorvaraConcreteSlabBase)slab, resetModularRatio, htValue);
+                    ResetConcreteTypeDetails((LorvaraConcreteSlabBase)slab, resetModularRatio, defaultSlabData);
                 }
                 else
                 {

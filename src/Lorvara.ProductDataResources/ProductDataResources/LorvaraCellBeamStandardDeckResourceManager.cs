@@ -54,8 +54,7 @@ namespace Lorvara.ProductDataResources
         /// </summary>
         public static int GetDeckId(int publicId)
         {
-            var xx = GetPublicDeck(publicId);
-            return xx.DeckId;
+            return GetPublicDeck(publicId).DeckId;
         }
 
         /// <summary>
@@ -143,8 +142,7 @@ namespace Lorvara.ProductDataResources
                 var dcountry = decks[i].Country;
                 if (decks[i].Name == name && dcountry == country)
                 {
-                    var thk = decks[i].SheetThickness;
-                    thks.Add(thk);
+                    thks.Add(decks[i].SheetThickness);
                 }
             }
 
@@ -155,7 +153,7 @@ namespace Lorvara.ProductDataResources
         /// The beam type and design code must each match a flag set on the deck. Any other enum
         /// value matches no deck, and the result is then empty.
         /// </summary>
-        public static string[] GetStandardDeckNameList(LorvaraCountry country, LorvaraCellBeamSingleBeamModelType bodelBeamType,
+        public static string[] GetStandardDeckNameList(LorvaraCountry country, LorvaraCellBeamSingleBeamModelType modelBeamType,
             LorvaraDesignCodeType designCode)
         {
             var decks = GetDecks().OrderBy(x => x.CountryId).ToArray();
@@ -164,15 +162,15 @@ namespace Lorvara.ProductDataResources
             {
                 var dcountry = decks[i].Country;
                 var name = decks[i].Name;
-                var forbodelbeam = (bodelBeamType == LorvaraCellBeamSingleBeamModelType.CELLBEAM &&
+                var forModelBeam = (modelBeamType == LorvaraCellBeamSingleBeamModelType.CELLBEAM &&
                                     decks[i].AvailableForCellbeam)
-                                   || (bodelBeamType == LorvaraCellBeamSingleBeamModelType.USFLOORBEAM &&
+                                   || (modelBeamType == LorvaraCellBeamSingleBeamModelType.USFLOORBEAM &&
                                        decks[i].AvailableForFENVAVIA);
                 var fordesigncode = (designCode == LorvaraDesignCodeType.BS && decks[i].AvailableForBS) ||
                                     (designCode == LorvaraDesignCodeType.EC && decks[i].AvailableForEC);
                 // Each deck appears once per thickness, so each name is added only the first time
                 // it is seen.
-                if (!names.Contains(name) && dcountry == country && forbodelbeam && fordesigncode)
+                if (!names.Contains(name) && dcountry == country && forModelBeam && fordesigncode)
                 {
                     names.Add(name);
                 }
@@ -235,7 +233,6 @@ namespace Lorvara.ProductDataResources
                     // Each row is country,name,cellbeamId,fenvaviaId. A row with fewer than four
                     // fields throws, and that is reported as a failed file read.
                     string[] datas = line.Split(',');
-                    var count = datas.Length;
                     string val0 = datas[0];
                     string val1 = datas[1];
                     string val2 = datas[2];
@@ -279,7 +276,6 @@ namespace Lorvara.ProductDataResources
                 {
                     string line = sr.ReadLine();
                     string[] datas = line.Split(',');
-                    var count = datas.Length;
                     string val0 = datas[0];
                     string val1 = datas[1];
                     string val2 = datas[2];
@@ -340,7 +336,6 @@ namespace Lorvara.ProductDataResources
                 {
                     string line = sr.ReadLine();
                     string[] datas = line.Split(',');
-                    var count = datas.Length;
                     countrieslist.Add(datas[0]);
                     nameslist.Add(datas[1]);
                 }
@@ -402,7 +397,7 @@ namespace Lorvara.ProductDataResources
                             var val11 = val[i].Replace("(", "").Replace(")", "").Split('|')[1];
 
                             m_Deck.PublicId = Convert.ToInt32(deck.Element("Id").Value);
-                            m_Deck.DeckId = Convert.ToInt32(DeckId);
+                            m_Deck.DeckId = DeckId;
                             m_Deck.CountryId = Convert.ToInt32(deck.Element("CountryId").Value);
                             // The country text must exactly match a LorvaraCountry member name,
                             // or Enum.Parse throws.
@@ -467,7 +462,6 @@ namespace Lorvara.ProductDataResources
                     {
                         line = sr.ReadLine();
                         string[] datas = line.Split(',');
-                        var count = datas.Length;
                         string val0 = datas[0];
                         string val1 = datas[1];
                         string val2 = datas[2];
