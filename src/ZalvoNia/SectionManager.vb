@@ -76,7 +76,7 @@ Public Class SectionManager
                 Do While Not sr.EndOfStream
                     str = sr.ReadLine()
                     ' A line that yields Nothing is dropped. A non-numeric dimension throws from
-                    ' CDbl and stops loading instead.
+                    ' Double.Parse and stops loading instead.
                     SISect = HandleAsSymetricalISection(str, secTyp(secType))
                     If Not SISect Is Nothing Then
                         Select Case SISect.SectionType
