@@ -2,8 +2,10 @@ using System.Linq;
 using Lorvara.BeamConfigurations;
 using Lorvara.BeamConfigurations.LoadCaseBuilders;
 using Lorvara.BeamModelCommands.ModelCommands;
+using Lorvara.BeamModelCommands.ModelCommands.Profile;
 using Lorvara.CellbeamModel.ModelData.Bay;
 using Lorvara.CellbeamModel.ModelData.Load;
+using Lorvara.CellbeamModel.ModelData.Profiles.Types;
 using Lorvara.CellbeamModel.ModelExtensions;
 using Lorvara.Core.Enums;
 using Lorvara.Core.Exceptions;
@@ -99,6 +101,8 @@ namespace Lorvara.Tests
             var openings = model.GetProfile().GetWebOpeningCount();
             AssertResult(Commands.CommandChangeSpacing.Execute(model, model.GetProfile().Spacing * 2), G.ProfileData, G.RestraintsData);
             Assert.InRange(model.GetProfile().GetWebOpeningCount(), 1, openings / 2 + 1);
+            // The vertical spacing command goes by its own value, not by the infill thickness.
+            Assert.Equal(LorvaraCellBeamSingleSegmentGeometryProfile.__TrailOpeningVertSpace, LorvaraCellBeamCommandChangeTrailOpeningVertSpace.KEY);
 
             // Restraints: a default spacing longer than the beam places none.
             model.CellBeam.Restraints.SetTopRestraintsNumber(0);

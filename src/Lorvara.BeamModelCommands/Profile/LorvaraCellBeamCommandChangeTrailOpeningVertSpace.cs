@@ -11,10 +11,7 @@ namespace Lorvara.BeamModelCommands.ModelCommands.Profile
     public class LorvaraCellBeamCommandChangeTrailOpeningVertSpace
         : LorvaraCellBeamModelCommand
     {
-        /// <summary>
-        /// This key is the same one used by the infill thickness command.
-        /// </summary>
-        public static readonly string KEY = LorvaraCellBeamSingleSegmentGeometryProfile.__InfilStiffThk;
+        public static readonly string KEY = LorvaraCellBeamSingleSegmentGeometryProfile.__TrailOpeningVertSpace;
 
         public override string Key { get { return KEY; } }
 
