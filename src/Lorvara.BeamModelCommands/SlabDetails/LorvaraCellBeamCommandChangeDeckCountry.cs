@@ -10,7 +10,7 @@ namespace Lorvara.BeamModelCommands.ModelCommands.SlabDetails
 {
 	/// <summary>
 	/// Switching the deck country replaces the whole deck with that country's first standard deck
-	/// and resets stud spacing.
+	/// and resets stud spacing and deck voids.
 	/// </summary>
 	public class LorvaraCellBeamCommandChangeDeckCountry : LorvaraCellBeamModelCommand
 	{
@@ -36,9 +36,10 @@ namespace Lorvara.BeamModelCommands.ModelCommands.SlabDetails
 			var deckResourceData = LorvaraCellBeamStandardDeckResourceManager.GetStandardDeckByName(country, deckName);
 
 			LorvaraCellBeamSlabDataFactory.ResetDeckFromResourceData(model.GetDeckSlab().Deck, deckResourceData);
-			// Stud spacing depends on the trough spacing of the newly loaded deck, so it must run
-			// after the reset.
+			// Stud spacing and deck voids depend on the newly loaded deck, so they must run after
+			// the reset.
 			LorvaraCellBeamStudDataFactory.ResetStudSpacing(model.CellBeam.StudArrangement, model.GetSlabType(), model.Side1Perpendicular, model.Side2Perpendicular, model.FloorSide1Spacing, model.GetTroughSpacing());
+			ReviseDeckVoids(model);
 			// Stud data is reported as changed alongside slab data.
 			return new LorvaraCellBeamCommandResults(LorvaraCellBeamModelDataGroups.SlabData, new LorvaraCellBeamModelDataGroups[]{LorvaraCellBeamModelDataGroups.StudData});
 		}
