@@ -153,7 +153,6 @@ namespace Lorvara.CellbeamModel.ModelData.Profiles
 
         /// <summary>
         /// Fields are copied directly, bypassing the setters, so cloning raises no change events.
-        /// The depth between fillets is not copied here.
         /// </summary>
         protected override ILorvaraObjectBase CopyData(ILorvaraObjectBase NewObj, IDictionary<ILorvaraObjectBase, ILorvaraObjectBase> mapDict)
         {
@@ -164,6 +163,7 @@ namespace Lorvara.CellbeamModel.ModelData.Profiles
             part.mThicknessOfFlange = mThicknessOfFlange;
             part.mThicknessOfWeb = mThicknessOfWeb;
             part.mRadius = mRadius;
+            part.mDepthBetweenFillets = mDepthBetweenFillets;
 
             part.m_SteelCrossSectionType = m_SteelCrossSectionType;
             part.m_TableIndex = m_TableIndex;
