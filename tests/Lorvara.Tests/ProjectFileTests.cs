@@ -10,6 +10,7 @@ using Lorvara.CellbeamModel.ModelData.Load;
 using Lorvara.CellbeamModel.ModelExtensions;
 using Lorvara.CellbeamSerialization;
 using Lorvara.CellbeamXMLSerialization;
+using Lorvara.CommonData.Output;
 using Lorvara.Core.Enums;
 using Lorvara.Core.Exceptions;
 using Lorvara.Serialization;
@@ -64,6 +65,7 @@ namespace Lorvara.Tests
             var project = TwoBeamProject();
             byte[] bytes = Enumerable.Range(0, 256).Select(i => (byte)i).ToArray();
             project.Attachments.Add(new LorvaraCellBeamAttachment { Name = "cxl", FileFormat = LorvaraCellBeamAttachment.LorvaraCellBeamAttachmentFileFormat.Bin, Data = bytes });
+            project.Models[0].Output = new LorvaraCellBeamModelAnalysisResults();
             project.AddNewModelGroup("Level 1", null, out LorvaraCellBeamModelGroup folder);
             project.AddNewModelGroup("Grid A", folder, out LorvaraCellBeamModelGroup subFolder);
             subFolder.LastModified = new DateTime(2024, 6, 6);
@@ -84,6 +86,9 @@ namespace Lorvara.Tests
             Assert.Equal(10500, opened.Models[0].CellBeam.Span);
             Assert.Equal(project.Description, opened.Description);
             Assert.Equal(bytes, opened.Attachments[0].Data);
+            // Results come back empty, for analysis to rebuild; until then their checks read as Unknown.
+            Assert.Equal(new[] { LorvaraCellBeamOutputValueStatus.Unknown, LorvaraCellBeamOutputValueStatus.Unknown },
+                new[] { opened.Models[0].Output.MinUF_ConcreteShear_ULS_Normal.Status, opened.Models[0].Output.MaxUF_VerticalShear_ULS_Normal().Status });
             // Each folder keeps its own time, not that of the last subfolder read.
             Assert.Equal(new[] { new DateTime(2020, 1, 1), new DateTime(2024, 6, 6) }, new[] { opened.ModelGroups[0].LastModified, opened.ModelGroups[0].SubModelGroups[0].LastModified });
             Assert.Equal("6.0", info.FileSerializationVersion);

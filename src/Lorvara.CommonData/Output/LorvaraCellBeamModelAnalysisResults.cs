@@ -116,13 +116,12 @@ namespace Lorvara.CommonData.Output
         public LorvaraCellEngineCheckUnityFactor MinUF_ConcreteShear_ULS_Normal { get {
                 if (_minConShearUfUlsNormal != null) return _minConShearUfUlsNormal;
 
-                // Expects Statuses to hold a ConShear ULS Normal entry, since Status is read from
-                // the result directly.
+                // With no ConShear ULS Normal entry in Statuses, the status is Unknown, as on Null.
                 var checkStatus = Statuses.FirstOrDefault(x =>
                     x.FailureType == LorvaraCellBeamFailureType.ConcreteShear &&
                     x.LimitState == LorvaraLimitState.Ultimate &&
                     x.DesignSituation == LorvaraDesignSituation.Normal);
-                if (checkStatus.Status == LorvaraCellBeamOutputValueStatus.Available)
+                if (checkStatus?.Status == LorvaraCellBeamOutputValueStatus.Available)
                 {
                     // GetMinFactor does not filter by limit state, so every ConShear factor in the
                     // normal situation is a candidate.
@@ -134,7 +133,7 @@ namespace Lorvara.CommonData.Output
                     // On a non-success status, the returned factor carries that status and a Value
                     // of 0 from the Null copy.
                     _minConShearUfUlsNormal = LorvaraCellEngineCheckUnityFactor.Null.Copy();
-                    _minConShearUfUlsNormal.Status = checkStatus.Status;
+                    _minConShearUfUlsNormal.Status = checkStatus?.Status ?? LorvaraCellBeamOutputValueStatus.Unknown;
                     _minConShearUfUlsNormal.FailureMode = LorvaraCellBeamFailureType.ConcreteShear;
                     _minConShearUfUlsNormal.LimitState = LorvaraLimitState.Ultimate;
                     _minConShearUfUlsNormal.DesignSituation = LorvaraDesignSituation.Normal;
@@ -191,7 +190,7 @@ namespace Lorvara.CommonData.Output
             // Fire checks are kept in a separate collection from all other situations.
             var factors = stage == LorvaraDesignSituation.Fire ? FireUnityFactors : UnityFactors;
 
-            // Expects a matching status entry, since its Status is read without a null test.
+            // With no matching status entry, the result has the Unknown status, as on Null.
             var checkStatus = Statuses.FirstOrDefault(x =>
                 x.FailureType == type && x.LimitState == state && x.DesignSituation == stage);
             LorvaraCellEngineCheckUnityFactor result = LorvaraCellEngineCheckUnityFactor.Null.Copy();
@@ -200,9 +199,9 @@ namespace Lorvara.CommonData.Output
             result.LimitState = state;
             // A check that did not succeed yields a placeholder carrying its status instead of a
             // searched maximum.
-            if (checkStatus.Status != LorvaraCellBeamOutputValueStatus.Available)
+            if (checkStatus?.Status != LorvaraCellBeamOutputValueStatus.Available)
             {
-                result.Status = checkStatus.Status;
+                result.Status = checkStatus?.Status ?? LorvaraCellBeamOutputValueStatus.Unknown;
             }
             else
             {
